@@ -1,0 +1,5 @@
+Partial Class Config
+    Inherits System.Windows.Forms.Form
+
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class Config
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,53 @@
+Partial Class MiveViaMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label_Shutter_1_Counter_MaxValue As System.Windows.Forms.Label
+    Friend WithEvents Label_Shutter_1_Counter_Value As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents Label_Shutter_1_Position_In_Degree As System.Windows.Forms.Label
+    Friend WithEvents CheckForNewVersionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DriverRegistrationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label_SwitchStatus As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Button_Shutter_2_Off As System.Windows.Forms.Button
+    Friend WithEvents Button_Shutter_2_On As System.Windows.Forms.Button
+    Friend WithEvents Button_Shuter_2_Stop As System.Windows.Forms.Button
+    Friend WithEvents Label_Shutter_2_Position_In_Degree As System.Windows.Forms.Label
+    Friend WithEvents GroupBox_Shutter_2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label_Ascom_Shutter_Status As System.Windows.Forms.Label
+    Friend WithEvents Label_Shutter_2_State_Txt As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents GoTo_Encoder_Value As System.Windows.Forms.TextBox
+    Friend WithEvents Button_ENC_GoTo As System.Windows.Forms.Button
+    Friend WithEvents ButtonWindSync As System.Windows.Forms.Button
+    Friend WithEvents Button_ASCOM_Shutter_Open As System.Windows.Forms.Button
+    Friend WithEvents Button_ASCOM_Shutter_Stop As System.Windows.Forms.Button
+    Friend WithEvents Button_ASCOM_Shutter_Close As System.Windows.Forms.Button
+    Friend WithEvents Button_Weather_Protect As System.Windows.Forms.Button
+    Friend WithEvents Shutter_1_Angle_GoTo As System.Windows.Forms.TextBox
+    Friend WithEvents Button_Shutter_1_Angle_GoTo As System.Windows.Forms.Button
+    Friend WithEvents Label_Shutter_1_Counter_Value_In_Degree As System.Windows.Forms.Label
+    Friend WithEvents Shutter_2_Angle_GoTo As System.Windows.Forms.TextBox
+    Friend WithEvents Button_Shutter_2_Angle_GoTo As System.Windows.Forms.Button
+    Friend WithEvents Label_Shutter_2_Counter_Value_In_Degree As System.Windows.Forms.Label
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents BackGround_Dome_Command As System.ComponentModel.BackgroundWorker
+    Friend WithEvents ASCOMToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents Label_Mode As System.Windows.Forms.Label
+    Friend WithEvents BackGround_Dome_State As System.ComponentModel.BackgroundWorker
+    Friend WithEvents Button_Restart_USB_Card As System.Windows.Forms.Button
+    Friend WithEvents Label_WeatherStationData As System.Windows.Forms.Label
+    Friend WithEvents Scope_Pier_Side As System.Windows.Forms.Label
+    Friend WithEvents BackGround_Telescope_State As System.ComponentModel.BackgroundWorker
+    Friend WithEvents BackGround_Ftp As System.ComponentModel.BackgroundWorker
+    Friend WithEvents Label_DomeRadar As System.Windows.Forms.Label
+    Friend WithEvents ToolStripMenuItem_Scripts As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_RotateLimits As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem_MapPoint As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripMenuItem_Setup As System.Windows.Forms.ToolStripMenuItem
+End Class
