@@ -11,9 +11,16 @@ Public Class Autorun
     ''' directory. Process.Start goes through the shell: a folder opens in Explorer, a document in
     ''' its associated program, and an .exe runs. A missing path, or a file type with no associated
     ''' program, makes Process.Start throw, and nothing here catches it, so every path below must
-    ''' exist on the disc exactly as spelled.
+    ''' exist on the disc exactly as spelled. On Unix the shell opens no document or folder, so the
+    ''' path, with '/' for '\', goes to the desktop's opener, xdg-open; a missing path throws there too.
     ''' </summary>
     Private Sub OpenFile(ByVal FileName As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            FileName = FileName.Replace("\", "/")
+            If Not IO.File.Exists(FileName) AndAlso Not IO.Directory.Exists(FileName) Then Throw New IO.FileNotFoundException("Cannot find the specified file", FileName)
+            System.Diagnostics.Process.Start(New ProcessStartInfo("xdg-open", """" & FileName & """") With {.UseShellExecute = False})
+            Exit Sub
+        End If
         System.Diagnostics.Process.Start(FileName)
     End Sub
 

@@ -1,0 +1,71 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>Paths of the checkout and the opener stand-in, found from the test assembly's folder.</summary>
+Friend Module Repo
+    Public Function Root() As String
+        Dim d = New DirectoryInfo(New Uri(GetType(Repo).Assembly.CodeBase).LocalPath)
+        While d IsNot Nothing AndAlso Not File.Exists(Path.Combine(d.FullName, "Directory.Build.props"))
+            d = d.Parent
+        End While
+        Return d.FullName
+    End Function
+
+    ''' <summary>Puts stubs/ first on PATH and points the opener stand-in at a fresh log; returns the log's path.</summary>
+    Public Function UseOpenerStandIn() As String
+        Dim stubs = Path.Combine(Root(), "stubs")
+        Dim pathVar = Environment.GetEnvironmentVariable("PATH")
+        If Not pathVar.StartsWith(stubs & ":") Then Environment.SetEnvironmentVariable("PATH", stubs & ":" & pathVar)
+        Dim log = Path.Combine(Path.GetTempPath(), "xdg-open-" & Guid.NewGuid().ToString("N") & ".log")
+        Environment.SetEnvironmentVariable("XDG_OPEN_LOG", log)
+        Return log
+    End Function
+
+    ''' <summary>Waits until the opener's log holds n lines (the opener runs as its own process) and returns them.</summary>
+    Public Function OpenedLines(log As String, n As Integer) As String()
+        Dim until = DateTime.Now.AddSeconds(10)
+        Do
+            If File.Exists(log) Then
+                Dim lines = File.ReadAllLines(log)
+                If lines.Length >= n OrElse DateTime.Now > until Then Return lines
+            ElseIf DateTime.Now > until Then
+                Return New String() {}
+            End If
+            Threading.Thread.Sleep(50)
+        Loop
+    End Function
+End Module
+
+''' <summary>
+''' Answers the program's modal message boxes while a test runs on the UI thread: a WinForms timer of
+''' that thread finds each modal dialog, records its text and closes it with the answer given.
+''' </summary>
+Friend Class DialogCloser
+    Implements IDisposable
+
+    Private WithEvents Tick As New Timer With {.Interval = 150}
+    Public ReadOnly Texts As New List(Of String)
+    Public Answer As DialogResult
+
+    Public Sub New(Optional answer As DialogResult = DialogResult.OK)
+        Me.Answer = answer
+        Tick.Start()
+    End Sub
+
+    Private Sub Tick_Tick(sender As Object, e As EventArgs) Handles Tick.Tick
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.Modal AndAlso f.GetType().FullName.Contains("MessageBox") Then
+                Dim field = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                Texts.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
+                f.DialogResult = Answer
+                f.Close()
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Tick.Stop()
+        Tick.Dispose()
+    End Sub
+End Class
