@@ -24,7 +24,7 @@ Public Class DrataLix
     Dim allDowloadedFilesIsOK As Boolean = True
     Dim st_DownloadSuccessful As String = "Successfully downloaded"
 
-    Dim http_version_Info As String = "http://www.driver-updates.example/Install/AutoUpdate/Version.txt"
+    Dim http_version_Info As String = My.Settings.Version_Info_Url
 
 
     ' \\/\\/\\/\\/\\/\\/\\/\\  Installation Routines \\/\\/\\/\\/\\/\\/\\/\\/\\/
@@ -98,9 +98,9 @@ Public Class DrataLix
         Dim list As New List(Of String)
         Dim line As String
 
-        Dim uriBuilder As New UriBuilder("ftp://ftp.driver-updates.example")
-        Dim user As String = "YOUR_FTP_USER"
-        Dim password As String = "YOUR_FTP_PASSWORD"
+        Dim uriBuilder As New UriBuilder(My.Settings.Ftp_Address)
+        Dim user As String = My.Settings.Ftp_User
+        Dim password As String = My.Settings.Ftp_Password
         Try
             Dim request As FtpWebRequest = WebRequest.Create(uriBuilder.Uri)
 
@@ -181,7 +181,7 @@ Public Class DrataLix
         Dim webreq As HttpWebRequest
         Dim webres As HttpWebResponse
         Try
-            Dim uriBuilder As New UriBuilder("http://www.driver-updates.example/Install/AutoUpdate/" + DownloadFileName)
+            Dim uriBuilder As New UriBuilder(My.Settings.Download_Url + DownloadFileName)
             webreq = WebRequest.Create(uriBuilder.Uri.ToString)
             webres = webreq.GetResponse
         Catch ex As Exception

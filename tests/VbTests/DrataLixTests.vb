@@ -1,0 +1,75 @@
+''' <summary>The updater (006_DrataLix) against HTTP and FTP servers on this machine, through its form as the program creates it.</summary>
+Public Class DrataLixTests
+    Implements IDisposable
+
+    Private ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "upd-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly Files As String = Path.Combine(Root, "Install", "AutoUpdate")
+    Private ReadOnly Web As LocalServer
+    Private ReadOnly Ftp As LocalServer
+    Private ReadOnly ProgramFolder As String = Path.GetDirectoryName(GetType(DrataLix.DrataLix).Assembly.Location)
+    Private Updater As DrataLix.DrataLix
+
+    Public Sub New()
+        Directory.CreateDirectory(Files)
+        File.WriteAllText(Path.Combine(Files, "Version.txt"), "5.0.0.08" & vbCrLf & "Shutter timeout fixed." & vbCrLf)
+        File.WriteAllBytes(Path.Combine(Files, "upd_a.bin"), Enumerable.Range(0, 9000).Select(Function(i) CByte(i Mod 251)).ToArray())
+        File.WriteAllText(Path.Combine(Files, "upd_b.txt"), "second file")
+        Web = LocalServer.Http(Root)
+        Ftp = LocalServer.Ftp(Files, "upd", "secret")
+        With DrataLix.My.MySettings.Default
+            .Version_Info_Url = "http://127.0.0.1:" & Web.Port & "/Install/AutoUpdate/Version.txt"
+            .Download_Url = "http://127.0.0.1:" & Web.Port & "/Install/AutoUpdate/"
+            .Ftp_Address = "ftp://127.0.0.1:" & Ftp.Port
+            .Ftp_User = "upd"
+            .Ftp_Password = "secret"
+        End With
+    End Sub
+
+    Private Function Start() As DrataLix.DrataLix
+        Updater = New DrataLix.DrataLix()
+        Updater.Show()
+        Return Updater
+    End Function
+
+    <Fact>
+    Public Sub ShowsWhatsNew_DownloadsAndInstalls()
+        Dim u = Start()
+        Assert.Equal("Shutter timeout fixed." & vbCrLf, u.TextBox_WhatsNew.Text)
+        Assert.Equal("Files to download: 3", u.Label7.Text)
+
+        u.btnDownload.PerformClick()
+        For Each name In {"upd_a.bin", "upd_b.txt"}
+            Assert.Equal(File.ReadAllBytes(Path.Combine(Files, name)), File.ReadAllBytes(Path.Combine(ProgramFolder, "Download", name)))
+        Next
+        Assert.True(u.Btn_Install.Enabled)
+
+        Using dialogs As New DialogCloser(DialogResult.OK)
+            u.Btn_Install.PerformClick()
+            Assert.Equal({"Instal new files?"}, dialogs.Texts)
+        End Using
+        For Each name In {"upd_a.bin", "upd_b.txt"}
+            Assert.Equal(File.ReadAllBytes(Path.Combine(Files, name)), File.ReadAllBytes(Path.Combine(ProgramFolder, name)))
+            Assert.False(File.Exists(Path.Combine(ProgramFolder, "Download", name)))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FileMissingOnTheServer_FailsItsDownloadAndKeepsInstallOff()
+        Dim u = Start()
+        File.Delete(Path.Combine(Files, "upd_b.txt"))
+        u.btnDownload.PerformClick()
+        Assert.True(File.Exists(Path.Combine(ProgramFolder, "Download", "upd_a.bin")))
+        Assert.False(File.Exists(Path.Combine(ProgramFolder, "Download", "upd_b.txt")))
+        Assert.False(u.Btn_Install.Enabled)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Updater IsNot Nothing Then Updater.Close()
+        Web.Dispose()
+        Ftp.Dispose()
+        For Each name In {"upd_a.bin", "upd_b.txt", "Version.txt"}
+            File.Delete(Path.Combine(ProgramFolder, name))
+        Next
+        Directory.Delete(Root, True)
+    End Sub
+End Class
