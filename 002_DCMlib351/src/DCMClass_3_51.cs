@@ -1021,6 +1021,15 @@ namespace DCMlib_3_51
         /*Protected functions end*/
 
         /// <summary>
+        /// Opens the card by its description and sets up the connection, the steps of ReOpenDevice.
+        /// Error is 0 when the card is open.
+        /// </summary>
+        public bool OpenDevice(ref uint Error)
+        {
+            return ReOpenDevice(ref Error);
+        }
+
+        /// <summary>
         /// All functions of classe in lock  mode (no multithreading).  
         /// If need async mode, use wrapper class.
         /// All function arguments of classe use physical values (all this conversion is missing).

@@ -185,6 +185,23 @@ Public Class CardIo
         Info_Scope_Home = 91
         CardReconnect = 92
         Message = 93
+        Dome_Calibrate_Motor_Inertia_Get_CounterValue = 94
+    End Enum
+
+    ''' <summary>
+    ''' Errors of the driver's own checks, kept in MyError.ErrorNum beside myDome.st_Errors, in a
+    ''' range of their own.
+    ''' </summary>
+    Enum TErrorType As UInteger
+        eWaitForCard = 1300
+        eBadAzimuthValue = 1301
+        eShutterPowerSupplyNotConnected = 1302
+        eShutterOverSpeed = 1303
+        eShutter_1_OverTravel = 1304
+        eShutter_2_OverTravel = 1305
+        eShutter_Over_Current = 1306
+        eTelescopeIsNotParked = 1307
+        eCantOpenShutterBecauseOfClouds = 1308
     End Enum
 
     ''' <summary>

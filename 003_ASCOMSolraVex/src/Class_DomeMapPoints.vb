@@ -288,7 +288,7 @@ Public Class Class_DomeMapPoints
             For y = 0 To 85 Step 5
                 Max_x = 360 * Rnd()
                 Max_y = 90 * Rnd()
-                Me.add(False, Max_x, Max_y, Max_x, Max_y, DomeMapPoint_Org.TPointStatus.HardPoint)
+                Me.add(False, Max_x, Max_y, Max_x, Max_y, DomeMapPoint_Org.TPointStatus.st_Genrated)
                 n += 1
             Next
         Next
@@ -313,7 +313,7 @@ Public Class Class_DomeMapPoints
                 Max_x = x
                 Max_y = y
                 PierFlip = If(Max_x > 180, True, False)
-                Me.add(PierFlip, Max_x, Max_y, Max_x, Max_y, DomeMapPoint_Org.TPointStatus.HardPoint)
+                Me.add(PierFlip, Max_x, Max_y, Max_x, Max_y, DomeMapPoint_Org.TPointStatus.st_Genrated)
                 n += 1
             Next
         Next
@@ -365,7 +365,7 @@ Public Class Class_DomeMapPoints
                     ' Wraps a negative result into 0..360, e.g. -15 becomes 345.
                     If PosDomeAz < 0 Then PosDomeAz = 360.0 + PosDomeAz
                     PierFlip = If(tmp_az > 180, True, False)
-                    Me.add(PierFlip, tmp_az, tmp_alt, PosDomeAz, tmp_alt, DomeMapPoint_Org.TPointStatus.SlavedHardpoint)
+                    Me.add(PierFlip, tmp_az, tmp_alt, PosDomeAz, tmp_alt, DomeMapPoint_Org.TPointStatus.st_StandardProcMaping)
                     n += 1
                 Next
             Next
@@ -397,9 +397,9 @@ Public Class Class_DomeMapPoints
         D_az = Pd.D_az
         'Used for Map Points Popup Dialog
         'Update the triangle anchors for MapPointsDialog (it is used only op MapPoints popup wnd)
-        T1 = DomeMapPointsDLL.T1
-        T2 = DomeMapPointsDLL.T2
-        T3 = DomeMapPointsDLL.T3
+        T1 = DomeMapPointsDLL.get_T1()
+        T2 = DomeMapPointsDLL.get_T2()
+        T3 = DomeMapPointsDLL.get_T3()
         CalculatePosition = Pd
         Exit Function
 ErrHandler:

@@ -389,11 +389,11 @@ Partial Public Class Config
 
     End Sub
 
-    Private Sub Button_Exit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button_Exit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Exit.Click
         Me.Close()
     End Sub
 
-    Private Sub ButtonSaveSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ButtonSaveSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSaveSettings.Click
 
         If (MsgBox("Do You want Save Settings?", MsgBoxStyle.OkCancel, "Save Settings") = MsgBoxResult.Ok) Then
             SaveSettings()
@@ -401,7 +401,7 @@ Partial Public Class Config
         End If
     End Sub
 
-    Public Sub Button_RestoreDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Public Sub Button_RestoreDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_RestoreDefault.Click
 
         If (MsgBox("Do You want Restore Default Settings?", MsgBoxStyle.OkCancel, "Restore Default") = MsgBoxResult.Ok) Then
 

@@ -728,9 +728,9 @@ Module Dome_TopLevel_Command
         End Select
 
         Wait_For_Dome_Stop()
-        myDome.RWConfigLine(myDome.TReadWriteSelector.selWrite, "Def_DomeAzCounterFor360", My.Settings.Def_DomeAzCounterFor360)
+        myDome.RWConfigLine(myDome.TReadWriteSelector.selSave, "Def_DomeAzCounterFor360", My.Settings.Def_DomeAzCounterFor360)
         ' Stored as degrees per count. For example, 3600 counts give 0.1.
-        myDome.RWConfigLine(myDome.TReadWriteSelector.selWrite, "Def_CounterScale", 360 / My.Settings.Def_DomeAzCounterFor360)
+        myDome.RWConfigLine(myDome.TReadWriteSelector.selSave, "Def_CounterScale", 360 / My.Settings.Def_DomeAzCounterFor360)
         DomeAction_List_Add_Command(CardIo.TAction.DomeDoNothing, 0, 0)
         myDome.DomeAction = CardIo.TAction.DomeDoNothing
 
@@ -1610,9 +1610,9 @@ Module Dome_TopLevel_Command
         Dim x As New DomeScriptProcesor
         x.ScriptLoad(ScriptName, x)
 
-        ' Nothing runs or is logged unless x(ScriptName) is true after loading. A missing card
+        ' Nothing runs or is logged unless the script file exists and is not empty after loading. A missing card
         ' skips the script silently.
-        If x(ScriptName) Then
+        If x.ScriptExists(ScriptName) Then
             myDome.log.AddToLog(CardIo.TAction.Script_Execution, myDome.DomeAzCounter, ScriptName + " - Start")
             If MiveViaUSB_cardExists_Top(myDome.card) = False Then Exit Sub
             x.RunScript(x)

@@ -52,7 +52,7 @@ Public Class MiveViaCard_v201
     Private mOutputName As String() = DefOutputName
     Private mInpRole As CardIo.TInpRole() = New CardIo.TInpRole(13) {}
     Private mOutRole As CardIo.TOutRole() = New CardIo.TOutRole(18) {}
-    Dim Card As DCMlib_3_0.DCMClass_3_0 = New DCMlib_3_0.DCMClass_3_0()
+    Dim Card As DCMlib_3_51.DCMClass_3_51 = New DCMlib_3_51.DCMClass_3_51()
     '---------------------------------------
 
     Dim CardCounts = 0 'on open params stores the available cards with the same USB number connected
@@ -309,7 +309,7 @@ Public Class MiveViaCard_v201
     'return only current dome input state so the user can change role or names
     'anyway if we roll the roles what sense would have only the names;
     'we could have rold names
-    Default Private ReadOnly Property GetInput(ByVal i As CardIo.TInpRole) As CheckState
+    Private ReadOnly Property GetInput(ByVal i As CardIo.TInpRole) As CheckState
         Get
             ' Logical input i is served by the card bit of the role stored in InpRole(i). Changing
             ' roles in settings therefore rewires inputs without touching the card. A role outside

@@ -315,7 +315,7 @@ Public Class MiveViaCard_v21
 
 #Region "Get Input, Get Output functions (and helper functions)"
 
-    Private Default ReadOnly Property GetInput(ByVal i As CardIo.TInpRole) As CheckState
+    Private ReadOnly Property GetInput(ByVal i As CardIo.TInpRole) As CheckState
         Get
 
             ' The configured role for slot i chooses which physical input property is read, so

@@ -211,7 +211,7 @@ InitDefaultValue:
 
 #Region "Form Closes"
 
-    Private Sub MiveVia_Main_Before_Close()
+    Private Sub MiveVia_Main_Before_Close() Handles Me.FormClosing
         Dim myLocation As New Point
 
         myLocation = Me.Location
@@ -242,7 +242,7 @@ InitDefaultValue:
 
     End Sub
 
-    Private Sub MiveVia_Main_Closed()
+    Private Sub MiveVia_Main_Closed() Handles Me.FormClosed
 
         ' Queued first so the manager finishes pending work before the card flags are cleared.
         DomeAction_List_Add_Command(TAction.DomeDoNothing, 0, 0, "")

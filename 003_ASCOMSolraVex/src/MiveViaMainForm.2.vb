@@ -40,24 +40,24 @@ Partial Public Class MiveViaMain
     Private List_ShutterBatteryPower As New PointPairList
     Private List_ShutterInternalPower As New PointPairList
 
-    Private List_TemperatureInDome As New PointPairList
-    Private List_TemperatureOutSideDome As New PointPairList
-    Private List_TemperatureHumSensor As New PointPairList
-    Private List_Preassure As New PointPairList
-    Private List_Humidity As New PointPairList
+    Friend List_TemperatureInDome As New PointPairList
+    Friend List_TemperatureOutSideDome As New PointPairList
+    Friend List_TemperatureHumSensor As New PointPairList
+    Friend List_Preassure As New PointPairList
+    Friend List_Humidity As New PointPairList
     Private List_DeltaT As New PointPairList
     Private List_ShutterState As New PointPairList
     Private List_DomeAzimuth As New PointPairList
-    Private List_Cloud_Sensor_Day_Night As New PointPairList
-    Private List_Cloud_Sensor_Clouds As New PointPairList
+    Friend List_Cloud_Sensor_Day_Night As New PointPairList
+    Friend List_Cloud_Sensor_Clouds As New PointPairList
     Private List_Cloud_Sensor_Rain As New PointPairList
     Private List_Cloud_Sensor_Wind As New PointPairList
 
     Private List_Cloud_Sensor_Temperature As New PointPairList
-    Private List_Weather_Station_Wind_Speed As New PointPairList
-    Private List_Weather_Station_Wind_Direction As New PointPairList
-    Private List_Weather_Station_Temp_In As New PointPairList    ' Wirelles weather station
-    Private List_Weather_Station_Temp_Out As New PointPairList    ' Wirelles weather station
+    Friend List_Weather_Station_Wind_Speed As New PointPairList
+    Friend List_Weather_Station_Wind_Direction As New PointPairList
+    Friend List_Weather_Station_Temp_In As New PointPairList    ' Wirelles weather station
+    Friend List_Weather_Station_Temp_Out As New PointPairList    ' Wirelles weather station
     Private List_SQM_Meter As New PointPairList
 
 
@@ -80,7 +80,7 @@ Partial Public Class MiveViaMain
     Dim DomeStateOld As Long = 0
     Private _DomeStateDisplay_Lock As New Object
 
-    Dim loaded As Boolean = False
+    Friend loaded As Boolean = False
     Dim formMaxWidth As Integer = 468
     Dim formMaxHeight As Integer = 480
     ''' <summary>

@@ -95,6 +95,17 @@ Public Class MyError
 
             Case 2001 : Error2Txt = "Close Shutters on selected Time"
 
+                ' driver checks (CardIo.TErrorType)
+            Case 1300 : Error2Txt = "Waiting for the card"
+            Case 1301 : Error2Txt = "Bad azimuth value"
+            Case 1302 : Error2Txt = "Shutter power supply not connected"
+            Case 1303 : Error2Txt = "Shutter over speed"
+            Case 1304 : Error2Txt = "Shutter 1 over travel"
+            Case 1305 : Error2Txt = "Shutter 2 over travel"
+            Case 1306 : Error2Txt = "Shutter over current"
+            Case 1307 : Error2Txt = "Telescope is not parked"
+            Case 1308 : Error2Txt = "Can't open shutter because of clouds"
+
                 ' errors wiht cards opened and closed
             Case 3001 : Error2Txt = "Card Reconnect while try to Open Card"
 

@@ -16,6 +16,7 @@ Module myDome
         selSave = 1
         selLoad = 2
     End Enum
+    Public Const NO_ERROR As UInteger = st_Errors._NoErrors
 
     Public F_DomeMap As DomeMap
     Public ConfigForm As Config

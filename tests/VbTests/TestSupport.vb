@@ -38,34 +38,48 @@ Friend Module Repo
 End Module
 
 ''' <summary>
-''' Answers the program's modal message boxes while a test runs on the UI thread: a WinForms timer of
-''' that thread finds each modal dialog, records its text and closes it with the answer given.
+''' Answers the program's modal message boxes while a test runs: a timer looks for modal message boxes
+''' among the open forms of any thread, records each text and closes it, on its own thread, with the
+''' answer given.
 ''' </summary>
 Friend Class DialogCloser
     Implements IDisposable
 
-    Private WithEvents Tick As New Timer With {.Interval = 150}
+    Private ReadOnly Tick As Threading.Timer
     Public ReadOnly Texts As New List(Of String)
     Public Answer As DialogResult
 
     Public Sub New(Optional answer As DialogResult = DialogResult.OK)
         Me.Answer = answer
-        Tick.Start()
+        Tick = New Threading.Timer(AddressOf Look, Nothing, 100, 100)
     End Sub
 
-    Private Sub Tick_Tick(sender As Object, e As EventArgs) Handles Tick.Tick
-        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-            If f.Modal AndAlso f.GetType().FullName.Contains("MessageBox") Then
+    Private Sub Look(state As Object)
+        Dim forms As Form()
+        Try
+            forms = Application.OpenForms.Cast(Of Form)().ToArray()
+        Catch ex As InvalidOperationException
+            Exit Sub
+        End Try
+        For Each f In forms
+            If f.Modal AndAlso f.GetType().FullName.Contains("MessageBox") AndAlso f.IsHandleCreated AndAlso f.Tag Is Nothing Then
+                f.Tag = "answered"
                 Dim field = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                Texts.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
-                f.DialogResult = Answer
-                f.Close()
+                SyncLock Texts
+                    Texts.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
+                End SyncLock
+                f.BeginInvoke(Sub()
+                                  f.DialogResult = Answer
+                                  f.Close()
+                              End Sub)
             End If
         Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Tick.Stop()
-        Tick.Dispose()
+        Using done As New Threading.ManualResetEvent(False)
+            Tick.Dispose(done)
+            done.WaitOne()
+        End Using
     End Sub
 End Class

@@ -1,0 +1,92 @@
+Imports System.Runtime.InteropServices
+
+''' <summary>
+''' Names a class that the local server serves to ASCOM clients; the name is its description in the
+''' ASCOM profile.
+''' </summary>
+<AttributeUsage(AttributeTargets.Class)>
+Public NotInheritable Class ServedClassNameAttribute
+    Inherits Attribute
+
+    Public ReadOnly DisplayName As String
+
+    Public Sub New(ByVal ServedClassName As String)
+        DisplayName = ServedClassName
+    End Sub
+End Class
+
+Namespace LocalServer.ASCOM.SolraVex
+
+    ''' <summary>
+    ''' Base of the served classes (Dome, Switch): counts the objects that are alive.
+    ''' </summary>
+    Public Class ReferenceCountedObjectBase
+        Private Shared m_ObjectCount As Integer
+
+        Public Sub New()
+            Threading.Interlocked.Increment(m_ObjectCount)
+        End Sub
+
+        Protected Overrides Sub Finalize()
+            Threading.Interlocked.Decrement(m_ObjectCount)
+            MyBase.Finalize()
+        End Sub
+
+        Public Shared ReadOnly Property ObjectCount() As Integer
+            Get
+                Return m_ObjectCount
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>
+    ''' The driver program: the local server that hosts the Dome and Switch classes and shows the
+    ''' main window.
+    ''' </summary>
+    Public Module Server
+
+        ''' <summary>
+        ''' /regserver and /unregserver register and unregister the served classes in the ASCOM
+        ''' profile and end; otherwise the main window runs on this (UI) thread.
+        ''' </summary>
+        <STAThread()>
+        Public Sub Main(ByVal args As String())
+            For Each arg As String In args
+                Select Case arg.TrimStart("/"c, "-"c).ToLowerInvariant()
+                    Case "regserver"
+                        RegisterServedClasses(True)
+                        Exit Sub
+                    Case "unregserver"
+                        RegisterServedClasses(False)
+                        Exit Sub
+                End Select
+            Next
+            Application.EnableVisualStyles()
+            Application.Run(Global.ASCOM.SolraVex.myDome.MiveViaMainForm)
+        End Sub
+
+        ''' <summary>Ends the driver program.</summary>
+        Public Sub KillServer()
+            Application.Exit()
+        End Sub
+
+        ''' <summary>
+        ''' Each class with a ServedClassName is (un)registered under its ProgId, with its class name
+        ''' (Dome, Switch) as the profile's device type.
+        ''' </summary>
+        Private Sub RegisterServedClasses(ByVal Register As Boolean)
+            Dim profile As New Global.ASCOM.Utilities.Profile
+            For Each t As Type In GetType(Server).Assembly.GetTypes()
+                Dim names = t.GetCustomAttributes(GetType(ServedClassNameAttribute), False)
+                If names.Length = 0 Then Continue For
+                profile.DeviceType = t.Name
+                If Register Then
+                    profile.Register(Marshal.GenerateProgIdForType(t), CType(names(0), ServedClassNameAttribute).DisplayName)
+                Else
+                    profile.Unregister(Marshal.GenerateProgIdForType(t))
+                End If
+            Next
+        End Sub
+    End Module
+
+End Namespace
