@@ -1,0 +1,118 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Runtime.Remoting
+Imports System.Runtime.Remoting.Channels
+Imports System.Runtime.Remoting.Channels.Tcp
+Imports System.Threading
+Imports ASCOM.SolraVex
+
+''' <summary>
+''' The dome driver as its users run it: registered with `MiveViaDriver.exe /regserver` in a fresh ASCOM
+''' profile store, then started in a process of its own (DriverHost, the driver's Sub Main on the main
+''' thread). Its logs fall back to the parent of its working directory, a temporary folder. Test code
+''' runs inside that process through Run, with Shared methods of the tests.
+''' </summary>
+Public Class DriverFixture
+    Implements IDisposable
+
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "mivevia-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly ProgramFolder As String = Path.GetDirectoryName(New Uri(GetType(DriverFixture).Assembly.CodeBase).LocalPath)
+    Private Proc As Process
+    Private Agent As DriverAgent
+    Private Shared ClientChannel As TcpClientChannel
+
+    Public Sub New()
+        Directory.CreateDirectory(Path.Combine(Folder, "run"))
+        Using register = Process.Start(StartInfo(Path.Combine(ProgramFolder, "MiveViaDriver.exe"), "/regserver"))
+            register.WaitForExit()
+        End Using
+        Start()
+    End Sub
+
+    Private Function StartInfo(exe As String, args As String) As ProcessStartInfo
+        Dim info As New ProcessStartInfo("mono", """" & exe & """ " & args) With {.UseShellExecute = False, .WorkingDirectory = Path.Combine(Folder, "run")}
+        info.EnvironmentVariables("ASCOM_PROFILE_DIR") = Path.Combine(Folder, "profile")
+        info.EnvironmentVariables("MONO_IOMAP") = "all"
+        Return info
+    End Function
+
+    ''' <summary>Starts the driver program and waits until its main window is loaded.</summary>
+    Public Sub Start(Optional environment As Dictionary(Of String, String) = Nothing)
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim port = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        Dim info = StartInfo(Path.Combine(ProgramFolder, "VbTests.exe"), port.ToString())
+        If environment IsNot Nothing Then
+            For Each pair In environment
+                info.EnvironmentVariables(pair.Key) = pair.Value
+            Next
+        End If
+        If ClientChannel Is Nothing Then
+            ClientChannel = New TcpClientChannel()
+            ChannelServices.RegisterChannel(ClientChannel, False)
+        End If
+        Proc = Process.Start(info)
+        Agent = CType(Activator.GetObject(GetType(DriverAgent), "tcp://127.0.0.1:" & port & "/agent"), DriverAgent)
+        WaitFor(Function()
+                    Try
+                        Return CBool(Run(AddressOf Loaded))
+                    Catch ex As Exception When Not Proc.HasExited
+                        Return False
+                    End Try
+                End Function, 120)
+    End Sub
+
+    Private Shared Function Loaded(nothing_ As Object) As Object
+        Return myDome.MiveViaMainForm.IsHandleCreated AndAlso CBool(myDome.MiveViaMainForm.Invoke(Function() myDome.MiveViaMainForm.loaded))
+    End Function
+
+    ''' <summary>Runs body(argument) inside the driver process and returns its result.</summary>
+    Public Function Run(body As Func(Of Object, Object), Optional argument As Object = Nothing) As Object
+        Return Agent.Run(body, argument)
+    End Function
+
+    ''' <summary>The texts of the message boxes the driver has shown so far.</summary>
+    Public Function DialogTexts() As String()
+        Return Agent.DialogTexts()
+    End Function
+
+    ''' <summary>Runs a on the driver's UI thread; for code that runs inside the driver process.</summary>
+    Public Shared Sub OnUI(a As Action)
+        myDome.MiveViaMainForm.Invoke(a)
+    End Sub
+
+    Public Shared Function OnUI(Of T)(f As Func(Of T)) As T
+        Return CType(myDome.MiveViaMainForm.Invoke(f), T)
+    End Function
+
+    ''' <summary>Waits until the condition holds, at most the given seconds; fails otherwise.</summary>
+    Public Shared Sub WaitFor(condition As Func(Of Boolean), seconds As Integer)
+        Dim until = DateTime.Now.AddSeconds(seconds)
+        While Not condition()
+            If DateTime.Now > until Then Throw New TimeoutException("condition not reached in " & seconds & " s")
+            Thread.Sleep(100)
+        End While
+    End Sub
+
+    Private Shared Function CloseMain(nothing_ As Object) As Object
+        myDome.MiveViaMainForm.BeginInvoke(Sub() myDome.MiveViaMainForm.Close())
+        Return Nothing
+    End Function
+
+    ''' <summary>Closes the main window as a user does and waits until the driver program has ended.</summary>
+    Public Function Close() As Boolean
+        If Proc.HasExited Then Return True
+        Run(AddressOf CloseMain)
+        Return Proc.WaitForExit(90000)
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not Close() Then Proc.Kill()
+    End Sub
+End Class
+
+<CollectionDefinition("Driver")>
+Public Class DriverCollection
+    Implements ICollectionFixture(Of DriverFixture)
+End Class
