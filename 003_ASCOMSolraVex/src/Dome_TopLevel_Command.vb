@@ -621,7 +621,6 @@ Module Dome_TopLevel_Command
             myDome.card.FindHome()
             Wait_For_Dome_Stop()
         Else
-            DomeAction_List_Add_Command(CardIo.TAction.DomeRotateCCW, 0, 0)
             myDome.card.DomeRotateCCW = CheckState.Checked
             myDome.card.DomeCommand = CardIo.TDomeState.DomeRotateCCW
             Wait_For_Dome_State(CardIo.TDomeState.DomeRotateCCW, CardIo.TDomeState.DomeRotateCCW, CardIo.TDomeState.DomeRotateCW)

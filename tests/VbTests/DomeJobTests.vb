@@ -1,0 +1,89 @@
+Imports ASCOM.SolraVex
+
+''' <summary>
+''' Code of the dome-job tests that runs inside the driver process: clicks on the main window and waits
+''' for what the card and the window then show.
+''' </summary>
+Public Module DomeSteps
+
+    Public Function Window() As MiveViaMain
+        Return myDome.MiveViaMainForm
+    End Function
+
+    Public Sub Click(button As Button)
+        DriverFixture.OnUI(Sub() button.PerformClick())
+    End Sub
+
+    ''' <summary>The dome stands still with nothing queued.</summary>
+    Public Function Idle() As Boolean
+        Return myDome.DomeAction_List.Count = 0 And myDome.DomeAction = CardIo.TAction.DomeDoNothing And Not myDome.Slewing()
+    End Function
+
+    ''' <summary>Types an azimuth into the GoTo box, clicks GoTo and waits until the dome stands there.</summary>
+    Public Function GoTo_Azimuth(azimuth As String) As String
+        DriverFixture.OnUI(Sub() Window.CurrentDomeGoToPosition.Text = azimuth)
+        Click(Window.ButtonGoTo)
+        Threading.Thread.Sleep(1000)
+        DriverFixture.WaitFor(AddressOf Idle, 120)
+        Return Math.Round(myDome.DomeAz).ToString() & " " & DriverFixture.OnUI(Function() Window.LabelCurrentDomePosition.Text)
+    End Function
+
+    Public Function Shutter_1(button As Button, state As ASCOM.DeviceInterface.ShutterState) As String
+        Click(button)
+        DriverFixture.WaitFor(Function() myDome.GetShutterStatus() = state And Idle(), 120)
+        Return myDome.GetShutterStatus().ToString()
+    End Function
+End Module
+
+''' <summary>M2, M3: GoTo an azimuth typed into the main window, shutter 1 open and close, on the Simulator card.</summary>
+<Collection("Driver")>
+Public Class DomeJobTests
+    Private ReadOnly Driver As DriverFixture
+
+    Public Sub New(driver As DriverFixture)
+        Me.Driver = driver
+    End Sub
+
+    Private Shared Function GoToAndShutter(nothing_ As Object) As Object
+        Return GoTo_Azimuth("90") & "|" &
+            Shutter_1(Window.Button_Shuter_1_On, ASCOM.DeviceInterface.ShutterState.shutterOpen) & "|" &
+            Shutter_1(Window.Button_Shuter_1_Off, ASCOM.DeviceInterface.ShutterState.shutterClosed)
+    End Function
+
+    <Fact>
+    Public Sub GoTo_TurnsTheDomeToTheTypedAzimuth_AndTheShutterOpensAndCloses()
+        Assert.Equal("90 90:00|shutterOpen|shutterClosed", Driver.Run(AddressOf GoToAndShutter))
+    End Sub
+End Class
+
+''' <summary>
+''' M16, L1, L2: the same jobs on the USB cards, through the card libraries DCMClass_3_51 (v2.1 f3.6) and
+''' DCMClass_2_0 (v2.0 f2.9) and the device stand-in: the card is chosen in the settings and the Restart
+''' USB Card button connects it; the stand-in reports the firmware set in MIVEVIA_CARD_FIRMWARE.
+''' </summary>
+Public Class UsbCardJobTests
+
+    Private Shared Function SwitchCardAndRunJobs(card As Object) As Object
+        Environment.SetEnvironmentVariable("MIVEVIA_CARD_FIRMWARE", CStr(card))
+        ASCOM.SolraVex.My.MySettings.Default.Def_Card_Name = CStr(card)
+        Click(Window.Button_Restart_USB_Card)
+        DriverFixture.WaitFor(Function() Dome_TopLevel_Command.MiveViaUSB_cardExists_Top(myDome.card) AndAlso myDome.card.CardName <> "Simulator" AndAlso Idle(), 60)
+        Return myDome.card.CardType.ToString() & " " & myDome.card.CardVersionFirmware & "|" & GoTo_Azimuth("90") & "|" &
+            Shutter_1(Window.Button_Shuter_1_On, ASCOM.DeviceInterface.ShutterState.shutterOpen) & "|" &
+            Shutter_1(Window.Button_Shuter_1_Off, ASCOM.DeviceInterface.ShutterState.shutterClosed)
+    End Function
+
+    <Fact>
+    Public Sub V21Card_Protocol351_TurnsTheDomeAndMovesTheShutter()
+        Using driver As New DriverFixture()
+            Assert.Equal("stMiveViaUSBCard_v21 3.52|90 90:00|shutterOpen|shutterClosed", driver.Run(AddressOf SwitchCardAndRunJobs, "MiveViaUSB v2.1 f3.6"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub V20Card_Protocol20_TurnsTheDomeAndMovesTheShutter()
+        Using driver As New DriverFixture()
+            Assert.Equal("stMiveViaUSBCard_v20 2.9|90 90:00|shutterOpen|shutterClosed", driver.Run(AddressOf SwitchCardAndRunJobs, "MiveViaUSB v2.0 f2.9"))
+        End Using
+    End Sub
+End Class
