@@ -481,6 +481,8 @@ Public Class Dome
         myDome.Mode = CardIo.TAction.Dome_Ascom_SlewTo
         ' With the async setting on, the call returns as soon as the goto is queued.
         If My.Settings.Def_ASCOM_Use_Async_SlewToAzimuth = False Then
+            ' As in Park, the pause lets the command worker take the queued goto before the wait.
+            Dome_TopLevel_Command.Pause_Soft(1000)
             'Wait until the dome stop moving
             Wait_For_Stop_Slewing()
         End If

@@ -62,6 +62,16 @@ Namespace LocalServer.ASCOM.SolraVex
                 End Select
             Next
             Application.EnableVisualStyles()
+            RunMainWindow()
+        End Sub
+
+        ''' <summary>
+        ''' The first use of the myDome module creates the main window, so it stays out of Main: Mono
+        ''' runs a module's initializer when it compiles a method that uses it, and /regserver needs
+        ''' no window.
+        ''' </summary>
+        <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)>
+        Private Sub RunMainWindow()
             Application.Run(Global.ASCOM.SolraVex.myDome.MiveViaMainForm)
         End Sub
 

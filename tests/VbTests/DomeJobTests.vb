@@ -56,6 +56,105 @@ Public Class DomeJobTests
     End Sub
 End Class
 
+''' <summary>M4, M5, H1, H2 and the rules they rest on, on the Simulator card.</summary>
+<Collection("Driver")>
+Public Class DomeDriverTests
+    Private ReadOnly Driver As DriverFixture
+
+    Public Sub New(driver As DriverFixture)
+        Me.Driver = driver
+    End Sub
+
+    Private Shared Function RelayOnOff(nothing_ As Object) As Object
+        Click(Window.Button_REL1)
+        DriverFixture.WaitFor(Function() myDome.card.REL1_OnOff = CheckState.Checked And DriverFixture.OnUI(Function() Window.Relay_Rel_1.CheckState) = CheckState.Checked, 30)
+        Click(Window.Button_REL1)
+        DriverFixture.WaitFor(Function() myDome.card.REL1_OnOff = CheckState.Unchecked And DriverFixture.OnUI(Function() Window.Relay_Rel_1.CheckState) = CheckState.Unchecked, 30)
+        Return "on, off"
+    End Function
+
+    <Fact>
+    Public Sub RelayButton_SwitchesTheCardRelayOnAndOff()
+        Assert.Equal("on, off", Driver.Run(AddressOf RelayOnOff))
+    End Sub
+
+    Private Shared Function SkyTrack(nothing_ As Object) As Object
+        Dim start = myDome.DomeAz
+        Click(Window.ButtonSkyTrack)
+        DriverFixture.WaitFor(Function() myDome.card.TrackSky = CheckState.Checked And Dome_TopLevel_Command.TrackSkyStartAz > start, 30)
+        Dim moved = Math.Round(CDbl(Dome_TopLevel_Command.TrackSkyStartAz) - start, 3)
+        Click(Window.ButtonSkyTrack)
+        DriverFixture.WaitFor(Function() myDome.card.TrackSky = CheckState.Unchecked And Idle(), 30)
+        Return moved
+    End Function
+
+    <Fact>
+    Public Sub SkyTrack_MovesTheDomeTargetOneSkyStepEverySixSeconds_UntilSwitchedOff()
+        Assert.Equal(0.025, CDbl(Driver.Run(AddressOf SkyTrack)))
+    End Sub
+
+    Private Shared Function AscomClient(nothing_ As Object) As Object
+        Dim dome As Object = CreateObject("ASCOM.SolraVex.DomeLS")
+        dome.Connected = True
+        dome.OpenShutter()
+        Dim opened = dome.ShutterStatus.ToString()
+        dome.SlewToAzimuth(200.0)
+        Dim reached = Math.Round(CDbl(dome.Azimuth)) & " " & dome.Slewing
+        Dim refused As String = ""
+        Try
+            dome.SlewToAzimuth(400.0)
+        Catch ex As ArgumentOutOfRangeException
+            refused = "400 refused"
+        End Try
+        dome.CloseShutter()
+        Dim switches As Object = CreateObject("ASCOM.SolraVex.DomeLS.Switch")
+        switches.Connected = True
+        switches.SetSwitch(2, True)
+        Dim light = switches.GetSwitchName(2) & " " & switches.GetSwitch(2) & " " & myDome.card.LightOnOff.ToString()
+        switches.SetSwitch(2, False)
+        Return String.Join("|", dome.Connected, opened, reached, refused, dome.ShutterStatus.ToString(), switches.MaxSwitch, light, switches.GetSwitch(2))
+    End Function
+
+    <Fact>
+    Public Sub DomeAndSwitchDrivers_ByProgId_MoveTheDomeAndSwitchARelay()
+        Assert.Equal("True|shutterOpen|200 False|400 refused|shutterClosed|14|LIGHT True Checked|False", Driver.Run(AddressOf AscomClient))
+    End Sub
+
+    Private Shared Function GoToOutsideTheRotateRange(nothing_ As Object) As Object
+        GoTo_Azimuth("10")
+        myDome.card.Rotate_Range_From = 0
+        myDome.card.Rotate_Range_To = 180
+        Try
+            Return GoTo_Azimuth("270")
+        Finally
+            myDome.card.Rotate_Range_From = 0
+            myDome.card.Rotate_Range_To = 0
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub GoTo_OutsideTheRotateRange_IsRefused()
+        Assert.Equal("10 10:00", Driver.Run(AddressOf GoToOutsideTheRotateRange))
+    End Sub
+
+    Private Shared Function CardWithoutDriver(nothing_ As Object) As Object
+        ASCOM.SolraVex.My.MySettings.Default.Def_Card_Name = "MiveViaUSB v1.0"
+        Click(Window.Button_Restart_USB_Card)
+        DriverFixture.WaitFor(Function() myDome.card.CardType = CardIo.TCardTypes.stMiveViaUSBCard_v10 And Idle(), 60)
+        Dim connected = Dome_TopLevel_Command.MiveViaUSB_cardExists_Top(myDome.card)
+        ASCOM.SolraVex.My.MySettings.Default.Def_Card_Name = "Simulator"
+        Click(Window.Button_Restart_USB_Card)
+        DriverFixture.WaitFor(Function() Dome_TopLevel_Command.MiveViaUSB_cardExists_Top(myDome.card) And Idle(), 60)
+        Return connected
+    End Function
+
+    <Fact>
+    Public Sub CardTypeWithoutDriver_IsNotConnected()
+        Assert.False(CBool(Driver.Run(AddressOf CardWithoutDriver)))
+        Assert.Contains("MiveViaUSBCard v1.0 is not Connected", Driver.DialogTexts())
+    End Sub
+End Class
+
 ''' <summary>
 ''' M16, L1, L2: the same jobs on the USB cards, through the card libraries DCMClass_3_51 (v2.1 f3.6) and
 ''' DCMClass_2_0 (v2.0 f2.9) and the device stand-in: the card is chosen in the settings and the Restart

@@ -38,21 +38,19 @@ Friend Module Repo
 End Module
 
 ''' <summary>
-''' Answers the program's modal message boxes on one UI thread (the one that creates it, or the one
-''' given) while a test runs: a timer looks for modal message boxes among the open forms, and on that
-''' thread records each text and closes it with the answer given.
+''' Answers the program's modal message boxes while a test runs: a timer looks for modal message boxes
+''' among the open forms of this process, and on the thread of each records its text and closes it with
+''' the answer given.
 ''' </summary>
 Friend Class DialogCloser
     Implements IDisposable
 
     Private ReadOnly Tick As Threading.Timer
-    Private ReadOnly Watched As Integer
     Public ReadOnly Texts As New List(Of String)
     Public Answer As DialogResult
 
-    Public Sub New(Optional answer As DialogResult = DialogResult.OK, Optional thread As Threading.Thread = Nothing)
+    Public Sub New(Optional answer As DialogResult = DialogResult.OK)
         Me.Answer = answer
-        Watched = If(thread, Threading.Thread.CurrentThread).ManagedThreadId
         Tick = New Threading.Timer(AddressOf Look, Nothing, 100, 100)
     End Sub
 
@@ -72,10 +70,6 @@ Friend Class DialogCloser
     End Sub
 
     Private Sub Answer_On_Its_Thread(f As Form)
-        If Threading.Thread.CurrentThread.ManagedThreadId <> Watched Then
-            f.Tag = Nothing
-            Exit Sub
-        End If
         Dim field = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
         SyncLock Texts
             Texts.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
