@@ -10,8 +10,16 @@ Public Module DomeSteps
         Return myDome.MiveViaMainForm
     End Function
 
+    ''' <summary>Clicks a button of the main window, showing its tab first as a user does.</summary>
     Public Sub Click(button As Button)
-        DriverFixture.OnUI(Sub() button.PerformClick())
+        DriverFixture.OnUI(Sub()
+                               Dim parent As Control = button.Parent
+                               While parent IsNot Nothing
+                                   If TypeOf parent Is TabPage Then CType(parent.Parent, TabControl).SelectedTab = CType(parent, TabPage)
+                                   parent = parent.Parent
+                               End While
+                               button.PerformClick()
+                           End Sub)
     End Sub
 
     ''' <summary>The dome stands still with nothing queued.</summary>
