@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Map point window: the current telescope position and the dome position that the map of points
-''' gives for it, with the triangle of map points it was interpolated from. Closing it only hides it,
-''' so the main window can show it again.
+''' gives for it, with the triangle of map points it was interpolated from; the map file is loaded,
+''' generated from the dome geometry and saved from here. Closing it only hides it, so the main window
+''' can show it again.
 ''' </summary>
 Public Class DomeMap
     Inherits Form
@@ -11,12 +12,15 @@ Public Class DomeMap
     Friend ReadOnly Label_Scope As New Label With {.Location = New Point(12, 12), .AutoSize = True}
     Friend ReadOnly Label_Dome As New Label With {.Location = New Point(12, 36), .AutoSize = True}
     Friend ReadOnly Label_Triangle As New Label With {.Location = New Point(12, 60), .AutoSize = True}
+    Friend WithEvents Button_Load As New Button With {.Location = New Point(12, 84), .Text = "Load"}
+    Friend WithEvents Button_Generate As New Button With {.Location = New Point(92, 84), .Text = "Generate"}
+    Friend WithEvents Button_Save As New Button With {.Location = New Point(172, 84), .Text = "Save"}
 
     Public Sub New()
         Text = "Map Point"
-        ClientSize = New Size(340, 110)
+        ClientSize = New Size(340, 118)
         FormBorderStyle = FormBorderStyle.FixedToolWindow
-        Controls.AddRange(New Control() {Label_Scope, Label_Dome, Label_Triangle})
+        Controls.AddRange(New Control() {Label_Scope, Label_Dome, Label_Triangle, Button_Load, Button_Generate, Button_Save})
         Get_Current_Scope_Position()
         Calculate_Dome_Position()
     End Sub
@@ -50,6 +54,31 @@ Public Class DomeMap
                 Label_Triangle.Text = String.Format("Map points  Az/Alt: {0:0.#}/{1:0.#}  {2:0.#}/{3:0.#}  {4:0.#}/{5:0.#}", .T1.T_az, .T1.T_alt, .T2.T_az, .T2.T_alt, .T3.T_az, .T3.T_alt)
             End With
         End If
+    End Sub
+
+    ''' <summary>Reads the map file named in the settings, as the driver does at its start.</summary>
+    Private Sub Button_Load_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_Load.Click
+        myDome.Map_Point_LoadPoints()
+        Calculate_Dome_Position()
+    End Sub
+
+    ''' <summary>
+    ''' Builds the map from the dome geometry for the connected telescope on a 5 degree grid and hands
+    ''' it to the map calculation.
+    ''' </summary>
+    Private Sub Button_Generate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_Generate.Click
+        With myDome.Points
+            .GenerateDomeMapPoints_Dome(5, 5)
+            .MapPointsRelaseMemory()
+            .MapPointInitMesh(.NumberOfPoints_Normal, .NumberOfPoints_Oposite)
+            .TransferToDll()
+        End With
+        Calculate_Dome_Position()
+    End Sub
+
+    Private Sub Button_Save_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_Save.Click
+        Dim filename As String = My.Settings.Def_MapPoint_FileName
+        myDome.Points.Save(filename)
     End Sub
 
     Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)

@@ -1,0 +1,122 @@
+Imports ASCOM.SolraVex
+
+''' <summary>M8, M9, M12, M14 in the running driver, on the Simulator card.</summary>
+<Collection("Driver")>
+Public Class DriverFeatureTests
+    Private ReadOnly Driver As DriverFixture
+
+    Public Sub New(driver As DriverFixture)
+        Me.Driver = driver
+    End Sub
+
+    Private Shared ReadOnly Property Settings As ASCOM.SolraVex.My.MySettings
+        Get
+            Return ASCOM.SolraVex.My.MySettings.Default
+        End Get
+    End Property
+
+    Private Shared Function ScriptsRun(folder As Object) As Object
+        Dim dir = Path.Combine(CStr(folder), "Scripts")
+        Directory.CreateDirectory(dir)
+        Settings.Def_Script_Directory = dir
+        File.WriteAllText(Path.Combine(dir, "Before Park.txt"), "RELAY LIGHT ON" & vbCrLf)
+        DriverFixture.OnUI(Sub()
+                               Window.ScriptName.Text = "Evening"
+                               Window.ScriptRichTextBox.Text = "FLY 99" & vbCrLf & "GOTO 45" & vbCrLf & "RELAY FAN ON" & vbCrLf
+                           End Sub)
+        Click(Window.Button_Script_Run)
+        Threading.Thread.Sleep(2000)
+        DriverFixture.WaitFor(Function() Idle() And myDome.card.FanOnOff = CheckState.Checked, 60)
+        Dim ran = Math.Round(myDome.DomeAz) & " " & myDome.card.FanOnOff.ToString()
+        Click(Window.ButtonPark)
+        Threading.Thread.Sleep(2000)
+        DriverFixture.WaitFor(Function() Idle() And myDome.card.LightOnOff = CheckState.Checked, 60)
+        Dim parked = Math.Round(myDome.DomeAz) & " " & myDome.card.LightOnOff.ToString()
+        File.Delete(Path.Combine(dir, "Before Park.txt"))
+        DriverFixture.OnUI(Sub() Window.ScriptRichTextBox.Text = "")
+        Click(Window.ButtonScript_Load)
+        Dim loaded = DriverFixture.OnUI(Function() Window.ScriptRichTextBox.Lines(1).Trim())
+        Click(Window.ButtonOnOff_All)
+        Click(Window.ButtonOnOff_All)
+        DriverFixture.WaitFor(Function() Idle() And myDome.card.FanOnOff = CheckState.Unchecked And myDome.card.LightOnOff = CheckState.Unchecked, 30)
+        Return String.Join("|", ran, parked, loaded)
+    End Function
+
+    <Fact>
+    Public Sub ScriptTab_SavesAndRunsTheScript_SkippingAnUnknownCommand_AndAnEventScriptRunsAtItsEvent()
+        Assert.Equal("45 Checked|0 Checked|GOTO 45", Driver.Run(AddressOf ScriptsRun, Driver.Folder))
+    End Sub
+
+    Private Shared Function SensorsGraphAndHeat(nothing_ As Object) As Object
+        Settings.Def_Internal_Sensors_Read_Interval = 1
+        Settings.def_thermometers_name_1 = "Card Temp. In"
+        Settings.def_thermometers_name_2 = "Card Temp. Out"
+        Settings.Def_Thermometers_Delta_Temp = 3
+        Settings.Def_Thermometers_RelayName_1 = "FAN"
+        DriverFixture.WaitFor(Function() myDome.card.FanOnOff = CheckState.Checked, 30)
+        Settings.Def_Thermometers_Delta_Temp = 0
+        DriverFixture.WaitFor(Function() myDome.card.FanOnOff = CheckState.Unchecked, 30)
+        Settings.Def_Thermometers_RelayName_1 = "none"
+        Return DriverFixture.OnUI(Function()
+                                      Window.TabControl1.SelectedTab = Window.TabPage_Graph_Select
+                                      Window.CheckedListBox_Sel_Graph.SetItemChecked(Window.CheckedListBox_Sel_Graph.Items.IndexOf("Temperature In Dome"), True)
+                                      Window.CheckedListBox_Sel_Graph.SelectedIndex = Window.CheckedListBox_Sel_Graph.Items.IndexOf("Temperature In Dome")
+                                      Window.TabControl1.SelectedTab = Window.TabPage_Graph
+                                      Dim curve = Window.Zgc.GraphPane.CurveList(0)
+                                      Return curve.Label.Text & " " & (curve.Points.Count > 1) & " " & Window.Label_TemperatureInDome.Text.Contains("°C") & " " & (Window.Zgc.MasterPane.GetImage().Width > 0)
+                                  End Function)
+    End Function
+
+    <Fact>
+    Public Sub InternalSensors_AreShownAndDrawn_AndTheirDeltaSwitchesTheHeatRelay()
+        Assert.Equal("Temperature In Dome True True True", Driver.Run(AddressOf SensorsGraphAndHeat))
+    End Sub
+
+    Private Shared Function MapPoints(folder As Object) As Object
+        Settings.Def_Telescope_Type = "no Scope"
+        Dome_TopLevel_Command.Global_Telescope_Init()
+        Dim file_ = Path.Combine(CStr(folder), "MapPoints.txt")
+        Settings.Def_MapPoint_FileName = file_
+        Settings.Def_MapPoint_UseMapPoint = True
+        File.WriteAllText(file_, String.Join(vbCrLf,
+            "00000.00000; 00080.00000; 00020.00000; 00130.00000; 00020.00000; 00000.00000; 00000.00000",
+            "00001.00000; 00120.00000; 00020.00000; 00170.00000; 00020.00000; 00000.00000; 00000.00000",
+            "00002.00000; 00100.00000; 00050.00000; 00150.00000; 00050.00000; 00000.00000; 00000.00000") & vbCrLf)
+        Dim map As New DomeMap()
+        DriverFixture.OnUI(Sub() map.Show())
+        DriverFixture.OnUI(Sub() map.Button_Load.PerformClick())
+        Dim fromMap = Math.Round(Astro32.raddeg(myDome.TelescopeToDomePosition(30, 100, 0, 0, ASCOM.DeviceInterface.PierSide.pierEast, Class_Telescope.PartsOfTheSky.PartUnknown)))
+        Dim indicator = myDome.MapPointsIndicator
+        DriverFixture.OnUI(Sub() map.Button_Generate.PerformClick())
+        Dim generated = myDome.Points.NumberOfPoints
+        DriverFixture.OnUI(Sub() map.Button_Save.PerformClick())
+        Dim saved = File.ReadAllLines(file_).Length
+        Settings.Def_MapPoint_UseMapPoint = False
+        DriverFixture.OnUI(Sub() map.Close())
+        myDome.Global_Telescope = Nothing
+        Return String.Join("|", fromMap, indicator, generated, saved)
+    End Function
+
+    <Fact>
+    Public Sub MapPoints_LoadedInTheMapWindow_GiveTheDomePosition_AndAGeneratedMapIsSaved()
+        Assert.Equal("150|Map.|1387|1387", Driver.Run(AddressOf MapPoints, Driver.Folder))
+    End Sub
+
+    Private Shared Function Logs(folder As Object) As Object
+        Settings.Def_Log_Enable = True
+        Settings.Def_Log_Max_File_Size = 1
+        For Each az In {"30", "60", "90", "120"}
+            GoTo_Azimuth(az)
+        Next
+        Dim dome As Object = CreateObject("ASCOM.SolraVex.DomeLS")
+        Dim azimuth = dome.Azimuth
+        Settings.Def_Log_Max_File_Size = 500
+        Dim program = File.ReadAllText(Path.Combine(CStr(folder), "MiveViaUSBCard_Log.txt")) & File.ReadAllText(Path.Combine(CStr(folder), "Old_MiveViaUSBCard_Log.txt"))
+        Return (program.Contains("GoTo Az: 030.00") And program.Contains("GoTo Az: 120.00")) & " " & File.ReadAllText(Path.Combine(CStr(folder), "MiveViaUSBCard_Log_ASCOM.txt")).Contains("Azimuth")
+    End Function
+
+    <Fact>
+    Public Sub ProgramAndAscomLogs_AreWritten_AndTheProgramLogRotatesAboveItsSize()
+        Assert.Equal("True True", Driver.Run(AddressOf Logs, Driver.Folder))
+    End Sub
+End Class
