@@ -120,3 +120,45 @@ Public Class DriverFeatureTests
         Assert.Equal("True True", Driver.Run(AddressOf Logs, Driver.Folder))
     End Sub
 End Class
+
+''' <summary>
+''' M8: the daily scheduler, in a driver whose clock is early afternoon (a time zone chosen for that) at
+''' a site on the equator where that zone's noon is the Sun's: the Sun has risen and not yet set.
+''' </summary>
+Public Class DailySchedulerTests
+
+    Private Shared Function RunDay(folder As Object) As Object
+        Dim S_ = ASCOM.SolraVex.My.MySettings.Default
+        Dim dir = Path.Combine(CStr(folder), "Scripts")
+        Directory.CreateDirectory(dir)
+        S_.Def_Script_Directory = dir
+        File.WriteAllText(Path.Combine(dir, "Daily_Start.txt"), "GOTO 20" & vbCrLf)
+        File.WriteAllText(Path.Combine(dir, "Daily_Finish.txt"), "GOTO 200" & vbCrLf)
+        For Each moment In {Now, Now.AddMinutes(1)}
+            File.WriteAllText(Path.Combine(dir, moment.ToString("HH_mm") & ".txt"), "RELAY FAN ON" & vbCrLf)
+        Next
+        Dim zoneHours = TimeZone.CurrentTimeZone.GetUtcOffset(Now).TotalHours
+        S_.Def_Site_Latitude_Degrees = 0
+        S_.Def_Site_Longitude_Direction = If(zoneHours >= 0, "E", "W")
+        S_.Def_Site_Longitude_Degrees = Math.Abs(zoneHours) * 15
+        S_.Def_Daily_Object_Selector = "Sun"
+        S_.Def_Daily_Start_On_Object_Rise = True
+        S_.Def_Daily_Finish_On_Object_Set = True
+        For Each day In {"Monday", "Tuesday", "Wednesday", "Thursday", "Friday", "Saturday", "Sunday"}
+            S_("Def_Daily_Day_" & day) = True
+        Next
+        S_.Def_Daily_Activate_Daily_Scripts = True
+        DriverFixture.WaitFor(Function() Math.Round(myDome.DomeAz) = 20 And Idle() And myDome.card.FanOnOff = CheckState.Checked, 60)
+        Threading.Thread.Sleep(3000)
+        Return Math.Round(myDome.DomeAz) & " " & S_.Def_Daily_Start_Script_Was_Rised & " " & S_.Def_Daily_Finish_Script_Was_Rised
+    End Function
+
+    <Fact>
+    Public Sub DailyStartScript_RunsAfterSunrise_AndTheFinishScriptWaitsForSunset_AndTheScriptOfTheMinuteRuns()
+        Dim zone = 13 - DateTime.UtcNow.Hour
+        If zone < -11 Then zone += 24
+        Using driver As New DriverFixture(New Dictionary(Of String, String) From {{"TZ", "Etc/GMT" & If(zone > 0, "-", "+") & Math.Abs(zone)}})
+            Assert.Equal("20 True False", driver.Run(AddressOf RunDay, driver.Folder))
+        End Using
+    End Sub
+End Class

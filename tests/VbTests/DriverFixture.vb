@@ -21,12 +21,12 @@ Public Class DriverFixture
     Private Agent As DriverAgent
     Private Shared ClientChannel As TcpClientChannel
 
-    Public Sub New()
+    Public Sub New(Optional environment As Dictionary(Of String, String) = Nothing)
         Directory.CreateDirectory(Path.Combine(Folder, "run"))
         Using register = Process.Start(StartInfo(Path.Combine(ProgramFolder, "MiveViaDriver.exe"), "/regserver"))
             register.WaitForExit()
         End Using
-        Start()
+        Start(environment)
     End Sub
 
     Private Function StartInfo(exe As String, args As String) As ProcessStartInfo
