@@ -1447,17 +1447,17 @@ Module Dome_TopLevel_Command
         If st_Ascom_Shutter_Stop_InProgress Then Exit Sub
         st_Ascom_Shutter_Stop_InProgress = True
         ' Stops shutter 1, and shutter 2 too when two shutters are configured, waiting for each to
-        ' report ShutterStop.
+        ' report ShutterStop, or its closed or open limit when it stands there.
         st_Ascom_Shutter_Open_InProgress = False
         st_Ascom_Shutter_Close_InProgress = False
         If My.Settings.Def_Use_Two_Shutters = False Then
             myDomeShutter_Stop_Top(1)
-            Wait_For_Shutter_State(1, CardIo.TShutterState.ShutterStop, CardIo.TShutterState.ShutterStop, CardIo.TShutterState.ShutterStop)
+            Wait_For_Shutter_State(1, CardIo.TShutterState.ShutterStop, CardIo.TShutterState.ShutterIsClose, CardIo.TShutterState.ShutterIsOpen)
         Else
             myDomeShutter_Stop_Top(1)
-            Wait_For_Shutter_State(1, CardIo.TShutterState.ShutterStop, CardIo.TShutterState.ShutterStop, CardIo.TShutterState.ShutterStop)
+            Wait_For_Shutter_State(1, CardIo.TShutterState.ShutterStop, CardIo.TShutterState.ShutterIsClose, CardIo.TShutterState.ShutterIsOpen)
             myDomeShutter_Stop_Top(2)
-            Wait_For_Shutter_State(2, CardIo.TShutterState.ShutterStop, CardIo.TShutterState.ShutterStop, CardIo.TShutterState.ShutterStop)
+            Wait_For_Shutter_State(2, CardIo.TShutterState.ShutterStop, CardIo.TShutterState.ShutterIsClose, CardIo.TShutterState.ShutterIsOpen)
         End If
         st_Ascom_Shutter_Stop_InProgress = False
     End Sub

@@ -22,6 +22,11 @@ Public Module DomeSteps
                            End Sub)
     End Sub
 
+    ''' <summary>Presses (down) or releases a button of the main window, as the jog buttons need.</summary>
+    Public Sub Press(button As Button, down As Boolean)
+        DriverFixture.OnUI(Sub() button.GetType().GetMethod(If(down, "OnMouseDown", "OnMouseUp"), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(button, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)}))
+    End Sub
+
     ''' <summary>The dome stands still with nothing queued.</summary>
     Public Function Idle() As Boolean
         Return myDome.DomeAction_List.Count = 0 And myDome.DomeAction = CardIo.TAction.DomeDoNothing And Not myDome.Slewing()

@@ -162,3 +162,54 @@ Public Class DailySchedulerTests
         End Using
     End Sub
 End Class
+
+''' <summary>M15: the safety checks on the driver's own paths, on the Simulator card.</summary>
+<Collection("Driver")>
+Public Class SafetyTests
+    Private ReadOnly Driver As DriverFixture
+
+    Public Sub New(driver As DriverFixture)
+        Me.Driver = driver
+    End Sub
+
+    Private Shared Function StallOvertimeAndPowerFailure(folder As Object) As Object
+        Dim S_ = ASCOM.SolraVex.My.MySettings.Default
+        S_.Def_Log_Enable = True
+        S_.Def_RotateMinDelta = 100000
+        S_.Def_Rotate_TimeCheck = 1
+        Press(Window.ButtonCW, True)
+        DriverFixture.WaitFor(Function() myDome.DriverError.ErrorNum = 1000, 20)
+        Press(Window.ButtonCW, False)
+        S_.Def_Rotate_TimeCheck = 5
+        DriverFixture.WaitFor(AddressOf Idle, 30)
+
+        S_.Def_Shutter_1_MaxOpeningTime = 1
+        Click(Window.Button_Shuter_1_On)
+        DriverFixture.WaitFor(Function() myDome.GetShutterStatus() = ASCOM.DeviceInterface.ShutterState.shutterOpen And Idle(), 60)
+        S_.Def_Shutter_1_MaxOpeningTime = 50
+        Dim log = File.ReadAllText(Path.Combine(CStr(folder), "MiveViaUSBCard_Log.txt"))
+
+        Dim dir = Path.Combine(CStr(folder), "Scripts")
+        Directory.CreateDirectory(dir)
+        S_.Def_Script_Directory = dir
+        File.WriteAllText(Path.Combine(dir, "Power_Failure.txt"), "RELAY LIGHT ON" & vbCrLf)
+        S_.Def_Internal_Sensors_Read_Interval = 1
+        S_.Def_Use_Card_NoPower_Sensor = True
+        Dim device As Object = GetType(CardIo).GetField("Card", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(myDome.card)
+        device.Inp(CardIo.TInpRole.PowerFailure) = CheckState.Checked
+        DriverFixture.WaitFor(Function() myDome.GetShutterStatus() = ASCOM.DeviceInterface.ShutterState.shutterClosed And myDome.card.LightOnOff = CheckState.Checked, 90)
+        device.Inp(CardIo.TInpRole.PowerFailure) = CheckState.Unchecked
+        S_.Def_Use_Card_NoPower_Sensor = False
+        File.Delete(Path.Combine(dir, "Power_Failure.txt"))
+        DriverFixture.WaitFor(Function() myDome.CardPowerStatus = CardIo.PowerStatus.PowerOk, 30)
+        Click(Window.ButtonOnOff_All)
+        Click(Window.ButtonOnOff_All)
+        DriverFixture.WaitFor(Function() Idle() And myDome.card.LightOnOff = CheckState.Unchecked, 30)
+        Return String.Join("|", log.Contains("1000 Dome Rotate To Slow"), log.Contains("1102 Shutter 1 Move Too Long"), myDome.GetShutterStatus().ToString())
+    End Function
+
+    <Fact>
+    Public Sub StalledRotation_OvertimeShutter_AndPowerFailure_AreCaught_AndThePowerFailureClosesTheShutter()
+        Assert.Equal("True|True|shutterClosed", Driver.Run(AddressOf StallOvertimeAndPowerFailure, Driver.Folder))
+    End Sub
+End Class

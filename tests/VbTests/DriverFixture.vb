@@ -21,7 +21,11 @@ Public Class DriverFixture
     Private Agent As DriverAgent
     Private Shared ClientChannel As TcpClientChannel
 
-    Public Sub New(Optional environment As Dictionary(Of String, String) = Nothing)
+    Public Sub New()
+        Me.New(Nothing)
+    End Sub
+
+    Friend Sub New(environment As Dictionary(Of String, String))
         Directory.CreateDirectory(Path.Combine(Folder, "run"))
         Using register = Process.Start(StartInfo(Path.Combine(ProgramFolder, "MiveViaDriver.exe"), "/regserver"))
             register.WaitForExit()
