@@ -2196,6 +2196,7 @@ Module Dome_TopLevel_Command
                 Dim ftpc As EnterpriseDT.Net.Ftp.FTPConnection
                 ftpc = New EnterpriseDT.Net.Ftp.FTPConnection
                 ftpc.ServerAddress = serverUri.DnsSafeHost
+                If Not serverUri.IsDefaultPort Then ftpc.ServerPort = serverUri.Port
                 ftpc.UserName = username
                 ftpc.Password = password
                 ftpc.TransferType = FTPTransferType
@@ -2278,6 +2279,7 @@ Module Dome_TopLevel_Command
                 Dim ftpc As EnterpriseDT.Net.Ftp.FTPConnection
                 ftpc = New EnterpriseDT.Net.Ftp.FTPConnection
                 ftpc.ServerAddress = serverUri.DnsSafeHost
+                If Not serverUri.IsDefaultPort Then ftpc.ServerPort = serverUri.Port
                 ftpc.UserName = username
                 ftpc.Password = password
                 ftpc.TransferType = EnterpriseDT.Net.Ftp.FTPTransferType.ASCII
@@ -2314,6 +2316,7 @@ Module Dome_TopLevel_Command
                 Dim ftpc As EnterpriseDT.Net.Ftp.FTPConnection
                 ftpc = New EnterpriseDT.Net.Ftp.FTPConnection
                 ftpc.ServerAddress = serverUri.DnsSafeHost
+                If Not serverUri.IsDefaultPort Then ftpc.ServerPort = serverUri.Port
                 ftpc.UserName = username
                 ftpc.Password = password
                 ftpc.Connect()

@@ -22,14 +22,10 @@ namespace EnterpriseDT.Net.Ftp
     /// An FTP client connection. <see cref="ServerAddress"/> may be a host name or IP address, "host:port",
     /// "[IPv6]:port", or an ftp:// URL with an optional port and folder; relative remote paths are then taken
     /// from that folder, absolute ones ("/dir/file", as the driver passes) from the server's root.
-    /// The port is, in this order: the one in <see cref="ServerAddress"/>, <see cref="ServerPort"/> if set,
-    /// the environment variable FTP_STANDIN_DEFAULT_PORT if set (a test hook of this stand-in), else 21.
+    /// The port is the one in <see cref="ServerAddress"/>, else <see cref="ServerPort"/> (default 21).
     /// </summary>
     public class FTPConnection : IDisposable
     {
-        /// <summary>Name of the environment variable giving the port to use when none is set otherwise.</summary>
-        public const string DefaultPortVariable = "FTP_STANDIN_DEFAULT_PORT";
-
         private const int StandardPort = 21;
         private int? serverPort;
         private string host;          // as written in a URI authority (IPv6 in brackets)
@@ -46,7 +42,7 @@ namespace EnterpriseDT.Net.Ftp
 
         public int ServerPort
         {
-            get { return serverPort ?? EnvironmentPort() ?? StandardPort; }
+            get { return serverPort ?? StandardPort; }
             set
             {
                 if (value <= 0 || value > 65535) throw new ArgumentOutOfRangeException("value", value, "Port must be 1..65535");
@@ -221,15 +217,6 @@ namespace EnterpriseDT.Net.Ftp
             if (!int.TryParse(text, NumberStyles.None, CultureInfo.InvariantCulture, out p) || p <= 0 || p > 65535)
                 throw new ArgumentException("Bad port in server address: " + text);
             return p;
-        }
-
-        private static int? EnvironmentPort()
-        {
-            string text = Environment.GetEnvironmentVariable(DefaultPortVariable);
-            int p;
-            if (!string.IsNullOrEmpty(text) && int.TryParse(text.Trim(), NumberStyles.None, CultureInfo.InvariantCulture, out p) && p > 0 && p <= 65535)
-                return p;
-            return null;
         }
     }
 }
