@@ -63,7 +63,7 @@ Partial Public Class MiveViaMain
         If FtpImgDirectoryOnLocalPC = "" Then
             FtpImgDirectoryOnLocalPC = CurDir()
         End If
-        FtpImgDirectoryOnLocalPC = FtpImgDirectoryOnLocalPC & "\"
+        FtpImgDirectoryOnLocalPC = FtpImgDirectoryOnLocalPC & IO.Path.DirectorySeparatorChar
 
         FtpFileNameDomeStatus = FtpImgDirectoryOnLocalPC & "Dome_Status_Img.jpg"
         FtpFileNameSkyCondition = FtpImgDirectoryOnLocalPC & "Sky_Condition_Img.jpg"

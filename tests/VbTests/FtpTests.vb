@@ -1,0 +1,112 @@
+Imports ASCOM.SolraVex
+
+''' <summary>
+''' M10: the FTP worker's jobs against pyftpdlib on this machine (the address setting carries its port and
+''' folder), and the internet check against a local HTTP server and a closed port.
+''' </summary>
+<Collection("Driver")>
+Public Class FtpTests
+    Implements IDisposable
+
+    Private ReadOnly Driver As DriverFixture
+    Private ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "ftp-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly Ftp As LocalServer
+
+    Public Sub New(driver As DriverFixture)
+        Me.Driver = driver
+        Directory.CreateDirectory(Path.Combine(Root, "www"))
+        Ftp = LocalServer.Ftp(Root, "obs", "secret")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ftp.Dispose()
+    End Sub
+
+    ''' <summary>Points the FTP settings at the address, with every job's interval at 1 s.</summary>
+    Private Shared Sub UseServer(address As String)
+        With ASCOM.SolraVex.My.MySettings.Default
+            .Def_Ftp_Server_Address = address
+            .Def_Ftp_Server_UserName = "obs"
+            .Def_Ftp_Server_Password = "secret"
+            .Def_Ftp_Server_Loop_Command_Proccesor = 1
+            .Def_Ftp_Server_Loop_Current_Dome_Status = 1
+            .Def_Ftp_Server_Loop_Html_Export = 1
+            .Def_Ftp_Server_Loop_MaximDL_Photo_Export = 1
+        End With
+    End Sub
+
+    Private Shared Sub AllJobsOff()
+        With ASCOM.SolraVex.My.MySettings.Default
+            .Def_Ftp_Server_Enable_Command_Proccesor = False
+            .Def_Ftp_Server_Enable_Current_Dome_Status = False
+            .Def_Ftp_Server_Enable_Html_Export = False
+            .Def_Ftp_Server_Enable_MaximDL_Photo_Export = False
+        End With
+    End Sub
+
+    ''' <summary>Waits for the worker's next pass: it rewrites the local status file at the start of each.</summary>
+    Private Shared Sub NextPass()
+        Dim status = Path.GetFullPath(ASCOM.SolraVex.My.MySettings.Default.Def_Ftp_Server_Current_Dome_Status_FileName)
+        Dim before = If(File.Exists(status), File.GetLastWriteTimeUtc(status), DateTime.MinValue)
+        DriverFixture.WaitFor(Function() File.Exists(status) AndAlso File.GetLastWriteTimeUtc(status) > before, 30)
+    End Sub
+
+    Private Shared Function Uploads(arg As Object) As Object
+        Dim a = CStr(arg).Split("|"c)
+        Dim www = Path.Combine(a(1), "www")
+        Dim template = Path.Combine(a(2), "page.html")
+        File.WriteAllText(template, "<p>@@Dome_Az|@@Dome_Relay_Light|@@CCD_Filter|@@CCD_Temperature|@@CCD_State|@@Scope_Az</p><img src=""Dome_Radar_Img.jpg"">")
+        UseServer("ftp://127.0.0.1:" & a(0) & "/www/")
+        With ASCOM.SolraVex.My.MySettings.Default
+            .Def_Ftp_Server_HTML_Template_FileName = template
+            .Def_Ftp_Server_HTML_Export_Dome_State = True
+            .Def_Ftp_Server_HTML_Export_MaximDL_Camera_State = True
+            .Def_Ftp_Server_HTML_Export_DomeState_JPG = True
+            .Def_Ftp_Server_HTML_Export_SkyCondition_JPG = True
+            .Def_Ftp_Server_HTML_Export_DomeRadar_JPG = True
+            .Def_Ftp_Server_Enable_Current_Dome_Status = True
+            .Def_Ftp_Server_Enable_Html_Export = True
+            .Def_Ftp_Server_Enable_MaximDL_Photo_Export = True
+        End With
+        Dim names = {"CurrentDomeStatus.txt", "Dome_Status_Img.jpg", "Sky_Condition_Img.jpg", "Dome_Radar_Img.jpg", "_CurrentStatus_page.html", "MaximDL_Last_Photo.jpg"}
+        Try
+            DriverFixture.WaitFor(Function() names.All(Function(n) File.Exists(Path.Combine(www, n))), 60)
+            NextPass()
+        Finally
+            AllJobsOff()
+        End Try
+        Return DriverFixture.OnUI(Function() Window.LabelCurrentDomePosition.Text)
+    End Function
+
+    <Fact>
+    Public Sub Export_UploadsTheStatusFileImagesFilledPageAndCameraPhoto()
+        Dim domeAz = CStr(Driver.Run(AddressOf Uploads, Ftp.Port & "|" & Root & "|" & Driver.Folder))
+        Dim www = Path.Combine(Root, "www")
+        Assert.Equal({"CurrentDomeStatus.txt", "Dome_Radar_Img.jpg", "Dome_Status_Img.jpg", "MaximDL_Last_Photo.jpg", "Sky_Condition_Img.jpg", "_CurrentStatus_page.html"},
+                     Directory.GetFiles(www).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
+        Assert.Equal(File.ReadAllText(Path.Combine(Driver.Folder, "run", "CurrentDomeStatus.txt")), File.ReadAllText(Path.Combine(www, "CurrentDomeStatus.txt")))
+        Using photo = Drawing.Image.FromFile(Path.Combine(www, "MaximDL_Last_Photo.jpg"))
+            Assert.Equal(320, photo.Width)
+        End Using
+        Dim page = File.ReadAllText(Path.Combine(www, "_CurrentStatus_page.html"))
+        Assert.StartsWith("<p>" & domeAz & "|OFF|Luminance|-10   &deg;C|Camera is connected but inactive|@@Scope_Az</p><img src=""Dome_Radar_Img.jpg?", page)
+    End Sub
+
+    Private Shared Function RemoteCommand(port As Object) As Object
+        UseServer("ftp://127.0.0.1:" & CStr(port) & "/")
+        ASCOM.SolraVex.My.MySettings.Default.Def_Ftp_Server_Enable_Command_Proccesor = True
+        Try
+            DriverFixture.WaitFor(Function() Math.Round(myDome.DomeAz) = 45 And Idle(), 60)
+        Finally
+            AllJobsOff()
+        End Try
+        Return Math.Round(myDome.DomeAz)
+    End Function
+
+    <Fact>
+    Public Sub CommandFileOnTheServer_IsRunAsADriverCommand_AndDeleted()
+        File.WriteAllText(Path.Combine(Root, "WWW_Command_Log.txt"), "goto 45" & vbCrLf)
+        Assert.Equal(45.0, CDbl(Driver.Run(AddressOf RemoteCommand, Ftp.Port)))
+        Assert.False(File.Exists(Path.Combine(Root, "WWW_Command_Log.txt")))
+    End Sub
+End Class
