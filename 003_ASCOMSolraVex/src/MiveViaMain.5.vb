@@ -231,8 +231,6 @@ Partial Public Class MiveViaMain
             If (My.Settings.Def_CloseShutter_Automatically_On_Lost_Internet_Connection_Site_ToCheck.Trim() <> "") Then
                 ' Check internet connection
                 Dim Tdif1 As TimeSpan = Now.Subtract(Timer_InternetConnection)
-                ' Both internet checks use the same Timer_InternetConnection. When this block
-                ' resets it, the next block sees only a few seconds elapsed in the same pass.
                 Dim k As Double = Tdif1.TotalSeconds
                 If (k > My.Settings.Def_CloseShutter_Automatically_On_Lost_Internet_Seconds) Then
                     Timer_InternetConnection = Now
@@ -265,10 +263,10 @@ Partial Public Class MiveViaMain
             '=============================================
             If (My.Settings.Def_CloseShutter_Automatically_On_Lost_Internet_Connection = True) Then
                 ' Check internet connection
-                Dim Tdif1 As TimeSpan = Now.Subtract(Timer_InternetConnection)
+                Dim Tdif1 As TimeSpan = Now.Subtract(Timer_InternetConnection_Close)
                 Dim k As Double = Tdif1.TotalSeconds
                 If (k > My.Settings.Def_CloseShutter_Automatically_On_Lost_Internet_Seconds) Then
-                    Timer_InternetConnection = Now
+                    Timer_InternetConnection_Close = Now
                     If (Not (IsOneOffHttpConnectionsIsAvailable(My.Settings.Def_CloseShutter_Automatically_On_Lost_Internet_Connection_Site_ToCheck, Task_Loop_Time))) Then
                         ' No Internet connection 
                         Lost_Internet_Connection_Counter += 1

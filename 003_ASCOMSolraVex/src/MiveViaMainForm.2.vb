@@ -22,6 +22,7 @@ Partial Public Class MiveViaMain
     Dim Timer_Telescope_Info As Date = Now
     Dim Timer_Telescope_Status As Date = Now
     Dim Timer_InternetConnection As Date = Now
+    Dim Timer_InternetConnection_Close As Date = Now
     Dim TimeCounter_InternalSensors As Date = Now
     Dim T4_TimeCounter As Date = Now
 

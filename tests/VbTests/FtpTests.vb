@@ -109,4 +109,56 @@ Public Class FtpTests
         Assert.Equal(45.0, CDbl(Driver.Run(AddressOf RemoteCommand, Ftp.Port)))
         Assert.False(File.Exists(Path.Combine(Root, "WWW_Command_Log.txt")))
     End Sub
+
+    Private Shared Function LostInternet(arg As Object) As Object
+        Dim a = CStr(arg).Split("|"c)
+        Dim settings = ASCOM.SolraVex.My.MySettings.Default
+        Dim oldSite = settings.Def_CloseShutter_Automatically_On_Lost_Internet_Connection_Site_ToCheck
+        Dim oldSeconds = settings.Def_CloseShutter_Automatically_On_Lost_Internet_Seconds
+        Dim oldScripts = settings.Def_Script_Directory
+        Shutter_1(Window.Button_Shuter_1_On, ASCOM.DeviceInterface.ShutterState.shutterOpen)
+        UseServer("ftp://127.0.0.1:" & a(1) & "/")
+        With settings
+            .Def_Script_Directory = a(2)
+            .Def_Internet_Connection_Lost_Counter = 1
+            .Def_Internet_Connection_Lost_Exequte_Script = True
+            .Def_CloseShutter_Automatically_On_Lost_Internet_Connection = True
+            .Def_CloseShutter_Automatically_On_Lost_Internet_Seconds = 2
+            .Def_CloseShutter_Automatically_On_Lost_Internet_Connection_Site_ToCheck = "http://127.0.0.1:" & a(1) & "/ http://127.0.0.1:" & a(0) & "/"
+            .Def_Ftp_Server_Enable_Current_Dome_Status = True
+        End With
+        Try
+            NextPass()
+            NextPass()
+            Dim answered = myDome.GetShutterStatus().ToString() & " " & myDome.card.LightOnOff.ToString()
+            settings.Def_CloseShutter_Automatically_On_Lost_Internet_Connection_Site_ToCheck = "http://127.0.0.1:" & a(1) & "/"
+            DriverFixture.WaitFor(Function() myDome.GetShutterStatus() = ASCOM.DeviceInterface.ShutterState.shutterClosed And myDome.card.LightOnOff = CheckState.Checked, 60)
+            Return answered & "|" & myDome.GetShutterStatus().ToString() & " " & myDome.card.LightOnOff.ToString()
+        Finally
+            With settings
+                .Def_Internet_Connection_Lost_Exequte_Script = False
+                .Def_CloseShutter_Automatically_On_Lost_Internet_Connection = False
+                .Def_CloseShutter_Automatically_On_Lost_Internet_Seconds = oldSeconds
+                .Def_CloseShutter_Automatically_On_Lost_Internet_Connection_Site_ToCheck = oldSite
+                .Def_Script_Directory = oldScripts
+            End With
+            NextPass()
+            AllJobsOff()
+            Click(Window.ButtonDomeStop)
+            Dome_TopLevel_Command.Relay_Set_State(Dome_TopLevel_Command.Relays.LIGHT, CheckState.Unchecked, "")
+            DriverFixture.WaitFor(Function() Idle() And myDome.card.LightOnOff = CheckState.Unchecked, 30)
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub LostInternet_RunsItsScriptAndClosesTheShutter_WhileOneAnsweringSiteKeepsItOpen()
+        Dim scripts = Path.Combine(Root, "scripts")
+        Directory.CreateDirectory(scripts)
+        File.WriteAllText(Path.Combine(scripts, "Internet_Connection_Lost.txt"), "RELAY LIGHT ON" & vbCrLf)
+        Using web = LocalServer.Http(Root)
+            Dim closed = LocalServer.Http(Root)
+            closed.Dispose()
+            Assert.Equal("shutterOpen Unchecked|shutterClosed Checked", Driver.Run(AddressOf LostInternet, web.Port & "|" & closed.Port & "|" & scripts))
+        End Using
+    End Sub
 End Class
