@@ -20,7 +20,16 @@ Public Class FtpTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Ftp.Dispose()
+        Directory.Delete(Root, True)
     End Sub
+
+    ''' <summary>A port of 127.0.0.1 that nothing listens on.</summary>
+    Private Shared Function ClosedPort() As Integer
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        ClosedPort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+    End Function
 
     ''' <summary>Points the FTP settings at the address, with every job's interval at 1 s.</summary>
     Private Shared Sub UseServer(address As String)
@@ -71,6 +80,9 @@ Public Class FtpTests
         Dim names = {"CurrentDomeStatus.txt", "Dome_Status_Img.jpg", "Sky_Condition_Img.jpg", "Dome_Radar_Img.jpg", "_CurrentStatus_page.html", "MaximDL_Last_Photo.jpg"}
         Try
             DriverFixture.WaitFor(Function() names.All(Function(n) File.Exists(Path.Combine(www, n))), 60)
+            ' The server goes down: each job fails quietly and the passes go on.
+            UseServer("ftp://127.0.0.1:" & a(3) & "/www/")
+            NextPass()
             NextPass()
         Finally
             AllJobsOff()
@@ -79,12 +91,12 @@ Public Class FtpTests
     End Function
 
     <Fact>
-    Public Sub Export_UploadsTheStatusFileImagesFilledPageAndCameraPhoto()
-        Dim domeAz = CStr(Driver.Run(AddressOf Uploads, Ftp.Port & "|" & Root & "|" & Driver.Folder))
+    Public Sub Export_UploadsTheStatusFileImagesFilledPageAndCameraPhoto_AndGoesOnQuietlyWhileTheServerIsDown()
+        Dim domeAz = CStr(Driver.Run(AddressOf Uploads, Ftp.Port & "|" & Root & "|" & Driver.Folder & "|" & ClosedPort()))
         Dim www = Path.Combine(Root, "www")
         Assert.Equal({"CurrentDomeStatus.txt", "Dome_Radar_Img.jpg", "Dome_Status_Img.jpg", "MaximDL_Last_Photo.jpg", "Sky_Condition_Img.jpg", "_CurrentStatus_page.html"},
                      Directory.GetFiles(www).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray())
-        Assert.Equal(File.ReadAllText(Path.Combine(Driver.Folder, "run", "CurrentDomeStatus.txt")), File.ReadAllText(Path.Combine(www, "CurrentDomeStatus.txt")))
+        Assert.Matches("^\d{4}/\d\d/\d\d \d\d:\d\d:\d\d; DomeAction: .*; DomeAz:\d{3}\.\d\d;", File.ReadAllText(Path.Combine(www, "CurrentDomeStatus.txt")))
         Using photo = Drawing.Image.FromFile(Path.Combine(www, "MaximDL_Last_Photo.jpg"))
             Assert.Equal(320, photo.Width)
         End Using
@@ -156,9 +168,7 @@ Public Class FtpTests
         Directory.CreateDirectory(scripts)
         File.WriteAllText(Path.Combine(scripts, "Internet_Connection_Lost.txt"), "RELAY LIGHT ON" & vbCrLf)
         Using web = LocalServer.Http(Root)
-            Dim closed = LocalServer.Http(Root)
-            closed.Dispose()
-            Assert.Equal("shutterOpen Unchecked|shutterClosed Checked", Driver.Run(AddressOf LostInternet, web.Port & "|" & closed.Port & "|" & scripts))
+            Assert.Equal("shutterOpen Unchecked|shutterClosed Checked", Driver.Run(AddressOf LostInternet, web.Port & "|" & ClosedPort() & "|" & scripts))
         End Using
     End Sub
 End Class
