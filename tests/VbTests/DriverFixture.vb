@@ -65,7 +65,18 @@ Public Class DriverFixture
                         Return False
                     End Try
                 End Function, 120)
+        Run(AddressOf AddressesOnThisMachine)
     End Sub
+
+    ''' <summary>
+    ''' The addresses the driver polls on its own (the internet check, the all-sky camera) point at a
+    ''' closed port of this machine, not at the outside hosts of the defaults.
+    ''' </summary>
+    Private Shared Function AddressesOnThisMachine(nothing_ As Object) As Object
+        ASCOM.SolraVex.My.MySettings.Default.Def_CloseShutter_Automatically_On_Lost_Internet_Connection_Site_ToCheck = "http://127.0.0.1:9/"
+        ASCOM.SolraVex.My.MySettings.Default.Def_Weather_AllSky_Camera_Ip_Address = "http://127.0.0.1:9/Jpeg/CamImg.jpg"
+        Return Nothing
+    End Function
 
     Private Shared Function Loaded(nothing_ As Object) As Object
         Return myDome.MiveViaMainForm.IsHandleCreated AndAlso CBool(myDome.MiveViaMainForm.Invoke(Function() myDome.MiveViaMainForm.loaded))
