@@ -399,6 +399,18 @@ Module Dome_TopLevel_Command
     End Function
 
     ''' <summary>
+    ''' Under Mono on Unix, Process.Start, Shell of Internet Explorer or Notepad and Help.ShowHelp
+    ''' open no document, URL or help file: there the path (with '/' for '\') or URL goes to the
+    ''' desktop's opener, xdg-open, and True comes back. On Windows nothing happens and False comes
+    ''' back, so the caller opens it as before.
+    ''' </summary>
+    Function Open_With_Desktop_Opener(ByVal PathOrUrl As String) As Boolean
+        If Environment.OSVersion.Platform <> PlatformID.Unix Then Return False
+        System.Diagnostics.Process.Start(New ProcessStartInfo("xdg-open", """" & PathOrUrl.Replace("\", "/") & """") With {.UseShellExecute = False})
+        Return True
+    End Function
+
+    ''' <summary>
     ''' Adding command to Action Table
     ''' </summary>
     ''' <param name="command"></param>

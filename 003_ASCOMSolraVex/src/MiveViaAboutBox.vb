@@ -53,6 +53,7 @@ Public NotInheritable Class MiveViaAboutBox
     ''' This button opens the same page as the ASCOM link label below.
     ''' </summary>
     Private Sub AscomButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AscomButton.Click
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener("http://ascom-standards.org/") Then Exit Sub
         Dim mydrive As String
         Dim fullname As String
         ' The browser path is built from the Program Files folder of the running process, so it
@@ -65,6 +66,7 @@ Public NotInheritable Class MiveViaAboutBox
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles Link_CCD_AutoPilot.LinkClicked
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener("http://www.ccdware.com/products/ccdap5/") Then Exit Sub
         Dim mydrive As String
         Dim fullname As String
         mydrive = My.Computer.FileSystem.SpecialDirectories.ProgramFiles
@@ -73,6 +75,7 @@ Public NotInheritable Class MiveViaAboutBox
     End Sub
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles Link_TheSkyX.LinkClicked
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener("http://www.bisque.com/sc/pages/TheSkyX-Professional-Edition.aspx") Then Exit Sub
         Dim mydrive As String
         Dim fullname As String
         mydrive = My.Computer.FileSystem.SpecialDirectories.ProgramFiles
@@ -81,6 +84,7 @@ Public NotInheritable Class MiveViaAboutBox
     End Sub
 
     Private Sub LinkLabel3_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles Link_TheSky6.LinkClicked
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener("http://www.bisque.com/sc/pages/TheSkyX-Professional-Edition.aspx") Then Exit Sub
         Dim mydrive As String
         Dim fullname As String
         mydrive = My.Computer.FileSystem.SpecialDirectories.ProgramFiles
@@ -89,6 +93,7 @@ Public NotInheritable Class MiveViaAboutBox
     End Sub
 
     Private Sub LinkLabel4_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles Link_AAG.LinkClicked
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener("http://lunatico.es/site/ourproducts/aag-cloudwatcher.html") Then Exit Sub
         Dim mydrive As String
         Dim fullname As String
         mydrive = My.Computer.FileSystem.SpecialDirectories.ProgramFiles
@@ -97,6 +102,7 @@ Public NotInheritable Class MiveViaAboutBox
     End Sub
 
     Private Sub Link_ASCOM_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles Link_ASCOM.LinkClicked
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener("http://ascom-standards.org/") Then Exit Sub
         Dim mydrive As String
         Dim fullname As String
         mydrive = My.Computer.FileSystem.SpecialDirectories.ProgramFiles
@@ -105,6 +111,7 @@ Public NotInheritable Class MiveViaAboutBox
     End Sub
 
     Private Sub Link_CDC_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles Link_CDC.LinkClicked
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener("http://www.ap-i.net/skychart/en/start/") Then Exit Sub
         Dim mydrive As String
         Dim fullname As String
         mydrive = My.Computer.FileSystem.SpecialDirectories.ProgramFiles
@@ -113,6 +120,7 @@ Public NotInheritable Class MiveViaAboutBox
     End Sub
 
     Private Sub Link_ACP_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles Link_ACP.LinkClicked
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener("http://acp.dc3.com") Then Exit Sub
         Dim mydrive As String
         Dim fullname As String
         mydrive = My.Computer.FileSystem.SpecialDirectories.ProgramFiles
@@ -121,6 +129,7 @@ Public NotInheritable Class MiveViaAboutBox
     End Sub
 
     Private Sub Link_Audele_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel_Audele.LinkClicked
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener("http://www.audela.org/") Then Exit Sub
         Dim mydrive As String
         Dim fullname As String
         mydrive = My.Computer.FileSystem.SpecialDirectories.ProgramFiles

@@ -230,6 +230,7 @@ Partial Public Class MiveViaMain
 
     Private Sub MiveViaToolStripMenuItem_Click(ByVal sender As System.Object, _
                                                  ByVal e As System.EventArgs) Handles MiveViaToolStripMenuItem.Click
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener("http://www.vendor.example") Then Exit Sub
         Dim startpath As String
         startpath = My.Computer.FileSystem.SpecialDirectories.ProgramFiles
         Shell(startpath + _
@@ -239,6 +240,7 @@ Partial Public Class MiveViaMain
 
     Private Sub ASCOMToolStripMenuItem_Click(ByVal sender As System.Object, _
                                              ByVal e As System.EventArgs) Handles ASCOMToolStripMenuItem.Click
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener("http://www.ascom-standards.org") Then Exit Sub
         Dim startpath As String
         startpath = My.Computer.FileSystem.SpecialDirectories.ProgramFiles
         Shell(startpath + _
@@ -248,6 +250,7 @@ Partial Public Class MiveViaMain
 
     Private Sub HelpToolStripMenuItem1_Click(ByVal sender As System.Object, _
                                              ByVal e As System.EventArgs) Handles HelpToolStripMenuItem1.Click
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener(myDome.HelpFileName) Then Exit Sub
         System.Windows.Forms.Help.ShowHelp(Me, myDome.HelpFileName)
     End Sub
 
@@ -361,6 +364,7 @@ Partial Public Class MiveViaMain
         path1 = (My.Computer.FileSystem.GetParentPath(CurDir()))
 
         path2 = path1 + "\Doc\Dome_Rotate_Limits_EN.pdf"
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener(path2) Then Exit Sub
         System.Diagnostics.Process.Start(path2)
     End Sub
 
@@ -369,6 +373,7 @@ Partial Public Class MiveViaMain
         Dim path2 As String
         path1 = (My.Computer.FileSystem.GetParentPath(CurDir()))
         path2 = path1 + "\Doc\Scripts_Guide_ENG.pdf"
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener(path2) Then Exit Sub
         System.Diagnostics.Process.Start(path2)
     End Sub
 
@@ -377,6 +382,7 @@ Partial Public Class MiveViaMain
         Dim path2 As String
         path1 = (My.Computer.FileSystem.GetParentPath(CurDir()))
         path2 = path1 + "\Doc\MapPoint_EN.pdf"
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener(path2) Then Exit Sub
         System.Diagnostics.Process.Start(path2)
     End Sub
 
@@ -385,6 +391,7 @@ Partial Public Class MiveViaMain
         Dim path2 As String
         path1 = (My.Computer.FileSystem.GetParentPath(CurDir()))
         path2 = path1 + "\Driver_LS\Setup.exe"
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener(path2) Then Exit Sub
         System.Diagnostics.Process.Start(path2)
     End Sub
 
@@ -394,6 +401,7 @@ Partial Public Class MiveViaMain
         ' Version.txt is looked up in the current directory itself, not its parent.
         path1 = CurDir()
         path2 = path1 + "\Version.txt"
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener(path2) Then Exit Sub
         System.Diagnostics.Process.Start(path2)
     End Sub
     ''' <summary>
