@@ -18,10 +18,11 @@ Partial Public Class Config
 
     Private Sub Config_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Set by Config_Load when the dome was busy. That close skips the card update, limit
-        ' check, save prompt and card check, and leaves myDome.ConfigForm as it is. The flag is
-        ' cleared so the next close runs normally.
+        ' check, save prompt and card check. The flag is cleared so the next close runs normally,
+        ' and myDome.ConfigForm so that the window can be opened again.
         If st_emergency_exit = True Then
             st_emergency_exit = False
+            myDome.ConfigForm = Nothing
             Exit Sub
         End If
 
@@ -49,7 +50,6 @@ Partial Public Class Config
             Dome_TopLevel_Command.MiveViaUSB_cardExists_Top(myDome.card)
         End If
 
-        ' Reached only on a normal close. The emergency-exit path returns before this line.
         myDome.ConfigForm = Nothing
     End Sub
 

@@ -508,6 +508,7 @@ Partial Public Class Config
         s = My.Settings.Def_Log_FileName
         s = myDome.log.GetLogFileName(s, myDome.DefaultProgramLogFileName)
 
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener(s) Then Exit Sub
         ' The path is wrapped in quotes so a file name with spaces reaches Notepad as one
         ' argument.
         com = "notepad.exe """ + s + """"
@@ -545,14 +546,15 @@ Partial Public Class Config
     End Sub
 
     ''' <summary>
-    ''' Fires on every edit and on every assignment from the restore routines. CInt rounds "2.5"
-    ''' to 2 and "3.5" to 4, and raises an error on empty or non-numeric text. zn_DefUpdated is
-    ''' set only when a weather object exists.
+    ''' Fires on every edit and on every assignment from the restore routines. Under Mono the text
+    ''' read here still shows the mask's prompt characters (only those while the designer sets the
+    ''' mask), so they are dropped and the rest converted as SaveSettings does: empty gives 0.
+    ''' zn_DefUpdated is set only when a weather object exists.
     ''' </summary>
     Private Sub Def_WeatherScanInterval_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Def_WeatherScanInterval.TextChanged
 
         If (Not (myDome.m_Weather Is Nothing)) Then
-            myDome.m_Weather.RefreshInterval = CInt(Def_WeatherScanInterval.Text)
+            myDome.m_Weather.RefreshInterval = CInt(My_CDbl(Def_WeatherScanInterval.Text.Replace(Def_WeatherScanInterval.PromptChar, "")))
             zn_DefUpdated = True
         End If
     End Sub
@@ -601,6 +603,7 @@ Partial Public Class Config
         s = My.Settings.Def_Log_FileName_ASCOM
         s = myDome.log.GetLogFileName(s, myDome.DefaultProgramLogASCOMFileName)
 
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener(s) Then Exit Sub
         com = "notepad.exe """ + s + """"
         Shell(com, AppWinStyle.NormalFocus)
     End Sub
@@ -628,6 +631,7 @@ Partial Public Class Config
         s = Def_MapPoint_FileName.Text
         s = myDome.log.GetLogFileName(s, "MapPoints.txt")
 
+        If Dome_TopLevel_Command.Open_With_Desktop_Opener(s) Then Exit Sub
         com = "notepad.exe """ + s + """"
         Shell(com, AppWinStyle.NormalFocus)
     End Sub
