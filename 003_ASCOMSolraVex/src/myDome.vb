@@ -170,7 +170,6 @@ End Enum
 
     Public MiveViaMainForm As New MiveViaMain
     Public NewVersionFromWeb As String = ""
-    Public http_version_Info As String = "http://www.MiveVia.example/Install/AutoUpdate/Version.txt"
 
     Public What_New As String = ""
     Function CheckForNewDriverVersion() As Boolean
@@ -179,7 +178,7 @@ End Enum
 
             Dim myWebClient As New System.Net.WebClient
 
-            Dim strReader As StreamReader = New StreamReader(myWebClient.OpenRead(http_version_Info))
+            Dim strReader As StreamReader = New StreamReader(myWebClient.OpenRead(My.Settings.Def_Version_Info_Url))
 
 
             ' The first line of the response is the version and the remaining text is the change

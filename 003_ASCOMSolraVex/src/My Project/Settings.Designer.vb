@@ -3104,6 +3104,18 @@ Namespace My
 
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://www.MiveVia.example/Install/AutoUpdate/Version.txt")>  _
+        Public Property Def_Version_Info_Url() As String
+            Get
+                Return CType(Me("Def_Version_Info_Url"),String)
+            End Get
+            Set
+                Me("Def_Version_Info_Url") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("http://203.0.113.10/Jpeg/CamImg.jpg")>  _
         Public Property Def_Weather_AllSky_Camera_Ip_Address() As String
             Get
