@@ -107,6 +107,11 @@ Public Class DriverFixture
         Return Proc.WaitForExit(90000)
     End Function
 
+    ''' <summary>Waits until the driver program has ended by itself.</summary>
+    Public Function Ended() As Boolean
+        Return Proc.WaitForExit(90000)
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Close() Then Proc.Kill()
     End Sub
