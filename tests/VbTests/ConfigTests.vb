@@ -161,18 +161,6 @@ Public Class HelpMenuTests
         Return myDome.NewVersionFromWeb
     End Function
 
-    ''' <summary>The updater the driver started: a DrataLix.exe process with this driver's environment.</summary>
-    Private Function Updater() As Process
-        For Each p In Process.GetProcesses()
-            Try
-                If File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains("DrataLix.exe") AndAlso
-                   File.ReadAllText("/proc/" & p.Id & "/environ").Contains(Path.Combine(Driver.Folder, "profile")) Then Return p
-            Catch ex As IOException
-            End Try
-        Next
-        Return Nothing
-    End Function
-
     <Fact>
     Public Sub CheckUpdates_SeesANewerVersion_StartsTheUpdaterAndEndsTheDriver()
         Dim web = Path.Combine(Driver.Folder, "web")
@@ -182,7 +170,7 @@ Public Class HelpMenuTests
             Assert.Equal("99.0.0.0", Driver.Run(AddressOf CheckUpdates, "http://127.0.0.1:" & server.Port & "/Version.txt"))
             Assert.True(Driver.Ended())
         End Using
-        Dim started = Updater()
+        Dim started = Repo.StartedProcess("DrataLix.exe", Path.Combine(Driver.Folder, "profile"))
         Assert.NotNull(started)
         started.Kill()
         Driver.Start()

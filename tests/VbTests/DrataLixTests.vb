@@ -32,7 +32,7 @@ Public Class DrataLixTests
     End Function
 
     <Fact>
-    Public Sub ShowsWhatsNew_DownloadsAndInstalls()
+    Public Sub ShowsWhatsNew_Downloads_InstallsAndStartsTheDriver()
         Dim u = Start()
         Assert.Equal("Shutter timeout fixed." & vbCrLf, u.TextBox_WhatsNew.Text)
         Assert.Equal("Files to download: 3", u.Label7.Text)
@@ -43,10 +43,15 @@ Public Class DrataLixTests
         Next
         Assert.True(u.Btn_Install.Enabled)
 
+        Dim profile = Path.Combine(Root, "profile")
+        Environment.SetEnvironmentVariable("ASCOM_PROFILE_DIR", profile)
         Using dialogs As New DialogCloser(DialogResult.OK)
             u.Btn_Install.PerformClick()
             Assert.Equal({"Instal new files?"}, dialogs.Texts)
         End Using
+        Dim driver = Repo.StartedProcess("MiveViaDriver.exe", profile)
+        Assert.NotNull(driver)
+        driver.Kill()
         For Each name In {"upd_a.bin", "upd_b.txt"}
             Assert.Equal(File.ReadAllBytes(Path.Combine(Files, name)), File.ReadAllBytes(Path.Combine(ProgramFolder, name)))
             Assert.False(File.Exists(Path.Combine(ProgramFolder, "Download", name)))

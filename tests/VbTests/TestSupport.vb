@@ -22,6 +22,25 @@ Friend Module Repo
         Return log
     End Function
 
+    ''' <summary>
+    ''' The process, started by the program under test, whose command line holds command and whose
+    ''' environment holds environment; waits for it up to 20 s.
+    ''' </summary>
+    Public Function StartedProcess(command As String, environment As String) As Process
+        Dim until = DateTime.Now.AddSeconds(20)
+        Do
+            For Each p In Process.GetProcesses()
+                Try
+                    If File.ReadAllText("/proc/" & p.Id & "/cmdline").Contains(command) AndAlso
+                       File.ReadAllText("/proc/" & p.Id & "/environ").Contains(environment) Then Return p
+                Catch ex As IOException
+                End Try
+            Next
+            Threading.Thread.Sleep(200)
+        Loop Until DateTime.Now > until
+        Return Nothing
+    End Function
+
     ''' <summary>Waits until the opener's log holds n lines (the opener runs as its own process) and returns them.</summary>
     Public Function OpenedLines(log As String, n As Integer) As String()
         Dim until = DateTime.Now.AddSeconds(10)
