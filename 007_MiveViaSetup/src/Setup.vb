@@ -231,7 +231,8 @@ Public Class Setup
             CnfLabel.Enabled = ConfigLine.Done
             ' This name is the lookup key used by SetLabelsStep and the language handler.
             CnfLabel.Name = "Label" & i
-            CnfLabel.Size = New Size(350, 13)
+            ' 15 px high: Mono draws no text in a label lower than its font's line (13 px showed none).
+            CnfLabel.Size = New Size(350, 15)
             ' Rows are 18 px apart starting at y=10, so 24 labels end at y=424, above the buttons
             ' at y=446.
             CnfLabel.Location = New Point(10 + 5, (i * 18) + 10)
