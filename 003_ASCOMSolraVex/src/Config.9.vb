@@ -552,7 +552,8 @@ Partial Public Class Config
     Private Sub Def_WeatherScanInterval_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Def_WeatherScanInterval.TextChanged
 
         If (Not (myDome.m_Weather Is Nothing)) Then
-            myDome.m_Weather.RefreshInterval = CInt(Def_WeatherScanInterval.Text)
+            ' Under Mono the masked text still holds its prompt characters here ("___", "10_"); Val reads the number.
+            myDome.m_Weather.RefreshInterval = CInt(Val(Def_WeatherScanInterval.Text))
             zn_DefUpdated = True
         End If
     End Sub

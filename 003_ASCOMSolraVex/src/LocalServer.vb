@@ -25,6 +25,7 @@ Namespace LocalServer.ASCOM.SolraVex
 
         Public Sub New()
             Threading.Interlocked.Increment(m_ObjectCount)
+            Server.StartForClient()
         End Sub
 
         Protected Overrides Sub Finalize()
@@ -75,9 +76,21 @@ Namespace LocalServer.ASCOM.SolraVex
             Application.Run(Global.ASCOM.SolraVex.myDome.MiveViaMainForm)
         End Sub
 
+        ''' <summary>
+        ''' COM starts the local server for a client's first object; here the client creates the object in
+        ''' its own process (CreateObject/GetObject), so the server's main window is shown on the client's
+        ''' thread when it is not running yet, and connects the card as in the driver program.
+        ''' </summary>
+        Friend Sub StartForClient()
+            If Not Global.ASCOM.SolraVex.myDome.MiveViaMainForm.IsHandleCreated Then Global.ASCOM.SolraVex.myDome.MiveViaMainForm.Show()
+        End Sub
+
         ''' <summary>Ends the driver program.</summary>
         Public Sub KillServer()
             Application.Exit()
+            ' Under Mono an Application.DoEvents of code still running (the client's call that ended
+            ' here) can take the quit message, leaving the program without windows: it ends here.
+            Environment.Exit(0)
         End Sub
 
         ''' <summary>

@@ -1,0 +1,1 @@
+MiveViaDriver.exe /regserver
