@@ -9,8 +9,9 @@ Imports ASCOM.SolraVex
 ''' <summary>
 ''' The dome driver as its users run it: registered with `MiveViaDriver.exe /regserver` in a fresh ASCOM
 ''' profile store, then started in a process of its own (DriverHost, the driver's Sub Main on the main
-''' thread). Its logs fall back to the parent of its working directory, a temporary folder. Test code
-''' runs inside that process through Run, with Shared methods of the tests.
+''' thread; with Program "setup" the setup wizard instead). Its logs fall back to the parent of its working
+''' directory, a temporary folder. Test code runs inside that process through Run, with Shared methods of
+''' the tests.
 ''' </summary>
 Public Class DriverFixture
     Implements IDisposable
@@ -20,12 +21,17 @@ Public Class DriverFixture
     Private Proc As Process
     Private Agent As DriverAgent
     Private Shared ClientChannel As TcpClientChannel
+    ''' <summary>"" for the driver, "setup" for the setup wizard; read by Start.</summary>
+    Public Program As String
 
-    Public Sub New()
+    Public Sub New(Optional program As String = "", Optional register As Boolean = True)
+        Me.Program = program
         Directory.CreateDirectory(Path.Combine(Folder, "run"))
-        Using register = Process.Start(StartInfo(Path.Combine(ProgramFolder, "MiveViaDriver.exe"), "/regserver"))
-            register.WaitForExit()
-        End Using
+        If register Then
+            Using registration = Process.Start(StartInfo(Path.Combine(ProgramFolder, "MiveViaDriver.exe"), "/regserver"))
+                registration.WaitForExit()
+            End Using
+        End If
         Start()
     End Sub
 
@@ -36,13 +42,13 @@ Public Class DriverFixture
         Return info
     End Function
 
-    ''' <summary>Starts the driver program and waits until its main window is loaded.</summary>
+    ''' <summary>Starts the program and waits until its main window is loaded.</summary>
     Public Sub Start(Optional environment As Dictionary(Of String, String) = Nothing)
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()
         Dim port = CType(l.LocalEndpoint, IPEndPoint).Port
         l.Stop()
-        Dim info = StartInfo(Path.Combine(ProgramFolder, "VbTests.exe"), port.ToString())
+        Dim info = StartInfo(Path.Combine(ProgramFolder, "VbTests.exe"), port & " " & Program)
         If environment IsNot Nothing Then
             For Each pair In environment
                 info.EnvironmentVariables(pair.Key) = pair.Value
@@ -64,7 +70,7 @@ Public Class DriverFixture
     End Sub
 
     Private Shared Function Loaded(nothing_ As Object) As Object
-        Return myDome.MiveViaMainForm.IsHandleCreated AndAlso CBool(myDome.MiveViaMainForm.Invoke(Function() myDome.MiveViaMainForm.loaded))
+        Return DriverHost.Loaded()
     End Function
 
     ''' <summary>Runs body(argument) inside the driver process and returns its result.</summary>
@@ -77,13 +83,13 @@ Public Class DriverFixture
         Return Agent.DialogTexts()
     End Function
 
-    ''' <summary>Runs a on the driver's UI thread; for code that runs inside the driver process.</summary>
+    ''' <summary>Runs a on the program's UI thread; for code that runs inside the program's process.</summary>
     Public Shared Sub OnUI(a As Action)
-        myDome.MiveViaMainForm.Invoke(a)
+        DriverHost.UIWindow().Invoke(a)
     End Sub
 
     Public Shared Function OnUI(Of T)(f As Func(Of T)) As T
-        Return CType(myDome.MiveViaMainForm.Invoke(f), T)
+        Return CType(DriverHost.UIWindow().Invoke(f), T)
     End Function
 
     ''' <summary>Waits until the condition holds, at most the given seconds; fails otherwise.</summary>
@@ -96,11 +102,17 @@ Public Class DriverFixture
     End Sub
 
     Private Shared Function CloseMain(nothing_ As Object) As Object
-        myDome.MiveViaMainForm.BeginInvoke(Sub() myDome.MiveViaMainForm.Close())
+        Dim window = DriverHost.UIWindow()
+        window.BeginInvoke(Sub() window.Close())
         Return Nothing
     End Function
 
-    ''' <summary>Closes the main window as a user does and waits until the driver program has ended.</summary>
+    ''' <summary>Waits at most the given seconds until the program has ended by itself.</summary>
+    Public Function Ended(seconds As Integer) As Boolean
+        Return Proc.WaitForExit(seconds * 1000)
+    End Function
+
+    ''' <summary>Closes the main window as a user does and waits until the program has ended.</summary>
     Public Function Close() As Boolean
         If Proc.HasExited Then Return True
         Run(AddressOf CloseMain)
