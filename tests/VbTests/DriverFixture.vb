@@ -24,7 +24,11 @@ Public Class DriverFixture
     ''' <summary>"" for the driver, "setup" for the setup wizard; read by Start.</summary>
     Public Program As String
 
-    Public Sub New(Optional program As String = "", Optional register As Boolean = True)
+    Public Sub New()
+        Me.New("")
+    End Sub
+
+    Public Sub New(program As String, Optional register As Boolean = True)
         Me.Program = program
         Directory.CreateDirectory(Path.Combine(Folder, "run"))
         If register Then

@@ -163,9 +163,13 @@ Public Class SetupTests
                            drivers.SelectedIndex = drivers.Items.Cast(Of Object)().ToList().FindIndex(Function(d) d.ToString().Contains("ASCOM.StandIn.Telescope"))
                            CType(chooser.Controls.Find("cmdOK", True).First(), Button).PerformClick()
                        End Sub)
-        DriverFixture.WaitFor(Function() Not chooser.Visible, 10)
         Dim profile As New ASCOM.Utilities.Profile With {.DeviceType = "Dome"}
-        Return profile.GetValue("ASCOM.SolraVex.DomeLS", "Telescope_ProgID")
+        Dim chosen = ""
+        DriverFixture.WaitFor(Function()
+                                  chosen = profile.GetValue("ASCOM.SolraVex.DomeLS", "Telescope_ProgID")
+                                  Return chosen <> ""
+                              End Function, 10)
+        Return chosen
     End Function
 
     <Fact>
