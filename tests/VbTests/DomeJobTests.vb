@@ -169,7 +169,7 @@ Public Class DomeDriverTests
 End Class
 
 ''' <summary>
-''' M16, L1, L2: the same jobs on the USB cards, through the card libraries DCMClass_3_51 (v2.1 f3.6) and
+''' M16, L1, L2: the same jobs on the USB cards, through the card libraries DCMClass_3_51 (v2.1 f3.6, v2.0 f3.2) and
 ''' DCMClass_2_0 (v2.0 f2.9) and the device stand-in: the card is chosen in the settings and the Restart
 ''' USB Card button connects it; the stand-in reports the firmware set in MIVEVIA_CARD_FIRMWARE.
 ''' </summary>
@@ -189,6 +189,13 @@ Public Class UsbCardJobTests
     Public Sub V21Card_Protocol351_TurnsTheDomeAndMovesTheShutter()
         Using driver As New DriverFixture()
             Assert.Equal("stMiveViaUSBCard_v21 3.52|90 90:00|shutterOpen|shutterClosed", driver.Run(AddressOf SwitchCardAndRunJobs, "MiveViaUSB v2.1 f3.6"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub V201Card_Protocol351_TurnsTheDomeAndMovesTheShutter()
+        Using driver As New DriverFixture()
+            Assert.Equal("stMiveViaUSBCard_v201 3.5|90 90:00|shutterOpen|shutterClosed", driver.Run(AddressOf SwitchCardAndRunJobs, "MiveViaUSB v2.0 f3.2"))
         End Using
     End Sub
 
