@@ -592,7 +592,7 @@ Public Class Weather
             ' strictly in order, because each ReadNextCommaValue call consumes one.
             s4 = s4.Substring(199 - 1)
 
-            s_CloudSensor_Date = ReadNextCommaValue(s4) & "/" & ReadNextCommaValue(s4) & "/" & ReadNextCommaValue(s4) & " " & _
+            s_WeatherStation_Date = ReadNextCommaValue(s4) & "/" & ReadNextCommaValue(s4) & "/" & ReadNextCommaValue(s4) & " " & _
                 ReadNextCommaValue(s4) & ":" & ReadNextCommaValue(s4) & ":" & ReadNextCommaValue(s4)
 
             'wind speed, gust and direction:
