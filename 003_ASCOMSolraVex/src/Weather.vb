@@ -927,7 +927,7 @@ Public Class Weather
         Dim C As Double = 243.5
         Dim D As Double = 440.8
         Dim E As Double = 19.48
-        Dew_Point = (C * Math.Log(A * Math.Exp(B * T / (H + C)) * H) - D) / (E - Math.Log(A * Math.Exp(B * T / (T + C)) * H))
+        Dew_Point = (C * Math.Log(A * Math.Exp(B * T / (T + C)) * H) - D) / (E - Math.Log(A * Math.Exp(B * T / (T + C)) * H))
         s_DevPoint = ((Math.Round(Dew_Point * 100) / 100).ToString) & " °C"
         Return Dew_Point
     End Function
