@@ -447,7 +447,7 @@ Partial Public Class MiveViaMain
         ' C:\Obs\bin it is C:\Obs\CurrentSky.jpg.
         Dim Actual_Path As String = My.Computer.FileSystem.CurrentDirectory
         Actual_Path = My.Computer.FileSystem.GetParentPath(Actual_Path)
-        Actual_Path &= "\CurrentSky.jpg"
+        Actual_Path = System.IO.Path.Combine(Actual_Path, "CurrentSky.jpg")
 
         ' Image.FromFile keeps the file open until the image is disposed, so the old image
         ' must be released before the file can be deleted or replaced. The empty catch covers
