@@ -392,7 +392,7 @@ Public Class Telescope_TheSky6
         Get
             Try
 
-                m_Tracking = m_Telescope.IsTracking = 0
+                m_Tracking = m_Telescope.IsTracking <> 0
                 If Not Connect Then m_Tracking = False
 
                 Tracking = m_Tracking
@@ -437,13 +437,13 @@ Public Class Telescope_TheSky6
     End Property
 
     ''' <summary>
-    ''' Creates the chart document from its class ID on each call.
+    ''' Creates the chart document on each call.
     ''' </summary>
     Public Sub Site_Info_Get()
         Dim StarChart As TheSky6Library.StarChart
         Dim g As Guid
         g = New Guid("6C13E9AE-9ABA-4B84-ABC2-4F131274ADD7")
-        StarChart = Activator.CreateInstance(Type.GetTypeFromCLSID(g))
+        StarChart = New TheSky6Library.StarChart
 
 
         m_site_Latitude = StarChart.Item(TheSky6Library.SkDocumentProperty.skDocProp_Latitude)
@@ -465,7 +465,7 @@ Public Class Telescope_TheSky6
         Dim StarChart As TheSky6Library.StarChart
         Dim g As Guid
         g = New Guid("6C13E9AE-9ABA-4B84-ABC2-4F131274ADD7")
-        StarChart = Activator.CreateInstance(Type.GetTypeFromCLSID(g))
+        StarChart = New TheSky6Library.StarChart
 
         StarChart.Item(TheSky6Library.SkDocumentProperty.skDocProp_Latitude) = Site_Latitude
         ' Inverts the sign again, so a value read by Site_Info_Get writes back unchanged.
@@ -505,7 +505,7 @@ Public Class Telescope_TheSky6
             Dim outp As String = ""
 
             g = New Guid("F3D9856F-D15A-489F-A2A6-258D3EC41D10")
-            m_ObjInfo = Activator.CreateInstance(Type.GetTypeFromCLSID(g))
+            m_ObjInfo = New TheSky6Library.ObjectInformation
 
             ' Returns an empty string when the information object cannot be created.
             If (m_ObjInfo Is Nothing) Then
