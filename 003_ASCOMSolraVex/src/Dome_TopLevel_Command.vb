@@ -1658,40 +1658,42 @@ Module Dome_TopLevel_Command
         ' Polls about every 100 ms for up to MaxLoopTime seconds. Timing out is silent, so callers
         ' must check the state themselves.
         If myDome.Global_Telescope Is Nothing Then Exit Sub
+        ' The window drops a telescope that reports not connected; the wait then ends.
+        Dim scope As Class_Telescope = myDome.Global_Telescope
 
         Dim GotIt As Boolean = False
         Dim LoopStart As DateTime = Now()
         Dim LoopCounter As Integer = 0
-        myDome.Global_Telescope.Get_Telescope_Status()
+        scope.Get_Telescope_Status()
         Pause_Soft(100)
-        While GotIt = False And LoopCounter < MaxLoopTime
+        While GotIt = False And LoopCounter < MaxLoopTime And myDome.Global_Telescope Is scope
             LoopCounter = DateDiff(DateInterval.Second, LoopStart, Now)
 
             Select Case Telescop_State_Selector
 
                 Case myDome.Telescope_Cmd.Connect
-                    GotIt = myDome.Global_Telescope.Connect
+                    GotIt = scope.Connect
 
                 Case myDome.Telescope_Cmd.Disconnect
-                    GotIt = Not myDome.Global_Telescope.Connect
+                    GotIt = Not scope.Connect
 
                 Case myDome.Telescope_Cmd.Park
-                    GotIt = myDome.Global_Telescope.AtPark
+                    GotIt = scope.AtPark
 
                 Case myDome.Telescope_Cmd.Unpark
-                    GotIt = Not myDome.Global_Telescope.AtPark
+                    GotIt = Not scope.AtPark
 
                 Case myDome.Telescope_Cmd.Wait_For_Start_Slewing
-                    GotIt = myDome.Global_Telescope.Slewing
+                    GotIt = scope.Slewing
 
                 Case myDome.Telescope_Cmd.Wait_For_Stop_Slewing
-                    GotIt = Not myDome.Global_Telescope.Slewing
+                    GotIt = Not scope.Slewing
 
                 Case myDome.Telescope_Cmd.Wait_For_Operations_Finish
                     GotIt = (myDome.Telescope_Action_List.Count = 0) And (myDome.Telescope_Action_Command = myDome.Telescope_Cmd.DoNothing)
 
             End Select
-            myDome.Global_Telescope.Get_Telescope_Status()
+            scope.Get_Telescope_Status()
             Pause_Soft(100)
         End While
     End Sub
