@@ -557,7 +557,7 @@ Public Class Class_Telescope
                             ' rounds to 360.0 and does not match a park azimuth of 0.
                             Me.Local_ScopeAtPark = (Alt = At_Park_Alt) And (Az = At_Park_Az)
                         End If
-                    Case "Dome Card AtPark Sensor"
+                    Case "MiveVia Card Telescope AtPark Sensor"
                         If MiveViaUSB_cardExists_Top(myDome.card) Then
                             If myDome.card.CardType = TCardTypes.stMiveViaUSBCard_Simulator Or _
                                 myDome.card.CardType = TCardTypes.stMiveViaUSBCard_v20 Or _
