@@ -3,7 +3,7 @@ Imports System.Net.Sockets
 
 ''' <summary>
 ''' Real servers on 127.0.0.1 for the tests: Python's http.server over a folder, and Debian's pyftpdlib
-''' (python3-pyftpdlib) over a folder with a user and password. Each takes a free port; Dispose stops it.
+''' (python3-pyftpdlib) over a folder with a user and password, and the planetarium stand-in. Each takes a free port; Dispose stops it.
 ''' </summary>
 Friend Class LocalServer
     Implements IDisposable
@@ -40,6 +40,11 @@ Friend Class LocalServer
     Public Shared Function Ftp(root As String, user As String, password As String) As LocalServer
         Dim python = If(File.Exists("/usr/bin/python3"), "/usr/bin/python3", "python3")
         Return New LocalServer(python, "-m pyftpdlib -i 127.0.0.1 -p {0} -w -d """ & root & """ -u " & user & " -P " & password)
+    End Function
+
+    ''' <summary>The planetarium stand-in stubs/CdC, CdCStandIn.exe, from the program folder.</summary>
+    Public Shared Function CdC() As LocalServer
+        Return New LocalServer("mono", """" & Path.Combine(Repo.Root(), "bin", "Debug", "CdCStandIn.exe") & """ {0}")
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
