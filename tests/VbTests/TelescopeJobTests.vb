@@ -101,6 +101,31 @@ Public Class TelescopeJobTests
         Assert.StartsWith("True|Conn ?---.--.-- ?---.--.-- Not Connected", CStr(Driver.Run(AddressOf CdCWithoutServer)))
     End Sub
 
+    Private Shared Function CardParkSensor(status As Object) As Object
+        Choose("FileSystem", 0, CStr(status))
+        S_.Def_TelescopeParkSensorType = "MiveVia Card Telescope AtPark Sensor"
+        Dim interval = S_.Def_Internal_Sensors_Read_Interval
+        S_.Def_Internal_Sensors_Read_Interval = 1
+        Dim device As Object = GetType(CardIo).GetField("Card", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(myDome.card)
+        Try
+            Press(Window.ButtonTelescopeConnect, "Disc", False)
+            device.Inp(CardIo.TInpRole.ScopeAthome) = CheckState.Checked
+            DriverFixture.WaitFor(Function() Shown(False).EndsWith("UnPark"), 30)
+            Return Shown(False)
+        Finally
+            device.Inp(CardIo.TInpRole.ScopeAthome) = CheckState.Unchecked
+            S_.Def_Internal_Sensors_Read_Interval = interval
+            Restore()
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub CardParkSensor_ChosenInConfig_ParksTheTelescopeInTheWindow()
+        Dim status = Path.Combine(Driver.Folder, "CurrentTelescopeStatus.txt")
+        File.WriteAllText(status, "[Telescope]" & vbCrLf & "Ra=5.5" & vbCrLf & "Dec=-20.25" & vbCrLf & "Alt=30" & vbCrLf & "Az=100" & vbCrLf & "SideOfPier=0" & vbCrLf & "Slewing=False" & vbCrLf & "AtPark=False" & vbCrLf)
+        Assert.Equal("Disc 30:00:00 100:00:00 AtPark Conn UnPark", Driver.Run(AddressOf CardParkSensor, status))
+    End Sub
+
     Private Shared Function DomeFollows(folder As Object) As Object
         Dim status = Path.Combine(CStr(folder), "CurrentTelescopeStatus.txt")
         Dim scopeAt = Sub(alt As Integer, az As Integer) File.WriteAllText(status, "[Telescope]" & vbCrLf & "Ra=5.5" & vbCrLf & "Dec=0" & vbCrLf & "Alt=" & alt & vbCrLf & "Az=" & az & vbCrLf & "SideOfPier=0" & vbCrLf & "Slewing=False" & vbCrLf & "AtPark=False" & vbCrLf)
