@@ -46,6 +46,8 @@ Public Class DriverFixture
     Private Function StartInfo(exe As String, args As String) As ProcessStartInfo
         Dim info As New ProcessStartInfo("mono", """" & exe & """ " & args) With {.UseShellExecute = False, .WorkingDirectory = Path.Combine(Folder, "run")}
         info.EnvironmentVariables("ASCOM_PROFILE_DIR") = Path.Combine(Folder, "profile")
+        ' Mono keeps the user settings under XDG_DATA_HOME: each fixture starts from the defaults.
+        info.EnvironmentVariables("XDG_DATA_HOME") = Path.Combine(Folder, "data")
         info.EnvironmentVariables("MONO_IOMAP") = "all"
         Return info
     End Function
