@@ -41,6 +41,18 @@ Public Module DomeSteps
         Return Math.Round(myDome.DomeAz).ToString() & " " & DriverFixture.OnUI(Function() Window.LabelCurrentDomePosition.Text)
     End Function
 
+    ''' <summary>Chooses a USB card in the settings and connects it with the Restart USB Card button.</summary>
+    Public Sub UseUsbCard(name As String)
+        ASCOM.SolraVex.My.MySettings.Default.Def_Card_Name = name
+        Click(Window.Button_Restart_USB_Card)
+        DriverFixture.WaitFor(Function() Dome_TopLevel_Command.MiveViaUSB_cardExists_Top(myDome.card) AndAlso myDome.card.CardName <> "Simulator" AndAlso Idle(), 60)
+    End Sub
+
+    ''' <summary>The card's device inside CardIo (the Simulator's), whose inputs a test sets.</summary>
+    Public Function CardDevice() As Object
+        Return GetType(CardIo).GetField("Card", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(myDome.card)
+    End Function
+
     Public Function Shutter_1(button As Button, state As ASCOM.DeviceInterface.ShutterState) As String
         Click(button)
         DriverFixture.WaitFor(Function() myDome.GetShutterStatus() = state And Idle(), 120)
@@ -177,9 +189,7 @@ Public Class UsbCardJobTests
 
     Private Shared Function SwitchCardAndRunJobs(card As Object) As Object
         Environment.SetEnvironmentVariable("MIVEVIA_CARD_FIRMWARE", CStr(card))
-        ASCOM.SolraVex.My.MySettings.Default.Def_Card_Name = CStr(card)
-        Click(Window.Button_Restart_USB_Card)
-        DriverFixture.WaitFor(Function() Dome_TopLevel_Command.MiveViaUSB_cardExists_Top(myDome.card) AndAlso myDome.card.CardName <> "Simulator" AndAlso Idle(), 60)
+        UseUsbCard(CStr(card))
         Return myDome.card.CardType.ToString() & " " & myDome.card.CardVersionFirmware & "|" & GoTo_Azimuth("90") & "|" &
             Shutter_1(Window.Button_Shuter_1_On, ASCOM.DeviceInterface.ShutterState.shutterOpen) & "|" &
             Shutter_1(Window.Button_Shuter_1_Off, ASCOM.DeviceInterface.ShutterState.shutterClosed)

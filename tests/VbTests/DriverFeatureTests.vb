@@ -195,7 +195,7 @@ Public Class SafetyTests
         File.WriteAllText(Path.Combine(dir, "Power_Failure.txt"), "RELAY LIGHT ON" & vbCrLf)
         S_.Def_Internal_Sensors_Read_Interval = 1
         S_.Def_Use_Card_NoPower_Sensor = True
-        Dim device As Object = GetType(CardIo).GetField("Card", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(myDome.card)
+        Dim device = CardDevice()
         device.Inp(CardIo.TInpRole.PowerFailure) = CheckState.Checked
         DriverFixture.WaitFor(Function() myDome.GetShutterStatus() = ASCOM.DeviceInterface.ShutterState.shutterClosed And myDome.card.LightOnOff = CheckState.Checked, 90)
         device.Inp(CardIo.TInpRole.PowerFailure) = CheckState.Unchecked

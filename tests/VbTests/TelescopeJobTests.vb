@@ -43,6 +43,11 @@ Public Class TelescopeJobTests
         p.WriteValue(myDome.csDriverID, "Telescope_ProgID", If(type = "ASCOM", "ASCOM.StandIn.Telescope", ""))
     End Sub
 
+    ''' <summary>Writes the INI status file of a "FileSystem" telescope, standing still and not parked.</summary>
+    Private Shared Sub WriteScopeStatus(file_ As String, dec As String, alt As Integer, az As Integer)
+        File.WriteAllText(file_, "[Telescope]" & vbCrLf & "Ra=5.5" & vbCrLf & "Dec=" & dec & vbCrLf & "Alt=" & alt & vbCrLf & "Az=" & az & vbCrLf & "SideOfPier=0" & vbCrLf & "Slewing=False" & vbCrLf & "AtPark=False" & vbCrLf)
+    End Sub
+
     Private Shared Sub Restore()
         If myDome.Global_Telescope IsNot Nothing Then Press(Window.ButtonTelescopeConnect, "Not Connected", False)
         Choose("no Scope")
@@ -80,7 +85,7 @@ Public Class TelescopeJobTests
     <InlineData("FileSystem", "Disc 30:00:00 100:00:00 Conn Park|Disc 30:00:00 100:00:00 AtPark Conn UnPark|Conn ?---.--.-- ?---.--.-- Not Connected UnPark")>
     Public Sub TelescopeType_ConnectsFromTheMainWindow_ShowsItsPosition_HomesParks_AndDisconnects(type As String, expected As String)
         Dim status = Path.Combine(Driver.Folder, "CurrentTelescopeStatus.txt")
-        File.WriteAllText(status, "[Telescope]" & vbCrLf & "Ra=5.5" & vbCrLf & "Dec=-20.25" & vbCrLf & "Alt=30" & vbCrLf & "Az=100" & vbCrLf & "SideOfPier=0" & vbCrLf & "Slewing=False" & vbCrLf & "AtPark=False" & vbCrLf)
+        WriteScopeStatus(status, "-20.25", 30, 100)
         Using cdc = If(type = "CdC", LocalServer.CdC(), Nothing)
             Assert.Equal(expected, Driver.Run(AddressOf ConnectHomeParkDisconnect, {type, If(cdc Is Nothing, "", CStr(cdc.Port)), status}))
         End Using
@@ -106,7 +111,7 @@ Public Class TelescopeJobTests
         S_.Def_TelescopeParkSensorType = "MiveVia Card Telescope AtPark Sensor"
         Dim interval = S_.Def_Internal_Sensors_Read_Interval
         S_.Def_Internal_Sensors_Read_Interval = 1
-        Dim device As Object = GetType(CardIo).GetField("Card", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(myDome.card)
+        Dim device = CardDevice()
         Try
             Press(Window.ButtonTelescopeConnect, "Disc", False)
             device.Inp(CardIo.TInpRole.ScopeAthome) = CheckState.Checked
@@ -122,19 +127,18 @@ Public Class TelescopeJobTests
     <Fact>
     Public Sub CardParkSensor_ChosenInConfig_ParksTheTelescopeInTheWindow()
         Dim status = Path.Combine(Driver.Folder, "CurrentTelescopeStatus.txt")
-        File.WriteAllText(status, "[Telescope]" & vbCrLf & "Ra=5.5" & vbCrLf & "Dec=-20.25" & vbCrLf & "Alt=30" & vbCrLf & "Az=100" & vbCrLf & "SideOfPier=0" & vbCrLf & "Slewing=False" & vbCrLf & "AtPark=False" & vbCrLf)
+        WriteScopeStatus(status, "-20.25", 30, 100)
         Assert.Equal("Disc 30:00:00 100:00:00 AtPark Conn UnPark", Driver.Run(AddressOf CardParkSensor, status))
     End Sub
 
     Private Shared Function DomeFollows(folder As Object) As Object
         Dim status = Path.Combine(CStr(folder), "CurrentTelescopeStatus.txt")
-        Dim scopeAt = Sub(alt As Integer, az As Integer) File.WriteAllText(status, "[Telescope]" & vbCrLf & "Ra=5.5" & vbCrLf & "Dec=0" & vbCrLf & "Alt=" & alt & vbCrLf & "Az=" & az & vbCrLf & "SideOfPier=0" & vbCrLf & "Slewing=False" & vbCrLf & "AtPark=False" & vbCrLf)
         Dim map = Path.Combine(CStr(folder), "SyncMapPoints.txt")
         File.WriteAllText(map, String.Join(vbCrLf,
             "00000.00000; 00080.00000; 00020.00000; 00130.00000; 00020.00000; 00000.00000; 00000.00000",
             "00001.00000; 00120.00000; 00020.00000; 00170.00000; 00020.00000; 00000.00000; 00000.00000",
             "00002.00000; 00100.00000; 00050.00000; 00150.00000; 00050.00000; 00000.00000; 00000.00000") & vbCrLf)
-        scopeAt(90, 90)
+        WriteScopeStatus(status, "0", 90, 90)
         Choose("FileSystem", 0, status)
         S_.Def_Scope_Y0 = -500
         Try
@@ -146,7 +150,7 @@ Public Class TelescopeJobTests
             S_.Def_MapPoint_FileName = map
             myDome.Map_Point_LoadPoints()
             S_.Def_MapPoint_UseMapPoint = True
-            scopeAt(30, 100)
+            WriteScopeStatus(status, "0", 30, 100)
             DriverFixture.WaitFor(Function() Math.Round(myDome.DomeAz) = 150 And Not myDome.Slewing(), 120)
             Return geometry & " " & Math.Round(myDome.DomeAz) & " " & myDome.MapPointsIndicator
         Finally
