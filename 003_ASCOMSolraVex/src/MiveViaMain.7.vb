@@ -314,7 +314,7 @@ InitDefaultValue:
             If MsgBox(msg, MsgBoxStyle.OkCancel, "Download new driver version?") = MsgBoxResult.Ok Then
                 ' The downloader is started and the main form closed at once; Cancel leaves the
                 ' driver running.
-                Shell(My.Application.Info.DirectoryPath & "\DrataLix.exe", vbNormalFocus)
+                Shell(IO.Path.Combine(My.Application.Info.DirectoryPath, "DrataLix.exe"), vbNormalFocus)
                 Close()
             End If
         Else

@@ -287,7 +287,7 @@ Public Class DrataLix
         If MsgBox("Instal new files?", MsgBoxStyle.OkCancel, "Install new version") = vbOK Then
             InstallFiles()
             On Error Resume Next
-            Shell((My.Application.Info.DirectoryPath & "\MiveViaDriver.exe"))
+            Shell(IO.Path.Combine(My.Application.Info.DirectoryPath, "MiveViaDriver.exe"))
         End If
 
     End Sub

@@ -170,7 +170,7 @@ Public Class HelpMenuTests
             Assert.Equal("99.0.0.0", Driver.Run(AddressOf CheckUpdates, "http://127.0.0.1:" & server.Port & "/Version.txt"))
             Assert.True(Driver.Ended())
         End Using
-        Dim started = Repo.StartedProcess("DrataLix.exe", Path.Combine(Driver.Folder, "profile"))
+        Dim started = Repo.StartedProcess(Path.Combine(Driver.ProgramFolder, "DrataLix.exe"), Path.Combine(Driver.Folder, "profile"))
         Assert.NotNull(started)
         started.Kill()
         Driver.Start()

@@ -49,8 +49,9 @@ Public Class DrataLixTests
             u.Btn_Install.PerformClick()
             Assert.Equal({"Instal new files?"}, dialogs.Texts)
         End Using
-        Dim driver = Repo.StartedProcess("MiveViaDriver.exe", profile)
+        Dim driver = Repo.StartedProcess(Path.Combine(ProgramFolder, "MiveViaDriver.exe"), profile)
         Assert.NotNull(driver)
+        Assert.False(driver.WaitForExit(5000))
         driver.Kill()
         For Each name In {"upd_a.bin", "upd_b.txt"}
             Assert.Equal(File.ReadAllBytes(Path.Combine(Files, name)), File.ReadAllBytes(Path.Combine(ProgramFolder, name)))
