@@ -6,8 +6,17 @@ Imports ASCOM.SolraVex
 ''' </summary>
 Public Module ConfigSteps
 
+    ''' <summary>
+    ''' Waits until the dome is idle, as the Config dialog needs: a new start of the driver leaves the
+    ''' card's connect queued for a while.
+    ''' </summary>
+    Public Sub WaitUntilIdle()
+        DriverFixture.WaitFor(Function() Idle() AndAlso myDome.Mode = CardIo.TAction.DomeDoNothing, 60)
+    End Sub
+
     ''' <summary>Clicks the main window's Config button (the dialog is modal, so the click is posted) and waits for the dialog.</summary>
     Public Function OpenConfig() As Config
+        WaitUntilIdle()
         Window.BeginInvoke(Sub() Window.button_Config.PerformClick())
         DriverFixture.WaitFor(Function() myDome.ConfigForm IsNot Nothing AndAlso DriverFixture.OnUI(Function() myDome.ConfigForm.Visible), 30)
         Return myDome.ConfigForm
@@ -99,6 +108,7 @@ Public Class ConfigTests
     End Sub
 
     Private Shared Function ConfigWhileTheDomeSlews(nothing_ As Object) As Object
+        WaitUntilIdle()
         Dim dome As Object = CreateObject("ASCOM.SolraVex.DomeLS")
         Dim slew As New Threading.Thread(Sub() dome.SlewToAzimuth((myDome.DomeAz + 180) Mod 360))
         slew.Start()

@@ -49,6 +49,8 @@ Public Class DriverFixture
         ' Mono keeps the user settings under XDG_DATA_HOME: each fixture starts from the defaults.
         info.EnvironmentVariables("XDG_DATA_HOME") = Path.Combine(Folder, "data")
         info.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' A native crash ends the process at once: Mono's attempt to attach gdb can hang it.
+        info.EnvironmentVariables("MONO_DEBUG") = "no-gdb-backtrace"
         Return info
     End Function
 
@@ -94,9 +96,14 @@ Public Class DriverFixture
         Return DriverHost.Loaded()
     End Function
 
-    ''' <summary>Runs body(argument) inside the driver process and returns its result.</summary>
+    ''' <summary>Runs body(argument) inside the driver process and returns its result; a process that does not answer in 10 minutes is ended.</summary>
     Public Function Run(body As Func(Of Object, Object), Optional argument As Object = Nothing) As Object
-        Return Agent.Run(body, argument)
+        Dim remote = Threading.Tasks.Task.Run(Function() Agent.Run(body, argument))
+        If Threading.Tasks.Task.WaitAny({remote}, TimeSpan.FromMinutes(10)) < 0 Then
+            Proc.Kill()
+            Throw New TimeoutException("the program did not answer in 10 minutes")
+        End If
+        Return remote.GetAwaiter().GetResult()
     End Function
 
     ''' <summary>The texts of the message boxes the driver has shown so far.</summary>
@@ -146,7 +153,12 @@ Public Class DriverFixture
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Not Close() Then Proc.Kill()
+        Dim closed = False
+        Try
+            closed = Close()
+        Finally
+            If Not closed AndAlso Not Proc.HasExited Then Proc.Kill()
+        End Try
     End Sub
 End Class
 
