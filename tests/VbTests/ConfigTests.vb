@@ -7,11 +7,11 @@ Imports ASCOM.SolraVex
 Public Module ConfigSteps
 
     ''' <summary>
-    ''' Waits until the dome is idle, as the Config dialog needs: a new start of the driver leaves the
-    ''' card's connect queued for a while.
+    ''' Waits until the dome is idle and the window has enabled its Config button, as the Config dialog
+    ''' needs: a new start of the driver leaves the card's connect queued for a while.
     ''' </summary>
     Public Sub WaitUntilIdle()
-        DriverFixture.WaitFor(Function() Idle() AndAlso myDome.Mode = CardIo.TAction.DomeDoNothing, 60)
+        DriverFixture.WaitFor(Function() Idle() AndAlso myDome.Mode = CardIo.TAction.DomeDoNothing AndAlso DriverFixture.OnUI(Function() Window.button_Config.Enabled), 60)
     End Sub
 
     ''' <summary>Clicks the main window's Config button (the dialog is modal, so the click is posted) and waits for the dialog.</summary>
