@@ -111,8 +111,8 @@ Public Class DriverFeatureTests
         Dim dome As Object = CreateObject("ASCOM.SolraVex.DomeLS")
         Dim azimuth = dome.Azimuth
         Settings.Def_Log_Max_File_Size = 500
-        Dim program = File.ReadAllText(Path.Combine(CStr(folder), "MiveViaUSBCard_Log.txt")) & File.ReadAllText(Path.Combine(CStr(folder), "Old_MiveViaUSBCard_Log.txt"))
-        Return (program.Contains("GoTo Az: 030.00") And program.Contains("GoTo Az: 120.00")) & " " & File.ReadAllText(Path.Combine(CStr(folder), "MiveViaUSBCard_Log_ASCOM.txt")).Contains("Azimuth")
+        Dim program = ReadShared(Path.Combine(CStr(folder), "MiveViaUSBCard_Log.txt")) & ReadShared(Path.Combine(CStr(folder), "Old_MiveViaUSBCard_Log.txt"))
+        Return (program.Contains("GoTo Az: 030.00") And program.Contains("GoTo Az: 120.00")) & " " & ReadShared(Path.Combine(CStr(folder), "MiveViaUSBCard_Log_ASCOM.txt")).Contains("Azimuth")
     End Function
 
     <Fact>
@@ -177,8 +177,10 @@ Public Class SafetyTests
         S_.Def_Log_Enable = True
         S_.Def_RotateMinDelta = 100000
         S_.Def_Rotate_TimeCheck = 1
+        Dim logFile = Path.Combine(CStr(folder), "MiveViaUSBCard_Log.txt")
         Press(Window.ButtonCW, True)
-        DriverFixture.WaitFor(Function() myDome.DriverError.ErrorNum = 1000, 20)
+        ' The command worker clears code 1000 as soon as it has stopped the dome: its log line stays.
+        DriverFixture.WaitFor(Function() ReadShared(logFile).Contains("1000 Dome Rotate To Slow"), 20)
         Press(Window.ButtonCW, False)
         S_.Def_Rotate_TimeCheck = 5
         DriverFixture.WaitFor(AddressOf Idle, 30)
@@ -187,7 +189,7 @@ Public Class SafetyTests
         Click(Window.Button_Shuter_1_On)
         DriverFixture.WaitFor(Function() myDome.GetShutterStatus() = ASCOM.DeviceInterface.ShutterState.shutterOpen And Idle(), 60)
         S_.Def_Shutter_1_MaxOpeningTime = 50
-        Dim log = File.ReadAllText(Path.Combine(CStr(folder), "MiveViaUSBCard_Log.txt"))
+        Dim log = ReadShared(logFile)
 
         Dim dir = Path.Combine(CStr(folder), "Scripts")
         Directory.CreateDirectory(dir)

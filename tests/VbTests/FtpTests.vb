@@ -50,6 +50,9 @@ Public Class FtpTests
             .Def_Ftp_Server_Enable_Current_Dome_Status = False
             .Def_Ftp_Server_Enable_Html_Export = False
             .Def_Ftp_Server_Enable_MaximDL_Photo_Export = False
+            .Def_Ftp_Server_HTML_Export_DomeState_JPG = False
+            .Def_Ftp_Server_HTML_Export_SkyCondition_JPG = False
+            .Def_Ftp_Server_HTML_Export_DomeRadar_JPG = False
         End With
     End Sub
 

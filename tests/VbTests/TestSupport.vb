@@ -41,6 +41,14 @@ Friend Module Repo
         Return Nothing
     End Function
 
+    ''' <summary>The text of a file that the program may be writing meanwhile (its log): read without blocking its writes.</summary>
+    Public Function ReadShared(file As String) As String
+        If Not IO.File.Exists(file) Then Return ""
+        Using reader As New StreamReader(New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite Or FileShare.Delete))
+            Return reader.ReadToEnd()
+        End Using
+    End Function
+
     ''' <summary>Waits until the opener's log holds n lines (the opener runs as its own process) and returns them.</summary>
     Public Function OpenedLines(log As String, n As Integer) As String()
         Dim until = DateTime.Now.AddSeconds(10)
