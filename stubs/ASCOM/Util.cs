@@ -107,14 +107,30 @@ namespace ASCOM.Utilities
             }
         }
 
+        private static bool OwnsAForm()
+        {
+            FormCollection forms = Application.OpenForms;
+            try
+            {
+                for (int i = 0; i < forms.Count; i++)
+                    if (!forms[i].InvokeRequired) return true;
+            }
+            catch (ArgumentOutOfRangeException)
+            {
+                // A form closed meanwhile on its own thread.
+            }
+            return false;
+        }
+
         internal static void DoEvents()
         {
-            // Only pump where there is a UI to keep alive (a message loop or an open form); a console
-            // program without a display must not start the Windows Forms machinery.
+            // Only pump where there is a UI to keep alive: on a thread that owns a form (as on Windows,
+            // a worker thread without one has no messages to pump); a console program without a
+            // display must not start the Windows Forms machinery.
             if (s_pumpBroken) return;
             try
             {
-                if (Application.MessageLoop || Application.OpenForms.Count > 0) Application.DoEvents();
+                if (OwnsAForm() || (Application.OpenForms.Count == 0 && Application.MessageLoop)) Application.DoEvents();
             }
             catch (Exception)
             {
