@@ -25,6 +25,13 @@ Public Class DomeMap
         Calculate_Dome_Position()
     End Sub
 
+    ''' <summary>Shows the window for the telescope position of now.</summary>
+    Public Shadows Sub Show()
+        Get_Current_Scope_Position()
+        Calculate_Dome_Position()
+        MyBase.Show()
+    End Sub
+
     Public Sub Get_Current_Scope_Position()
         If myDome.Global_Telescope Is Nothing Then
             Label_Scope.Text = "Telescope: not connected"
@@ -59,6 +66,7 @@ Public Class DomeMap
     ''' <summary>Reads the map file named in the settings, as the driver does at its start.</summary>
     Private Sub Button_Load_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_Load.Click
         myDome.Map_Point_LoadPoints()
+        Get_Current_Scope_Position()
         Calculate_Dome_Position()
     End Sub
 
@@ -73,6 +81,7 @@ Public Class DomeMap
             .MapPointInitMesh(.NumberOfPoints_Normal, .NumberOfPoints_Oposite)
             .TransferToDll()
         End With
+        Get_Current_Scope_Position()
         Calculate_Dome_Position()
     End Sub
 

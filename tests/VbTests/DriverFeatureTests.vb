@@ -73,7 +73,10 @@ Public Class DriverFeatureTests
     End Sub
 
     Private Shared Function MapPoints(folder As Object) As Object
-        Settings.Def_Telescope_Type = "no Scope"
+        Dim scope = Path.Combine(CStr(folder), "Scope.txt")
+        File.WriteAllText(scope, String.Join(vbCrLf, "[Telescope]", "Ra=5.5", "Dec=10", "Alt=45", "Az=200", "SideOfPier=0", "Slewing=False", "AtPark=False", ""))
+        Settings.Def_TelescopeStatusFileName = scope
+        Settings.Def_Telescope_Type = "FileSystem"
         Dome_TopLevel_Command.Global_Telescope_Init()
         Dim file_ = Path.Combine(CStr(folder), "MapPoints.txt")
         Settings.Def_MapPoint_FileName = file_
@@ -85,6 +88,10 @@ Public Class DriverFeatureTests
         Dim map As New DomeMap()
         DriverFixture.OnUI(Sub() map.Show())
         DriverFixture.OnUI(Sub() map.Button_Load.PerformClick())
+        File.WriteAllText(scope, File.ReadAllText(scope).Replace("Az=200", "Az=90").Replace("Alt=45", "Alt=25"))
+        DriverFixture.WaitFor(Function() myDome.Global_Telescope.Az = 90, 30)
+        DriverFixture.OnUI(Sub() map.Show())
+        Dim shown = DriverFixture.OnUI(Function() map.Label_Scope.Text & " " & map.Label_Dome.Text)
         Dim fromMap = Math.Round(Astro32.raddeg(myDome.TelescopeToDomePosition(30, 100, 0, 0, ASCOM.DeviceInterface.PierSide.pierEast, Class_Telescope.PartsOfTheSky.PartUnknown)))
         Dim indicator = myDome.MapPointsIndicator
         DriverFixture.OnUI(Sub() map.Button_Generate.PerformClick())
@@ -94,12 +101,13 @@ Public Class DriverFeatureTests
         Settings.Def_MapPoint_UseMapPoint = False
         DriverFixture.OnUI(Sub() map.Close())
         myDome.Global_Telescope = Nothing
-        Return String.Join("|", fromMap, indicator, generated, saved)
+        Settings.Def_Telescope_Type = "no Scope"
+        Return String.Join("|", shown, fromMap, indicator, generated, saved)
     End Function
 
     <Fact>
     Public Sub MapPoints_LoadedInTheMapWindow_GiveTheDomePosition_AndAGeneratedMapIsSaved()
-        Assert.Equal("150|Map.|1387|1387", Driver.Run(AddressOf MapPoints, Driver.Folder))
+        Assert.Equal("Telescope  Az: 90:00   Alt: 25:00 Dome  Az: 140:00   Alt: 25:00|150|Map.|1387|1387", Driver.Run(AddressOf MapPoints, Driver.Folder))
     End Sub
 
     Private Shared Function Logs(folder As Object) As Object
