@@ -217,6 +217,11 @@ Public Class Setup
         ' GetUrl uses. The batch file must be in the working directory.
         Dim WorkingDir As String = CurDir()
         Dim FullFileName As String = WorkingDir + "\" + "_ASCOM_Local_Server_Register.bat"
+        ' Mono on Unix starts no batch file, so the driver beside it runs what the file holds.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start(WorkingDir + "/" + "MiveViaDriver.exe", "/regserver")
+            Exit Sub
+        End If
         Process.Start(FullFileName)
     End Sub
     Private Sub Display_ConfigList()

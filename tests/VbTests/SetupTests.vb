@@ -155,6 +155,24 @@ Public Class SetupTests
         End Using
     End Sub
 
+    Private Shared Function DriverUpgradeStep(nothing_ As Object) As Object
+        ' Started from the program folder, where the driver and its batch file stand.
+        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
+        DriverFixture.OnUI(Sub() DoStep(3))
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub DriverUpgradeStep_RegistersTheDomeAndTheSwitch()
+        Using w As New DriverFixture("setup", register:=False)
+            Dim profile = Path.Combine(w.Folder, "profile", "Profile.xml")
+            Assert.False(File.Exists(profile))
+            w.Run(AddressOf DriverUpgradeStep)
+            DriverFixture.WaitFor(Function() File.Exists(profile) AndAlso File.ReadAllText(profile).Contains("ProgId=""ASCOM.SolraVex.DomeLS.Switch"""), 60)
+            Assert.Contains("<Driver ProgId=""ASCOM.SolraVex.DomeLS"" ", File.ReadAllText(profile))
+        End Using
+    End Sub
+
     Private Shared Function SelectTelescope(nothing_ As Object) As Object
         DriverHost.UIWindow().BeginInvoke(Sub() DoStep(5))
         Dim chooser = OpenForm("ChooserForm")
