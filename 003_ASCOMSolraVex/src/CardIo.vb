@@ -200,7 +200,7 @@ Public Class CardIo
         eShutter_1_OverTravel = 1304
         eShutter_2_OverTravel = 1305
         eShutter_Over_Current = 1306
-        eTelescopeIsNotParked = 1307
+        eTelescopeIsNotParked = myDome.st_Errors.Shutters_Open_Close_Only_if_Telescope_AtPark
         eCantOpenShutterBecauseOfClouds = 1308
     End Enum
 

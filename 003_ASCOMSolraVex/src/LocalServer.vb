@@ -1,5 +1,3 @@
-Imports System.Runtime.InteropServices
-
 ''' <summary>
 ''' Names a class that the local server serves to ASCOM clients; the name is its description in the
 ''' ASCOM profile.
@@ -18,26 +16,12 @@ End Class
 Namespace LocalServer.ASCOM.SolraVex
 
     ''' <summary>
-    ''' Base of the served classes (Dome, Switch): counts the objects that are alive.
+    ''' Base of the served classes (Dome, Switch): making one starts the server for its client.
     ''' </summary>
     Public Class ReferenceCountedObjectBase
-        Private Shared m_ObjectCount As Integer
-
         Public Sub New()
-            Threading.Interlocked.Increment(m_ObjectCount)
             Server.StartForClient()
         End Sub
-
-        Protected Overrides Sub Finalize()
-            Threading.Interlocked.Decrement(m_ObjectCount)
-            MyBase.Finalize()
-        End Sub
-
-        Public Shared ReadOnly Property ObjectCount() As Integer
-            Get
-                Return m_ObjectCount
-            End Get
-        End Property
     End Class
 
     ''' <summary>

@@ -103,7 +103,6 @@ Public Class MyError
             Case 1304 : Error2Txt = "Shutter 1 over travel"
             Case 1305 : Error2Txt = "Shutter 2 over travel"
             Case 1306 : Error2Txt = "Shutter over current"
-            Case 1307 : Error2Txt = "Telescope is not parked"
             Case 1308 : Error2Txt = "Can't open shutter because of clouds"
 
                 ' errors wiht cards opened and closed

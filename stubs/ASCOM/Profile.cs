@@ -59,28 +59,19 @@ namespace ASCOM.Utilities
             }
         }
 
-        /// <summary>
-        /// A stored value; "" when the driver or the value is absent. With DefaultValue, an absent value
-        /// of a registered driver is stored as DefaultValue and returned.
-        /// </summary>
-        public string GetValue(string DriverID, string Name, string SubKey = "", string DefaultValue = null)
+        /// <summary>A stored value; "" when the driver or the value is absent.</summary>
+        public string GetValue(string DriverID, string Name)
         {
             lock (ProfileStore.Sync)
             {
-                ProfileStore.Data data = ProfileStore.Load();
-                ProfileStore.Driver driver = data.Find(_deviceType, DriverID);
-                if (driver == null) return DefaultValue ?? "";
+                ProfileStore.Driver driver = ProfileStore.Load().Find(_deviceType, DriverID);
                 string value;
-                if (driver.TryGet(SubKey, Name, out value)) return value;
-                if (DefaultValue == null) return "";
-                driver.Set(SubKey, Name, DefaultValue);
-                ProfileStore.Save(data);
-                return DefaultValue;
+                return driver != null && driver.Values.TryGetValue(Name ?? "", out value) ? value : "";
             }
         }
 
         /// <summary>Stores a value of a registered driver (DriverNotRegisteredException otherwise).</summary>
-        public void WriteValue(string DriverID, string Name, string Value, string SubKey = "")
+        public void WriteValue(string DriverID, string Name, string Value)
         {
             lock (ProfileStore.Sync)
             {
@@ -88,7 +79,7 @@ namespace ASCOM.Utilities
                 ProfileStore.Driver driver = data.Find(_deviceType, DriverID);
                 if (driver == null)
                     throw new DriverNotRegisteredException("Driver " + DriverID + " is not registered as a " + _deviceType);
-                driver.Set(SubKey, Name, Value ?? "");
+                driver.Values[Name ?? ""] = Value ?? "";
                 ProfileStore.Save(data);
             }
         }
@@ -127,25 +118,8 @@ namespace ASCOM.Utilities
         internal sealed class Driver
         {
             internal string Description = "";
-            // sub key -> value name -> value
-            internal readonly Dictionary<string, Dictionary<string, string>> Values =
-                new Dictionary<string, Dictionary<string, string>>(Ci);
-
-            internal bool TryGet(string subKey, string name, out string value)
-            {
-                value = null;
-                Dictionary<string, string> values;
-                if ((subKey ?? "") == "" && (name ?? "") == "") { value = Description; return true; }
-                return Values.TryGetValue(subKey ?? "", out values) && values.TryGetValue(name ?? "", out value);
-            }
-
-            internal void Set(string subKey, string name, string value)
-            {
-                if ((subKey ?? "") == "" && (name ?? "") == "") { Description = value; return; }
-                Dictionary<string, string> values;
-                if (!Values.TryGetValue(subKey ?? "", out values)) Values[subKey ?? ""] = values = new Dictionary<string, string>(Ci);
-                values[name ?? ""] = value;
-            }
+            // value name -> value
+            internal readonly Dictionary<string, string> Values = new Dictionary<string, string>(Ci);
         }
 
         internal sealed class Data
@@ -292,7 +266,7 @@ namespace ASCOM.Utilities
                     {
                         string text = v.Value;
                         if ((string)v.Attribute("Encoding") == "base64") text = Encoding.UTF8.GetString(Convert.FromBase64String(text));
-                        driver.Set((string)v.Attribute("SubKey") ?? "", (string)v.Attribute("Name") ?? "", text);
+                        driver.Values[(string)v.Attribute("Name") ?? ""] = text;
                     }
                 }
             }
@@ -308,15 +282,13 @@ namespace ASCOM.Utilities
                 foreach (var drv in device.Value)
                 {
                     var d = new XElement("Driver", new XAttribute("ProgId", drv.Key), new XAttribute("Description", Safe(drv.Value.Description)));
-                    foreach (var sub in drv.Value.Values)
-                        foreach (var val in sub.Value)
-                        {
-                            var v = new XElement("Value", new XAttribute("Name", val.Key));
-                            if (sub.Key != "") v.Add(new XAttribute("SubKey", sub.Key));
-                            if (IsXmlSafe(val.Value)) v.Add(new XText(val.Value));
-                            else { v.Add(new XAttribute("Encoding", "base64")); v.Add(new XText(Convert.ToBase64String(Encoding.UTF8.GetBytes(val.Value)))); }
-                            d.Add(v);
-                        }
+                    foreach (var val in drv.Value.Values)
+                    {
+                        var v = new XElement("Value", new XAttribute("Name", val.Key));
+                        if (IsXmlSafe(val.Value)) v.Add(new XText(val.Value));
+                        else { v.Add(new XAttribute("Encoding", "base64")); v.Add(new XText(Convert.ToBase64String(Encoding.UTF8.GetBytes(val.Value)))); }
+                        d.Add(v);
+                    }
                     dev.Add(d);
                 }
                 root.Add(dev);

@@ -7,10 +7,7 @@
 // stand-in for the site and the telescope's clock (UTCDate).
 using System;
 using System.ComponentModel;
-using System.Drawing;
-using System.Globalization;
 using System.Runtime.InteropServices;
-using System.Windows.Forms;
 using ASCOM.DeviceInterface;
 using ASCOM.Utilities;
 
@@ -26,7 +23,7 @@ namespace ASCOM.StandIn
         private const double SlewDegreesPerSecond = 45.0;
         private const double SiderealPerSolar = 1.00273791;
 
-        private enum After { None, Park, Home }
+        private enum After { None, Park }
 
         private static readonly object Sync = new object();
         private static bool s_connected;
@@ -37,7 +34,7 @@ namespace ASCOM.StandIn
         private static double s_ra, s_dec;        // held while tracking, at s_anchor (system UTC)
         private static DateTime s_anchor;
         private static double s_az, s_alt;        // held while not tracking
-        private static bool s_atPark, s_atHome;
+        private static bool s_atPark;
         private static bool s_slewing;
         private static DateTime s_slewStart, s_slewEnd;
         private static double s_fromAz, s_fromAlt;
@@ -58,22 +55,9 @@ namespace ASCOM.StandIn
             set { lock (Sync) s_connected = value; }
         }
 
-        public string Name { get { return "Stand-in Telescope"; } }
-        public string Description { get { return "ASCOM stand-in telescope (in-memory mount simulation)"; } }
-        public string DriverInfo { get { return "Stand-in telescope driver of the ASCOM.Platform stand-in, written for this project"; } }
-        public string DriverVersion { get { return "1.0"; } }
-        public short InterfaceVersion { get { return 3; } }
-
         public bool CanPark { get { return true; } }
-        public bool CanUnpark { get { return true; } }
-        public bool CanFindHome { get { return true; } }
         public bool CanSlew { get { return true; } }
         public bool CanSlewAsync { get { return true; } }
-        public bool CanSlewAltAz { get { return true; } }
-        public bool CanSlewAltAzAsync { get { return true; } }
-        public bool CanSync { get { return true; } }
-        public bool CanSyncAltAz { get { return true; } }
-        public bool CanSetTracking { get { return true; } }
 
         #endregion
 
@@ -87,9 +71,6 @@ namespace ASCOM.StandIn
         public double Altitude { get { lock (Sync) { RequireConnected(); double az, alt; CurrentAltAz(out az, out alt); return alt; } } }
         /// <summary>Azimuth, degrees from north through east.</summary>
         public double Azimuth { get { lock (Sync) { RequireConnected(); double az, alt; CurrentAltAz(out az, out alt); return az; } } }
-
-        /// <summary>Local apparent sidereal time, hours.</summary>
-        public double SiderealTime { get { lock (Sync) return AstroMath.Last(JdNow(), s_longitude); } }
 
         /// <summary>pierEast when pointing west of the meridian (hour angle >= 0), else pierWest.</summary>
         public PierSide SideOfPier
@@ -108,7 +89,6 @@ namespace ASCOM.StandIn
         }
 
         public bool AtPark { get { lock (Sync) { RequireConnected(); Update(); return s_atPark; } } }
-        public bool AtHome { get { lock (Sync) { RequireConnected(); Update(); return s_atHome; } } }
         public bool Slewing { get { lock (Sync) { RequireConnected(); Update(); return s_slewing; } } }
 
         public bool Tracking
@@ -217,43 +197,6 @@ namespace ASCOM.StandIn
             }
         }
 
-        public void SyncToCoordinates(double RightAscension, double Declination)
-        {
-            CheckRaDec(RightAscension, Declination);
-            lock (Sync)
-            {
-                RequireConnected(); RequireUnparked(); RequireNotSlewing();
-                SetPositionRaDec(RightAscension, Declination);
-                s_atHome = false;
-            }
-        }
-
-        public void SyncToAltAz(double Azimuth, double Altitude)
-        {
-            CheckAzAlt(Azimuth, Altitude);
-            lock (Sync)
-            {
-                RequireConnected(); RequireUnparked(); RequireNotSlewing();
-                SetPositionAltAz(Azimuth, Altitude);
-                s_atHome = false;
-            }
-        }
-
-        public void AbortSlew()
-        {
-            lock (Sync)
-            {
-                RequireConnected(); RequireUnparked();
-                Update();
-                if (!s_slewing) return;
-                double az, alt;
-                CurrentAltAz(out az, out alt);
-                s_slewing = false;
-                s_after = After.None;
-                SetPositionAltAz(az, alt);
-            }
-        }
-
         /// <summary>Moves to the park position (the celestial pole), stops tracking and sets AtPark.</summary>
         public void Park()
         {
@@ -275,24 +218,19 @@ namespace ASCOM.StandIn
             lock (Sync) { RequireConnected(); s_atPark = false; }
         }
 
-        /// <summary>Moves to the home position (meridian, celestial equator) and sets AtHome.</summary>
+        /// <summary>Moves to the home position (meridian, celestial equator).</summary>
         public void FindHome()
         {
             lock (Sync)
             {
                 RequireConnected(); RequireUnparked();
                 double az = s_latitude >= 0 ? 180.0 : 0.0, alt = 90.0 - Math.Abs(s_latitude);
-                StartSlew(false, az, alt, After.Home);
+                StartSlew(false, az, alt, After.None);
             }
             WaitForSlew();
         }
 
         #endregion
-
-        public void SetupDialog()
-        {
-            using (var form = new SetupForm(this)) form.ShowDialog();
-        }
 
         public void Dispose() { }
 
@@ -377,7 +315,6 @@ namespace ASCOM.StandIn
             if (s_targetEquatorial) SetPositionRaDec(s_targetA, s_targetB);
             else SetPositionAltAz(s_targetA, s_targetB);
             if (s_after == After.Park) s_atPark = true;
-            if (s_after == After.Home) s_atHome = true;
             s_after = After.None;
         }
 
@@ -428,7 +365,6 @@ namespace ASCOM.StandIn
             s_slewStart = DateTime.UtcNow;
             s_slewEnd = s_slewStart.AddSeconds(seconds);
             s_slewing = true;
-            s_atHome = false;
             s_after = after;
         }
 
@@ -453,12 +389,6 @@ namespace ASCOM.StandIn
             if (s_atPark) throw new ParkedException("The stand-in telescope is parked");
         }
 
-        private static void RequireNotSlewing()
-        {
-            Update();
-            if (s_slewing) throw new InvalidOperationException("The stand-in telescope is slewing");
-        }
-
         private static void CheckRaDec(double ra, double dec)
         {
             if (!(ra >= 0 && ra <= 24)) throw new InvalidValueException("RightAscension must be 0..24 h, not " + ra);
@@ -472,51 +402,5 @@ namespace ASCOM.StandIn
         }
 
         #endregion
-
-        /// <summary>Setup dialog: the site (latitude, longitude east positive, elevation).</summary>
-        private sealed class SetupForm : Form
-        {
-            internal SetupForm(Telescope scope)
-            {
-                var util = new Util();
-                Name = "StandInTelescopeSetup";
-                Text = "Stand-in Telescope Setup";
-                FormBorderStyle = FormBorderStyle.FixedDialog;
-                MaximizeBox = MinimizeBox = false;
-                StartPosition = FormStartPosition.CenterScreen;
-                ClientSize = new Size(300, 140);
-                var lat = AddRow("Latitude (N+)", "txtLatitude", util.DegreesToDMS(scope.SiteLatitude, ":", ":", ""), 12);
-                var lon = AddRow("Longitude (E+)", "txtLongitude", util.DegreesToDMS(scope.SiteLongitude, ":", ":", ""), 42);
-                var elev = AddRow("Elevation (m)", "txtElevation", scope.SiteElevation.ToString(CultureInfo.InvariantCulture), 72);
-                var ok = new Button { Name = "cmdOK", Text = "OK", Location = new Point(132, 104), Size = new Size(75, 26) };
-                var cancel = new Button { Name = "cmdCancel", Text = "Cancel", DialogResult = DialogResult.Cancel, Location = new Point(213, 104), Size = new Size(75, 26) };
-                ok.Click += (s, e) =>
-                {
-                    try
-                    {
-                        double elevation = double.Parse(elev.Text, CultureInfo.InvariantCulture);
-                        scope.SiteLatitude = util.DMSToDegrees(lat.Text);
-                        scope.SiteLongitude = util.DMSToDegrees(lon.Text);
-                        scope.SiteElevation = elevation;
-                        DialogResult = DialogResult.OK;
-                    }
-                    catch (Exception ex)
-                    {
-                        MessageBox.Show(this, ex.Message, Text);
-                    }
-                };
-                Controls.AddRange(new Control[] { ok, cancel });
-                AcceptButton = ok;
-                CancelButton = cancel;
-            }
-
-            private TextBox AddRow(string caption, string name, string value, int y)
-            {
-                Controls.Add(new Label { Text = caption, Location = new Point(12, y + 3), AutoSize = true });
-                var box = new TextBox { Name = name, Text = value, Location = new Point(120, y), Size = new Size(168, 22) };
-                Controls.Add(box);
-                return box;
-            }
-        }
     }
 }

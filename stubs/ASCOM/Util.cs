@@ -23,12 +23,6 @@ namespace ASCOM.Utilities
             return Sexagesimal(DMS);
         }
 
-        /// <summary>Sexagesimal hours ("hh:mm:ss", "12h34m56s") to hours.</summary>
-        public double HMSToHours(string HMS)
-        {
-            return Sexagesimal(HMS);
-        }
-
         /// <summary>Degrees to sexagesimal text, default form -12° 34' 56".</summary>
         public string DegreesToDMS(double Degrees, string DegDelim = "° ", string MinDelim = "' ",
                                    string SecDelim = "\"", int SecDecimalDigits = 0)

@@ -19,23 +19,20 @@ namespace EnterpriseDT.Net.Ftp
     }
 
     /// <summary>
-    /// An FTP client connection. <see cref="ServerAddress"/> may be a host name or IP address, "host:port",
-    /// "[IPv6]:port", or an ftp:// URL with an optional port and folder; relative remote paths are then taken
-    /// from that folder, absolute ones ("/dir/file", as the driver passes) from the server's root.
-    /// The port is the one in <see cref="ServerAddress"/>, else <see cref="ServerPort"/> (default 21).
+    /// An FTP client connection. <see cref="ServerAddress"/> is a host name or IP address, the port is
+    /// <see cref="ServerPort"/> (default 21); remote paths ("/dir/file", as the driver passes) are taken from
+    /// the server's root, relative ones from the login folder.
     /// </summary>
-    public class FTPConnection : IDisposable
+    public class FTPConnection
     {
         private const int StandardPort = 21;
+        private const int TimeoutMilliseconds = 30000;
         private int? serverPort;
         private string host;          // as written in a URI authority (IPv6 in brackets)
-        private int port;
-        private string basePath = ""; // folder of an ftp:// ServerAddress, without trailing '/'
 
         public FTPConnection()
         {
             TransferType = FTPTransferType.BINARY;
-            Timeout = 30000;
         }
 
         public string ServerAddress { get; set; }
@@ -54,34 +51,23 @@ namespace EnterpriseDT.Net.Ftp
         public string Password { get; set; }
         public FTPTransferType TransferType { get; set; }
 
-        /// <summary>Timeout of each operation in milliseconds (default 30000).</summary>
-        public int Timeout { get; set; }
-
-        /// <summary>True between a successful <see cref="Connect"/> and <see cref="Close"/>.</summary>
-        public bool IsConnected { get; private set; }
-
-        /// <summary>Resolves the server address and logs in once (PWD) to check the server and the account.</summary>
+        /// <summary>Takes the server address and logs in once (PWD) to check the server and the account.</summary>
         public void Connect()
         {
-            ParseServerAddress();
+            string address = (ServerAddress ?? "").Trim();
+            if (address.Length == 0) throw new InvalidOperationException("ServerAddress is not set.");
+            host = address.Contains(":") ? "[" + address + "]" : address;   // an IPv6 literal or a host name
             using (Execute(WebRequestMethods.Ftp.PrintWorkingDirectory, "", null)) { }
-            IsConnected = true;
         }
 
+        /// <summary>Each operation has its own connection, so there is nothing to close.</summary>
         public void Close()
         {
-            IsConnected = false;
-        }
-
-        public void Dispose()
-        {
-            Close();
         }
 
         /// <summary>Uploads the local file to the remote path (STOR), replacing a remote file of that name.</summary>
         public void UploadFile(string localPath, string remoteFile)
         {
-            RequireConnected();
             byte[] data = File.ReadAllBytes(localPath);
             using (Execute(WebRequestMethods.Ftp.UploadFile, remoteFile, r => r.ContentLength = data.Length, data)) { }
         }
@@ -89,7 +75,6 @@ namespace EnterpriseDT.Net.Ftp
         /// <summary>Downloads the remote file (RETR) into the local path, replacing a local file of that name.</summary>
         public void DownloadFile(string localPath, string remoteFile)
         {
-            RequireConnected();
             using (FtpWebResponse response = Execute(WebRequestMethods.Ftp.DownloadFile, remoteFile, null))
             using (Stream body = response.GetResponseStream())
             using (var memory = new MemoryStream())
@@ -102,24 +87,17 @@ namespace EnterpriseDT.Net.Ftp
         /// <summary>Deletes the remote file (DELE). Throws when the server refuses, e.g. the file does not exist.</summary>
         public void DeleteFile(string remoteFile)
         {
-            RequireConnected();
             using (Execute(WebRequestMethods.Ftp.DeleteFile, remoteFile, null)) { }
         }
 
         /// <summary>Renames (moves) a remote file (RNFR/RNTO).</summary>
         public void RenameFile(string from, string to)
         {
-            RequireConnected();
             string target = RemotePath(to);
             using (Execute(WebRequestMethods.Ftp.Rename, from, r => r.RenameTo = target)) { }
         }
 
         // ---- helpers --------------------------------------------------------------------------------
-
-        private void RequireConnected()
-        {
-            if (!IsConnected) throw new InvalidOperationException("The FTP connection is not connected; call Connect() first.");
-        }
 
         private FtpWebResponse Execute(string method, string remotePath, Action<FtpWebRequest> setup, byte[] upload = null)
         {
@@ -130,8 +108,8 @@ namespace EnterpriseDT.Net.Ftp
             request.UseBinary = TransferType == FTPTransferType.BINARY;
             request.UsePassive = true;
             request.KeepAlive = false;
-            request.Timeout = Timeout;
-            request.ReadWriteTimeout = Timeout;
+            request.Timeout = TimeoutMilliseconds;
+            request.ReadWriteTimeout = TimeoutMilliseconds;
             if (setup != null) setup(request);
             if (upload != null)
             {
@@ -140,14 +118,11 @@ namespace EnterpriseDT.Net.Ftp
             return (FtpWebResponse)request.GetResponse();
         }
 
-        /// <summary>The remote path as the server should see it: relative paths below the URL's folder.</summary>
-        private string RemotePath(string remote)
+        /// <summary>The remote path as the server should see it, with '/' for '\'.</summary>
+        private static string RemotePath(string remote)
         {
             if (string.IsNullOrEmpty(remote)) throw new ArgumentException("Remote file name is empty.", "remote");
-            remote = remote.Replace('\\', '/');
-            if (!remote.StartsWith("/", StringComparison.Ordinal) && basePath.Length > 0)
-                remote = basePath + "/" + remote;
-            return remote;
+            return remote.Replace('\\', '/');
         }
 
         /// <summary>
@@ -156,7 +131,7 @@ namespace EnterpriseDT.Net.Ftp
         /// </summary>
         private Uri RequestUri(string remote)
         {
-            var sb = new StringBuilder("ftp://").Append(host).Append(':').Append(port.ToString(CultureInfo.InvariantCulture)).Append('/');
+            var sb = new StringBuilder("ftp://").Append(host).Append(':').Append(ServerPort.ToString(CultureInfo.InvariantCulture)).Append('/');
             if (remote.Length == 0) return new Uri(sb.ToString());
             string path = RemotePath(remote);
             if (path.StartsWith("/", StringComparison.Ordinal)) sb.Append("%2F");
@@ -167,56 +142,6 @@ namespace EnterpriseDT.Net.Ftp
                 sb.Append(Uri.EscapeDataString(parts[i]));
             }
             return new Uri(sb.ToString());
-        }
-
-        private void ParseServerAddress()
-        {
-            string address = (ServerAddress ?? "").Trim();
-            if (address.Length == 0) throw new InvalidOperationException("ServerAddress is not set.");
-            int? addressPort = null;
-            basePath = "";
-
-            if (address.Contains("://"))
-            {
-                var uri = new Uri(address);
-                if (uri.Scheme != Uri.UriSchemeFtp) throw new ArgumentException("ServerAddress must be an ftp:// URL or a host name: " + address);
-                host = uri.HostNameType == UriHostNameType.IPv6 ? "[" + uri.DnsSafeHost + "]" : uri.DnsSafeHost;
-                if (!uri.IsDefaultPort) addressPort = uri.Port;
-                basePath = Uri.UnescapeDataString(uri.AbsolutePath).TrimEnd('/');
-                if (string.IsNullOrEmpty(UserName) && uri.UserInfo.Length > 0)
-                {
-                    string[] info = uri.UserInfo.Split(new[] { ':' }, 2);
-                    UserName = Uri.UnescapeDataString(info[0]);
-                    if (info.Length > 1 && string.IsNullOrEmpty(Password)) Password = Uri.UnescapeDataString(info[1]);
-                }
-            }
-            else if (address.StartsWith("[", StringComparison.Ordinal))
-            {
-                int close = address.IndexOf(']');
-                if (close < 0) throw new ArgumentException("Bad IPv6 server address: " + address);
-                host = address.Substring(0, close + 1);
-                if (close + 1 < address.Length && address[close + 1] == ':')
-                    addressPort = ParsePort(address.Substring(close + 2));
-            }
-            else
-            {
-                int colon = address.IndexOf(':');
-                if (colon >= 0 && colon == address.LastIndexOf(':'))
-                {
-                    host = address.Substring(0, colon);
-                    addressPort = ParsePort(address.Substring(colon + 1));
-                }
-                else host = colon >= 0 ? "[" + address + "]" : address;   // bare IPv6 literal or host name
-            }
-            port = addressPort ?? ServerPort;
-        }
-
-        private static int ParsePort(string text)
-        {
-            int p;
-            if (!int.TryParse(text, NumberStyles.None, CultureInfo.InvariantCulture, out p) || p <= 0 || p > 65535)
-                throw new ArgumentException("Bad port in server address: " + text);
-            return p;
         }
     }
 }

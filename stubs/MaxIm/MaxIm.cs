@@ -69,7 +69,7 @@ namespace MaxIm
         /// <summary>The open documents (just the last photo).</summary>
         public DocumentCollection Documents
         {
-            get { return new DocumentCollection(new[] { SimulatedMaxIm.LastPhoto }); }
+            get { return new DocumentCollection(); }
         }
 
         /// <summary>The active document: the camera's last photo.</summary>
@@ -79,13 +79,9 @@ namespace MaxIm
         }
     }
 
-    /// <summary>The collection of open documents (1-based, as in COM).</summary>
+    /// <summary>The collection of open documents; the driver only reads it.</summary>
     public class DocumentCollection
     {
-        private readonly Document[] items;
-        internal DocumentCollection(Document[] items) { this.items = items; }
-        public int Count { get { return items.Length; } }
-        public Document this[int index] { get { return items[index - 1]; } }
     }
 
     /// <summary>An image document: pixel data plus FITS header keys.</summary>

@@ -29,7 +29,6 @@ namespace TheSkyStandIn
         private double raOrHa = 0.0;      // hours: RA while tracking, hour angle otherwise
         private double dec = 90.0;        // degrees: starts pointing at the pole
         private int asynchronous;
-        private bool parked;
         private DateTime slewEndUtc = DateTime.MinValue;
         private TimeSpan clockOffset = TimeSpan.Zero;
         private string targetName = "";
@@ -66,7 +65,6 @@ namespace TheSkyStandIn
                 double lst = LocalSiderealTime();
                 raOrHa = Norm24(lst - raOrHa);       // RA <-> hour angle: HA = LST - RA
                 tracking = on;
-                if (on) parked = false;
             }
         }
 
@@ -128,7 +126,6 @@ namespace TheSkyStandIn
                 raOrHa = 0.0;
                 dec = latitude >= 0 ? 90.0 : -90.0;
                 EndSlew("");
-                parked = true;
             }
         }
 
@@ -143,8 +140,6 @@ namespace TheSkyStandIn
                 EndSlew("");
             }
         }
-
-        public bool IsParked { get { lock (gate) return parked; } }
 
         /// <summary>Side of pier of a German mount: 0 (east, looking west) when the hour angle is 0..12 h, else 1 (west).</summary>
         public int PierSide
@@ -176,7 +171,6 @@ namespace TheSkyStandIn
 
         private void EndSlew(string name)
         {
-            parked = false;
             targetName = name ?? "";
             slewEndUtc = asynchronous != 0 ? DateTime.UtcNow + AsyncSlewTime : DateTime.UtcNow;
         }

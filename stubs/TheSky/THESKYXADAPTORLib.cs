@@ -10,37 +10,9 @@ using TheSkyStandIn;
 namespace THESKYXADAPTORLib
 {
     /// <summary>TheSkyX's telescope, same members as TheSky6's plus a default indexer.</summary>
-    public class RASCOMTele
+    public class RASCOMTele : TheSkyRASCOMTele
     {
-        private readonly SimulatedPlanetarium host = SimulatedPlanetarium.TheSkyX;
-        private double ra, dec, alt, az;
-
-        public void Connect() { host.Connect(); }
-        public void Disconnect() { host.Disconnect(); }
-        public int IsConnected { get { return host.IsConnected ? 1 : 0; } }
-
-        public void GetRaDec() { host.GetRaDec(out ra, out dec); }
-        public void GetAzAlt() { host.GetAzAlt(out az, out alt); }
-        public double dRA { get { return ra; } }
-        public double dDec { get { return dec; } }
-        public double dAz { get { return az; } }
-        public double dAlt { get { return alt; } }
-
-        public int Asynchronous { get { return host.Asynchronous; } set { host.Asynchronous = value; } }
-        public int IsSlewComplete { get { return host.IsSlewComplete ? 1 : 0; } }
-        public void SlewToRaDec(double dRa, double dDec, string strTargetName) { host.SlewToRaDec(dRa, dDec, strTargetName); }
-        public void SlewToAzAlt(double dAz, double dAlt, string strTargetName) { host.SlewToAzAlt(dAz, dAlt, strTargetName); }
-        public void Park() { host.Park(); }
-        public void FindHome() { host.FindHome(); }
-
-        public int IsTracking { get { return host.IsTracking ? 1 : 0; } }
-        /// <summary>Turns tracking on (nonzero) or off (0). The rate arguments are accepted and not simulated.</summary>
-        public void SetTracking(int lOn, int lIgnoreRates, double dRaRate, double dDecRate) { host.SetTracking(lOn != 0); }
-
-        public DateTime UTCDate { get { return host.UtcDate; } set { host.UtcDate = value; } }
-
-        /// <summary>The real program shows its telescope setup window; the stand-in has none.</summary>
-        public void SetupDialog() { }
+        public RASCOMTele() : base(SimulatedPlanetarium.TheSkyX) { }
 
         /// <summary>
         /// Telescope query by number, as the driver reads it: <c>m_Telescope(11, "")</c> is the side of pier

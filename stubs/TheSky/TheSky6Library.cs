@@ -24,10 +24,10 @@ namespace TheSky6Library
         skObjInfoProp_NAME1 = 0,
     }
 
-    /// <summary>The telescope of TheSky6. Integer flags follow COM: 0 false, nonzero true.</summary>
+    /// <summary>The telescope of TheSky6 (and the base of TheSkyX's). Integer flags follow COM: 0 false, nonzero true.</summary>
     public class TheSkyRASCOMTele
     {
-        private readonly SimulatedPlanetarium host;
+        internal readonly SimulatedPlanetarium host;
         private double ra, dec, alt, az;
 
         public TheSkyRASCOMTele() : this(SimulatedPlanetarium.TheSky6) { }

@@ -8,11 +8,9 @@
  *  - "key = value": blanks around key and value are dropped, and one pair of matching quotes ('' or "")
  *    around the value; lines starting with ';' are comments; CR LF or LF line ends; a UTF-8 BOM is skipped;
  *  - key absent (or file missing): lpDefault is returned (NULL = ""), without its trailing blanks;
- *  - lpApplicationName NULL: all section names, lpKeyName NULL: all key names of the section, each ended
- *    by NUL with one more NUL at the end;
+ *  - the driver always names a section and a key;
  *  - the result is copied into lpReturnedString (nSize bytes, always NUL-terminated); the return value
- *    is the number of characters copied without the terminating NUL, or nSize-1 when a single value was
- *    cut short, or nSize-2 when a list was cut short (as Windows defines it);
+ *    is the number of characters copied without the terminating NUL, or nSize-1 when the value was cut short;
  *  - the file is opened as given; if it is not found there, backslashes are turned into '/', then a
  *    drive letter ("C:") is dropped, then each path component is matched case-insensitively.
  */
@@ -106,36 +104,6 @@ static char *trim(char *s, char *end)   /* trims [s, end) in place, returns star
     return s;
 }
 
-/* Output buffer helpers. */
-typedef struct { char *buf; unsigned size, pos; int truncated; } out_t;
-
-/* Append one list item followed by NUL; on overflow cut it and end the list with two NULs. */
-static void list_add(out_t *o, const char *item)
-{
-    if (o->truncated) return;
-    size_t len = strlen(item);
-    if (o->size < 2) { o->truncated = 1; return; }
-    if (o->pos + len + 1 > o->size - 1) {                 /* keep room for the final NUL */
-        unsigned room = o->size - 2 - o->pos;
-        memcpy(o->buf + o->pos, item, room);
-        o->buf[o->size - 2] = '\0';
-        o->buf[o->size - 1] = '\0';
-        o->pos = o->size - 2;
-        o->truncated = 1;
-        return;
-    }
-    memcpy(o->buf + o->pos, item, len + 1);
-    o->pos += len + 1;
-}
-
-static unsigned list_end(out_t *o)
-{
-    if (o->truncated) return o->size < 2 ? 0 : o->size - 2;
-    o->buf[o->pos] = '\0';                                  /* second NUL (or the only one if empty) */
-    if (o->pos == 0 && o->size > 1) o->buf[1] = '\0';
-    return o->pos;
-}
-
 static unsigned copy_value(char *buf, unsigned size, const char *value)
 {
     size_t len = strlen(value);
@@ -152,7 +120,6 @@ EXPORT unsigned int GetPrivateProfileStringA(const char *lpAppName, const char *
 
     size_t len = 0;
     char *text = load_ini(lpFileName, &len);
-    out_t out = { lpReturnedString, nSize, 0, 0 };
     const char *found = NULL;
     int in_section = 0;
 
@@ -167,14 +134,12 @@ EXPORT unsigned int GetPrivateProfileStringA(const char *lpAppName, const char *
         if (*line == '[') {
             char *close = strchr(line, ']');
             char *name = trim(line + 1, close ? close : line + strlen(line));
-            if (!lpAppName) { list_add(&out, name); in_section = 0; }
-            else in_section = strcasecmp(name, lpAppName) == 0;
+            in_section = strcasecmp(name, lpAppName) == 0;
             continue;
         }
-        if (!lpAppName || !in_section) continue;
+        if (!in_section) continue;
         char *eq = strchr(line, '=');
         char *key = trim(line, eq ? eq : line + strlen(line));
-        if (!lpKeyName) { list_add(&out, key); continue; }
         if (strcasecmp(key, lpKeyName) != 0) continue;
         char *value = eq ? trim(eq + 1, eq + 1 + strlen(eq + 1)) : key + strlen(key);
         size_t vlen = strlen(value);
@@ -186,8 +151,7 @@ EXPORT unsigned int GetPrivateProfileStringA(const char *lpAppName, const char *
     }
 
     unsigned result;
-    if (!lpAppName || !lpKeyName) result = list_end(&out);
-    else if (found) result = copy_value(lpReturnedString, nSize, found);
+    if (found) result = copy_value(lpReturnedString, nSize, found);
     else {
         /* Default without its trailing blanks. */
         const char *def = lpDefault ? lpDefault : "";
