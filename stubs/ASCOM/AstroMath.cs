@@ -30,8 +30,9 @@ namespace ASCOM
         internal const double Rad = Math.PI / 180.0;
         internal const double J2000 = 2451545.0;
 
-        internal static double Range360(double x) { x %= 360.0; return x < 0 ? x + 360.0 : x; }
-        internal static double Range24(double x) { x %= 24.0; return x < 0 ? x + 24.0 : x; }
+        // A tiny negative value plus the range rounds to the range itself, so the sum is taken modulo again.
+        internal static double Range360(double x) { x %= 360.0; return x < 0 ? (x + 360.0) % 360.0 : x; }
+        internal static double Range24(double x) { x %= 24.0; return x < 0 ? (x + 24.0) % 24.0 : x; }
         static double Sin(double deg) { return Math.Sin(deg * Rad); }
         static double Cos(double deg) { return Math.Cos(deg * Rad); }
 

@@ -217,8 +217,8 @@ namespace TheSkyStandIn
 
         private static double Rad(double deg) { return deg * Math.PI / 180.0; }
         private static double Deg(double rad) { return rad * 180.0 / Math.PI; }
-        private static double Norm24(double h) { h %= 24.0; return h < 0 ? h + 24.0 : h; }
-        // A tiny negative angle plus 360 rounds to 360 itself, so the sum is taken modulo 360 again.
+        // A tiny negative value plus the range rounds to the range itself, so the sum is taken modulo again.
+        private static double Norm24(double h) { h %= 24.0; return h < 0 ? (h + 24.0) % 24.0 : h; }
         private static double Norm360(double a) { a %= 360.0; return a < 0 ? (a + 360.0) % 360.0 : a; }
     }
 }
