@@ -21,8 +21,6 @@ Public Class DomeMap
         ClientSize = New Size(340, 118)
         FormBorderStyle = FormBorderStyle.FixedToolWindow
         Controls.AddRange(New Control() {Label_Scope, Label_Dome, Label_Triangle, Button_Load, Button_Generate, Button_Save})
-        Get_Current_Scope_Position()
-        Calculate_Dome_Position()
     End Sub
 
     ''' <summary>Shows the window for the telescope position of now.</summary>
