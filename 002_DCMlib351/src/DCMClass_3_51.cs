@@ -738,9 +738,11 @@ namespace DCMlib_3_51
                         if ((error == (uint)e.FT_IO_ERROR) || (error == (uint)e.FT_DEVICE_NOT_OPENED) || (error == (uint)e.FT_INVALID_HANDLE))
                         {                            
                             // ReOpenDevice overwrites error with the reopen result. If the card is
-                            // back, this attempt is logged as NO_ERROR and the next pass sends the
-                            // command again.
-                            ReOpenDevice(ref error);                            
+                            // back, the write error is kept, so this attempt still counts as failed
+                            // and the next pass sends the command again.
+                            uint write_error = error;
+                            if (ReOpenDevice(ref error))
+                                error = write_error;
                             WriteToLogWarning(((c)Command).ToString("F"), (uint)e.CARD_REOPEN);
                         }
                     }
@@ -793,7 +795,9 @@ namespace DCMlib_3_51
                     {
                         if ((error == (uint)e.FT_IO_ERROR) || (error == (uint)e.FT_DEVICE_NOT_OPENED) || (error == (uint)e.FT_INVALID_HANDLE))
                         {                            
-                            ReOpenDevice(ref error);                            
+                            uint write_error = error;
+                            if (ReOpenDevice(ref error))
+                                error = write_error;
                             WriteToLogWarning(((c)Command).ToString("F"), (uint)e.CARD_REOPEN);
                         }
                     }
@@ -846,7 +850,9 @@ namespace DCMlib_3_51
                     {
                         if ((error == (uint)e.FT_IO_ERROR) || (error == (uint)e.FT_DEVICE_NOT_OPENED) || (error == (uint)e.FT_INVALID_HANDLE))
                         {                            
-                            ReOpenDevice(ref error);                            
+                            uint write_error = error;
+                            if (ReOpenDevice(ref error))
+                                error = write_error;
                             WriteToLogWarning(((c)Command).ToString("F"), (uint)e.CARD_REOPEN);
                         }
                     }
@@ -900,7 +906,9 @@ namespace DCMlib_3_51
                     {
                         if ((error == (uint)e.FT_IO_ERROR) || (error == (uint)e.FT_DEVICE_NOT_OPENED) || (error == (uint)e.FT_INVALID_HANDLE))
                         {                            
-                            ReOpenDevice(ref error);                            
+                            uint write_error = error;
+                            if (ReOpenDevice(ref error))
+                                error = write_error;
                             WriteToLogWarning(((c)Command).ToString("F"), (uint)e.CARD_REOPEN);
                         }
                     }
