@@ -292,13 +292,13 @@ namespace DomeMapPoint_Org
 
 			if(isOpositeMode)
 			{
-				size = n_oposite;
+				size = c_oposite.val;
 				points = new Point[n_oposite];
 				points = points_original_oposite;
 			}
 			else
 			{
-				size = n_normal;
+				size = c_normal.val;
 				points = new Point[n_normal];
 				points = points_original_normal;
 			}
@@ -339,15 +339,15 @@ namespace DomeMapPoint_Org
 			
 			// Sorts by ascending distance. The triangle search then tries the nearest points
 			// first, always keeping the nearest one as vertex i1.
-			Array.Sort<Point>(points,new PointComparer());
+			Array.Sort<Point>(points,0,size,new PointComparer());
 			
 			i1 = 0; i2 = 1; i3 = 2;
   			
 			bool isout1 = false, isout2 = false;
-			while(contains(points[i1],points[i2],points[i3],result_point) == 0 && !isout2)
+			while(!isout2 && contains(points[i1],points[i2],points[i3],result_point) == 0)
 			{
 				isout1 = false;
-				while(contains(points[i1],points[i2],points[i3],result_point) == 0 && !isout1)
+				while(!isout1 && contains(points[i1],points[i2],points[i3],result_point) == 0)
 				{
 					// Skips the index held by i2 so the triangle never repeats a vertex.
 					i3 = (i3 + 1 == i2) ? i3 + 2 : i3 + 1;
@@ -356,7 +356,7 @@ namespace DomeMapPoint_Org
 					if(i3 >= size || points[i3].distance > radius)
 						isout1 = true;
 				}
-				if(contains(points[i1],points[i2],points[i3],result_point) == 1)
+				if(i3 < size && contains(points[i1],points[i2],points[i3],result_point) == 1)
 					break;
 				// Moves to the next second vertex and restarts the third-vertex scan.
 				i2++; i3 = 1;

@@ -41,6 +41,26 @@ public class DomeMapPointTests
     }
 
     [Fact]
+    public void PositionWithNoTriangleAroundIt_IsACalculationProblem()
+    {
+        var p = Map().calculate(false, 30, 10, 0.5, 1000);
+        Assert.Equal(-1, p.D_az);
+        Assert.Equal(-1, p.D_alt);
+    }
+
+    // The driver reserves room from its point counts, which can exceed the points it then adds.
+    [Fact]
+    public void UnfilledReservedRoom_IsNoMappedPoint()
+    {
+        var map = new DomeMapPoint_Dll();
+        map.init(4, 0);
+        map.addPoint(false, 10, 20, 15, 20);
+        map.addPoint(false, 50, 20, 55, 20);
+        map.addPoint(false, 30, 60, 35, 60);
+        Assert.Equal(-1, map.calculate(false, 0.2, 0.2, 0.5, 100).D_az);
+    }
+
+    [Fact]
     public void EmptyOrClosedMap_IsACalculationProblem()
     {
         var map = Map();
