@@ -284,7 +284,7 @@ Public Class MiveViaCard_Simulator
     End Property
 
     ''' <summary>
-    ''' MiveViaMain.7.vb expects exactly "1" and "1" from the simulator.
+    ''' MiveViaMain.FormLoadClose.vb expects exactly "1" and "1" from the simulator.
     ''' </summary>
     Public ReadOnly Property CardVersionFirmware() As String
         Get

@@ -1,6 +1,6 @@
 // Stand-in written for this project (not the planetarium makers' code): a plain console program standing
 // for the TCP server of the planetarium Cartes du Ciel, as far as the driver's Telescope_CdC
-// (003_ASCOMSolraVex/src/Class_Telescope.2.vb) uses it. It listens on 127.0.0.1, greets each connection
+// (003_ASCOMSolraVex/src/Telescope_CdC.vb) uses it. It listens on 127.0.0.1, greets each connection
 // with one line and answers each command line with one line, from a telescope position and an observatory
 // kept in memory:
 //   GETSCOPERADEC          -> "HHhMMmSS.Ss +DDdMMmSSs"  e.g. "05h35m17.3s -05d23m28s" (RA, one space, Dec)

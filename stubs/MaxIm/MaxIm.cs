@@ -1,5 +1,5 @@
 // Stand-in written for this project (not the camera program makers' code) for the automation objects of
-// the camera program MaxIm DL, with the members the driver calls (MiveViaMain.4.vb, MiveViaMain.5.vb):
+// the camera program MaxIm DL, with the members the driver calls (MiveViaMain.FtpHtmlTemplate.vb, MiveViaMain.BackgroundWorkers.vb):
 //   CreateObject("MaxIm.Application")  -> MaxIm.Application  (Documents, CurrentDocument)
 //   CreateObject("MaxIm.CCDCamera")    -> MaxIm.CCDCamera, a SharedResources.CameraHelper
 //                                         (LinkEnabled, Filter, FilterNames, Temperature, CameraStatus)

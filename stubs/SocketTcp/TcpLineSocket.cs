@@ -1,5 +1,5 @@
 // Stand-in written for this project (not the makers' code) for the COM object with ProgId "Socket.TCP"
-// that Telescope_CdC (003_ASCOMSolraVex/src/Class_Telescope.2.vb) creates with CreateObject and uses
+// that Telescope_CdC (003_ASCOMSolraVex/src/Telescope_CdC.vb) creates with CreateObject and uses
 // late-bound: Host = "localhost:port", open(), getline(), sendline(text), Close(). It is a working
 // line-oriented TCP client over the framework's TcpClient. Member names keep the callers' spelling.
 using System;
