@@ -1,7 +1,7 @@
 using DomeMapPoint_Org;
 using Xunit;
 
-// L3: DomeMapPoint_Dll turns a telescope Az/Alt into a dome Az/Alt from a map of points.
+// DomeMapPoint_Dll turns a telescope Az/Alt into a dome Az/Alt from a map of points.
 public class DomeMapPointTests
 {
     // Three mapped pairs where the dome leads the telescope by 5 degrees of azimuth.

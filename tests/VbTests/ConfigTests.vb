@@ -40,7 +40,7 @@ Public Module ConfigSteps
     End Function
 End Module
 
-''' <summary>M11: the Config dialog saves the settings, saves and loads them as a file, restores a card type's defaults.</summary>
+''' <summary>The Config dialog saves the settings, saves and loads them as a file, restores a card type's defaults.</summary>
 <Collection("Driver")>
 Public Class ConfigTests
     Private ReadOnly Driver As DriverFixture
@@ -140,7 +140,7 @@ Public Class ConfigTests
     End Sub
 End Class
 
-''' <summary>M13: Help menu items reach the desktop's opener; Check Updates sees a newer version and starts the updater.</summary>
+''' <summary>Help menu items reach the desktop's opener; Check Updates sees a newer version and starts the updater.</summary>
 <Collection("Driver")>
 Public Class HelpMenuTests
     Private ReadOnly Driver As DriverFixture

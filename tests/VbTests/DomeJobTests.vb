@@ -60,7 +60,7 @@ Public Module DomeSteps
     End Function
 End Module
 
-''' <summary>M2, M3: GoTo an azimuth typed into the main window, shutter 1 open and close, on the Simulator card.</summary>
+''' <summary>GoTo an azimuth typed into the main window, shutter 1 open and close, on the Simulator card.</summary>
 <Collection("Driver")>
 Public Class DomeJobTests
     Private ReadOnly Driver As DriverFixture
@@ -81,7 +81,7 @@ Public Class DomeJobTests
     End Sub
 End Class
 
-''' <summary>M4, M5, H1, H2 and the rules they rest on, on the Simulator card.</summary>
+''' <summary>Relays, sky tracking, the Dome and Switch drivers by ProgId, the rotate range and a card type without driver, on the Simulator card.</summary>
 <Collection("Driver")>
 Public Class DomeDriverTests
     Private ReadOnly Driver As DriverFixture
@@ -181,7 +181,7 @@ Public Class DomeDriverTests
 End Class
 
 ''' <summary>
-''' M16, L1, L2: the same jobs on the USB cards, through the card libraries DCMClass_3_51 (v2.1 f3.6, v2.0 f3.2) and
+''' The same jobs on the USB cards, through the card libraries DCMClass_3_51 (v2.1 f3.6, v2.0 f3.2) and
 ''' DCMClass_2_0 (v2.0 f2.9) and the device stand-in: the card is chosen in the settings and the Restart
 ''' USB Card button connects it; the stand-in reports the firmware set in MIVEVIA_CARD_FIRMWARE.
 ''' </summary>

@@ -1,6 +1,6 @@
 Imports ASCOM.SolraVex
 
-''' <summary>M8, M9, M12, M14 in the running driver, on the Simulator card.</summary>
+''' <summary>Scripts, internal sensors, map points and logs in the running driver, on the Simulator card.</summary>
 <Collection("Driver")>
 Public Class DriverFeatureTests
     Private ReadOnly Driver As DriverFixture
@@ -130,7 +130,7 @@ Public Class DriverFeatureTests
 End Class
 
 ''' <summary>
-''' M8: the daily scheduler, in a driver whose clock is early afternoon (a time zone chosen for that) at
+''' The daily scheduler, in a driver whose clock is early afternoon (a time zone chosen for that) at
 ''' a site on the equator where that zone's noon is the Sun's: the Sun has risen and not yet set.
 ''' </summary>
 Public Class DailySchedulerTests
@@ -171,7 +171,7 @@ Public Class DailySchedulerTests
     End Sub
 End Class
 
-''' <summary>M15: the safety checks on the driver's own paths, on the Simulator card.</summary>
+''' <summary>The safety checks on the driver's own paths, on the Simulator card.</summary>
 <Collection("Driver")>
 Public Class SafetyTests
     Private ReadOnly Driver As DriverFixture

@@ -1,6 +1,6 @@
 Imports ASCOM.SolraVex
 
-''' <summary>M1: the driver starts on the Simulator card with its workers running, and closes cleanly.</summary>
+''' <summary>The driver starts on the Simulator card with its workers running, and closes cleanly.</summary>
 <Collection("Driver")>
 Public Class DriverStartTests
     Private ReadOnly Driver As DriverFixture

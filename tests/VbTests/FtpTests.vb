@@ -1,7 +1,7 @@
 Imports ASCOM.SolraVex
 
 ''' <summary>
-''' M10: the FTP worker's jobs against pyftpdlib on this machine (the address setting carries its port and
+''' The FTP worker's jobs against pyftpdlib on this machine (the address setting carries its port and
 ''' folder), and the internet check against a local HTTP server and a closed port.
 ''' </summary>
 <Collection("Driver")>

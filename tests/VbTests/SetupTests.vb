@@ -36,7 +36,7 @@ Public Module WizardSteps
     End Function
 End Module
 
-''' <summary>S1-S6: the setup wizard in a process of its own, with the driver registered in a fresh profile store.</summary>
+''' <summary>The setup wizard in a process of its own, with the driver registered in a fresh profile store.</summary>
 Public Class SetupTests
 
     Private Shared Function Navigate(nothing_ As Object) As Object

@@ -1,7 +1,7 @@
 Imports ASCOM.SolraVex
 
 ''' <summary>
-''' M6: the telescope link of each type from the main window, against its stand-in (ASCOM.StandIn.Telescope,
+''' The telescope link of each type from the main window, against its stand-in (ASCOM.StandIn.Telescope,
 ''' the TheSky stand-ins, the CdC server stand-in over Socket.TCP, an INI status file read through
 ''' libkernel32.so), and the dome following the telescope.
 ''' </summary>
