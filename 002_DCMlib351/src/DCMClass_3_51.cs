@@ -481,7 +481,6 @@ namespace DCMlib_3_51
             // The result is ignored here. A stale queue must not turn a new command into a
             // failure.
             ClearQueue(CurFTHandle);
-            recvat = 0;
 
             byte[] buf = new byte[size];          //Array for whole packet
 
@@ -1109,11 +1108,7 @@ namespace DCMlib_3_51
             {
                 if (CurFTHandle != 0)
                 {
-                    bool ft_err;
-
-                    ft_err = ConnectionTest(ref Error);
-
-                    return ft_err;
+                    return ConnectionTest(ref Error);
                 }
 
                 return false;

@@ -870,7 +870,6 @@ Public Class CardIo
     'Shutter_2_StateTxt
     Public ReadOnly Property Shutter_2_StateTxt() As String
         Get
-            Dim ret As String = ""
             Return Card.Shutter_2_StateTxt
         End Get
     End Property

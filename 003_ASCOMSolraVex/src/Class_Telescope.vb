@@ -383,7 +383,6 @@ Public Class Class_Telescope
     Public ReadOnly Property m_SideOfPier() As PierSide
         Get
             Dim tmp As PartsOfTheSky
-            tmp = PartsOfTheSky.PartUnknown
             tmp = CType(PartOfTheSky, PartsOfTheSky)
             m_SideOfPier = PierSide.pierUnknown
             ' Without the diagram setting, parts B and D map to west and A and C to east;
@@ -905,7 +904,7 @@ Public Class Class_Telescope
 
     ReadOnly Property HourAngle() As Double
         Get
-            HourAngle = CDbl(Local_HourAngle)
+            HourAngle = Local_HourAngle
         End Get
     End Property
 
@@ -953,8 +952,7 @@ Public Class Class_Telescope
         ' 22h give -20h, which is -300 degrees. Adding 2π below brings it to 60 degrees, that is
         ' 4h.
         Dim local_st As Double = ra - TelescopeRa
-        Dim tmp As Object = hrdeg(local_st)
-        TelescopeHourAngleInRadians = degrad(CDbl(tmp))
+        TelescopeHourAngleInRadians = degrad(hrdeg(local_st))
         ' These two steps keep the result in (-π, π], so positive is one side of the meridian and
         ' negative the other.
         If TelescopeHourAngleInRadians < 0 Then

@@ -159,9 +159,7 @@ Partial Public Class Config
     ''' changes.
     ''' </summary>
     Private Sub Daily_Script_Display_Planet_Value()
-        Dim m_planet As Planet_Struct
-        m_planet = New Planet_Struct
-        m_planet = Get_Planet(Def_Daily_Object_Selector.Text)
+        Dim m_planet As Planet_Struct = Get_Planet(Def_Daily_Object_Selector.Text)
         Calculate_Current_Sun_Moon_Position(m_planet, Now())
         ' Rise, set and RA are formatted as hours; altitude, azimuth and declination are formatted
         ' as degrees.

@@ -171,7 +171,7 @@ Partial Public Class Config
                 Case "System.Long"
                   myNewValue = CLng(My_CDbl(myControl.Text))
                 Case "System.Double"
-                  myNewValue = CDbl(My_CDbl(myControl.Text))
+                  myNewValue = My_CDbl(myControl.Text)
                 Case "System.Date"
                   myNewValue = CDate(myControl.Text)
                 Case "System.Boolean"

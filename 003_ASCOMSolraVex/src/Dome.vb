@@ -378,7 +378,6 @@ Public Class Dome
         myDome.log.AddToASCOMLog("Sub", "SetupDialog", "None")
         ' The main form is read without a check for Nothing, so it must exist before this is
         ' called.
-        Dim DoOne As Boolean = myDome.MiveViaMainForm.loaded
         ' This polls once a second with no timeout until the main form has finished loading.
         While (myDome.MiveViaMainForm.loaded = False)
             Dome_TopLevel_Command.Pause_Soft(1000)

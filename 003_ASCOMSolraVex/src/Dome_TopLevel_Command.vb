@@ -72,8 +72,7 @@ Module Dome_TopLevel_Command
     End Enum
 
     Sub Form_Location_Point_Save(ByVal Form As System.Windows.Forms.Form, ByVal FormNameId As FormNameId)
-        Dim LocationPoint = New Point
-        LocationPoint = Form.Location
+        Dim LocationPoint As Point = Form.Location
 
         ' Coordinates outside 0 to 32000, such as a minimized window's -32000, are not stored. The
         ' previous saved position is kept, but settings are still saved.
@@ -125,8 +124,7 @@ Module Dome_TopLevel_Command
     End Function
 
     Sub Form_Location_Point_Set(ByVal Form As System.Windows.Forms.Form, ByVal FormNameId As FormNameId)
-        Dim LocationPoint = New Point
-        LocationPoint = Form_Location_Point_Get(FormNameId)
+        Dim LocationPoint As Point = Form_Location_Point_Get(FormNameId)
         Form.Location = LocationPoint
     End Sub
 
@@ -1012,8 +1010,7 @@ Module Dome_TopLevel_Command
         AnglePerTimer = LoopTimer * SecOfDayAngle
         Dim NewTime As DateTime = Now
 
-        Dim elapsedSpan = New TimeSpan
-        elapsedSpan = NewTime.Subtract(SkySyncOldTime)
+        Dim elapsedSpan As TimeSpan = NewTime.Subtract(SkySyncOldTime)
         ' A step is taken only after more than 6 s. The target then advances by one fixed step: 6
         ' x 360 / 86400 = 0.025 degree. This is the same however long the actual gap was.
         If (elapsedSpan.TotalSeconds > LoopTimer) Then
@@ -2377,8 +2374,6 @@ Module Dome_TopLevel_Command
         Dim HH_MM_Now As String
         Dim Start_Time As Double = 0
         Dim Finish_Time As Double = 0
-        Dim Start_Offset As String = My.Settings.Def_Daily_Start_On_Object_Rise_Offset
-        Dim Finish_Offset As String = My.Settings.Def_Daily_Start_On_Object_Rise_Offset
 
         ' Onli for one time calculation on program start each day
         If Old_Day_Number <> Now.DayOfYear Then
@@ -2568,7 +2563,6 @@ Module Dome_TopLevel_Command
         'Must calculate for a 24 hour period of local time - ensuring that the start and
         'end instants are noon LOCAL time - not UTC. 
         astroUtils = New ASCOM.Astrometry.AstroUtils.AstroUtils
-        MoonRiseSetTimes = New ArrayList()
 
         'Need Data for local day day, month, year in order to calculate the dates for
         'moonrise and moonset that lie within the local times the user specified.

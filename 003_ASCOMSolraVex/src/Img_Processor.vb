@@ -193,8 +193,6 @@ Module Img_Processor
             gr.DrawImage(img, 0, 0, thWidth, thHeight) ' resized
         End If
 
-        thCaption = thCaption
-
         If thCaption <> "" Then
 
             strFont = New Font("Tahoma", 8, FontStyle.Bold)

@@ -190,7 +190,7 @@ Public Class MiveViaCard_v20
                     Return Inp11
 
                 Case CardIo.TInpRole.PowerFailure               'c, //PowerFailure
-                    Return CType(Inp12, CheckState)
+                    Return Inp12
 
                 Case CardIo.TInpRole.FreeInput                  'd, //Free input
                     Return Inp13
@@ -636,8 +636,8 @@ Public Class MiveViaCard_v20
             ' Configuration only runs after a clean open. If the open fails, the card stays
             ' unconfigured and CardHandler keeps whatever OpenDevices returned.
             If myDome.CardError.ErrorNum = 0 Then
-                Card.SetCounterMaxExt(CardHandler, CInt(My.Settings.Def_DomeAzCounter_Max), myDome.CardError.ErrorNum)
-                Card.SetCounterMinExt(CardHandler, CInt(My.Settings.Def_DomeAzCounter_Min), myDome.CardError.ErrorNum)
+                Card.SetCounterMaxExt(CardHandler, My.Settings.Def_DomeAzCounter_Max, myDome.CardError.ErrorNum)
+                Card.SetCounterMinExt(CardHandler, My.Settings.Def_DomeAzCounter_Min, myDome.CardError.ErrorNum)
                 Card.SetImpPerTurn(CardHandler, CUInt(My.Settings.Def_DomeAzCounterFor360), myDome.CardError.ErrorNum)
                 ' The stop pause setting is divided by 4 before it is sent; for example, 2000
                 ' becomes 500.
@@ -2298,9 +2298,9 @@ Public Class MiveViaCard_v20
 
 
         'read it from card
-        My.Settings.Def_Temp_In_Treshold = CType(Card.GetTherm1Val(CardHandler, myDome.CardError.ErrorNum), Single)
-        My.Settings.Def_Temp_Out_Treshold = CType(Card.GetTherm2Val(CardHandler, myDome.CardError.ErrorNum), Single)
-        My.Settings.Def_Temp_Hum_Treshold = CType(Card.GetTherm3Val(CardHandler, myDome.CardError.ErrorNum), Single)
+        My.Settings.Def_Temp_In_Treshold = Card.GetTherm1Val(CardHandler, myDome.CardError.ErrorNum)
+        My.Settings.Def_Temp_Out_Treshold = Card.GetTherm2Val(CardHandler, myDome.CardError.ErrorNum)
+        My.Settings.Def_Temp_Hum_Treshold = Card.GetTherm3Val(CardHandler, myDome.CardError.ErrorNum)
 
         My.Settings.Def_Temp_In_ActiveRelay1 = Thermostate_RelayNumber_To_RelayName(Card.GetTherm1out1(CardHandler, myDome.CardError.ErrorNum))
         My.Settings.Def_Temp_Out_ActiveRelay1 = Thermostate_RelayNumber_To_RelayName(Card.GetTherm2out1(CardHandler, myDome.CardError.ErrorNum))
@@ -2314,9 +2314,9 @@ Public Class MiveViaCard_v20
         My.Settings.Def_Temp_Out_Active_If_Biger_Lower = Thermostate_Mode_To_HeatingMode(Card.GetTherm2mode(CardHandler, myDome.CardError.ErrorNum))
         My.Settings.Def_Temp_Hum_Active_If_Biger_Lower = Thermostate_Mode_To_HeatingMode(Card.GetTherm3mode(CardHandler, myDome.CardError.ErrorNum))
 
-        My.Settings.Def_Temp_In_Hist = CType(Card.GetTherm1Hist(CardHandler, myDome.CardError.ErrorNum), Single)
-        My.Settings.Def_Temp_Out_Hist = CType(Card.GetTherm2Hist(CardHandler, myDome.CardError.ErrorNum), Single)
-        My.Settings.Def_Temp_Hum_Hist = CType(Card.GetTherm3Hist(CardHandler, myDome.CardError.ErrorNum), Single)
+        My.Settings.Def_Temp_In_Hist = Card.GetTherm1Hist(CardHandler, myDome.CardError.ErrorNum)
+        My.Settings.Def_Temp_Out_Hist = Card.GetTherm2Hist(CardHandler, myDome.CardError.ErrorNum)
+        My.Settings.Def_Temp_Hum_Hist = Card.GetTherm3Hist(CardHandler, myDome.CardError.ErrorNum)
 
     End Sub
 

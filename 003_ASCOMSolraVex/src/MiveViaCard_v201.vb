@@ -1103,7 +1103,7 @@ Public Class MiveViaCard_v201
             End If
             ' Inp returns a CheckState used as a Boolean. Unchecked is False; Checked and
             ' Indeterminate are both True. The value is the cache from the last CardState_Current.
-            If Me.Inp(CType(CardIo.TInpRole.Shutter_1_Open, ASCOM.SolraVex.CardIo.TInpRole)) Then
+            If Me.Inp(CardIo.TInpRole.Shutter_1_Open) Then
                 'dont chenge my logic
                 m_Shutter_1_State = CardIo.TShutterState.ShutterIsOpen
             End If
@@ -1230,7 +1230,7 @@ Public Class MiveViaCard_v201
             If Me.Shutter_2_Stop Then
                 m_Shutter_2_State = CardIo.TShutterState.ShutterStop
             End If
-            If Me.Inp(CType(CardIo.TInpRole.Shutter_2_Open, ASCOM.SolraVex.CardIo.TInpRole)) Then
+            If Me.Inp(CardIo.TInpRole.Shutter_2_Open) Then
                 'dont chenge my logic
                 m_Shutter_2_State = CardIo.TShutterState.ShutterIsOpen
             End If
@@ -1826,7 +1826,7 @@ Public Class MiveViaCard_v201
 
         End Get
         Set(ByVal Value As Single)
-            Card.SetLowVoltageRotary(CType(Value, Single), myDome.CardError.ErrorNum)
+            Card.SetLowVoltageRotary(Value, myDome.CardError.ErrorNum)
 
         End Set
     End Property
@@ -1836,7 +1836,7 @@ Public Class MiveViaCard_v201
 
         End Get
         Set(ByVal Value As Single)
-            Card.SetLowVoltageMain(CType(Value, Single), myDome.CardError.ErrorNum)
+            Card.SetLowVoltageMain(Value, myDome.CardError.ErrorNum)
 
         End Set
     End Property

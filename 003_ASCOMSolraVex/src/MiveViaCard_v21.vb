@@ -139,7 +139,7 @@ Public Class MiveViaCard_v21
         Me.OutRole(CardIo.TOutRole.CCDOnOff) = CType(My.Settings.Def_Relays_Role_Number_06_CCD_On_Off, CardIo.TOutRole)
         Me.OutRole(CardIo.TOutRole.LightOnOff) = CType(My.Settings.Def_Relays_Role_Number_07_Light_On_Off, CardIo.TOutRole)
         Me.OutRole(CardIo.TOutRole.FanOnOff) = CType(My.Settings.Def_Relays_Role_Number_08_Fan_On_Off, CardIo.TOutRole)
-        Me.OutRole(CardIo.TOutRole.Rel1) = CType(CInt(My.Settings.Def_Relays_Role_Number_09_REL1), CardIo.TOutRole)
+        Me.OutRole(CardIo.TOutRole.Rel1) = CType(My.Settings.Def_Relays_Role_Number_09_REL1, CardIo.TOutRole)
         Me.OutRole(CardIo.TOutRole.Rel2) = CType(My.Settings.Def_Relays_Role_Number_10_REL2, CardIo.TOutRole)
         Me.OutRole(CardIo.TOutRole.Rel3) = CType(My.Settings.Def_Relays_Role_Number_11_REL3, CardIo.TOutRole)
         Me.OutRole(CardIo.TOutRole.Rel4) = CType(My.Settings.Def_Relays_Role_Number_12_REL4, CardIo.TOutRole)
@@ -224,9 +224,9 @@ Public Class MiveViaCard_v21
 
             If myDome.CardError.ErrorNum = 0 Then
 
-                Card.SetCounterMaxExt(CInt(My.Settings.Def_DomeAzCounter_Max), myDome.CardError.ErrorNum)
+                Card.SetCounterMaxExt(My.Settings.Def_DomeAzCounter_Max, myDome.CardError.ErrorNum)
 
-                Card.SetCounterMinExt(CInt(My.Settings.Def_DomeAzCounter_Min), myDome.CardError.ErrorNum)
+                Card.SetCounterMinExt(My.Settings.Def_DomeAzCounter_Min, myDome.CardError.ErrorNum)
 
 
                 Card.SetImpPerTurn(CUInt(My.Settings.Def_DomeAzCounterFor360) _

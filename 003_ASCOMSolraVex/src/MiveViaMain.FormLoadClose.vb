@@ -212,9 +212,7 @@ InitDefaultValue:
 #Region "Form Closes"
 
     Private Sub MiveVia_Main_Before_Close() Handles Me.FormClosing
-        Dim myLocation As New Point
-
-        myLocation = Me.Location
+        Dim myLocation As Point = Me.Location
         ' Only strictly positive coordinates are stored, so a minimized window's negative position
         ' is not saved; a window at exactly 0 or left of the primary screen is not saved either.
         If myLocation.X > 0 And myLocation.Y > 0 Then

@@ -59,7 +59,7 @@ Partial Public Class MiveViaMain
         Dim FtpServerPassword As String
         Dim FtpImgDirectoryOnLocalPC As String
 
-        FtpImgDirectoryOnLocalPC = CType(My.Computer.FileSystem.GetParentPath(My.Settings.Def_Ftp_Server_HTML_Template_FileName), String)
+        FtpImgDirectoryOnLocalPC = My.Computer.FileSystem.GetParentPath(My.Settings.Def_Ftp_Server_HTML_Template_FileName)
         If FtpImgDirectoryOnLocalPC = "" Then
             FtpImgDirectoryOnLocalPC = CurDir()
         End If

@@ -93,7 +93,6 @@ Partial Public Class MiveViaMain
         End If
 
         Dim tmpb As Integer
-        tmpb = 0
         ' This shifts the number 3 px left per extra character so it sits roughly centred on w.
         ' For example, "-360" has 4 characters, so tmpb is 9 and x is w - 14.
         tmpb = ((HomeRotate.ToString.Length) - 1) * 3

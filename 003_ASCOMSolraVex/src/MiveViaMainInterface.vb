@@ -358,12 +358,12 @@ Partial Public Class MiveViaMain
         Dim FormWidth As Integer
 
 
-        Dim Form_Height_Click_On_Small_Button As Integer = CInt(278)
-        Dim Form_Width_Click_On_Small_Button As Integer = CInt(235)
+        Dim Form_Height_Click_On_Small_Button As Integer = 278
+        Dim Form_Width_Click_On_Small_Button As Integer = 235
 
         'Read stored maximum form size
-        FormHeight = CInt(formMaxHeight)
-        FormWidth = CInt(formMaxWidth)
+        FormHeight = formMaxHeight
+        FormWidth = formMaxWidth
 
         Select Case FormSizeState
             Case 1
@@ -579,7 +579,6 @@ Partial Public Class MiveViaMain
         'ReCreate point for My_Dome_Image
         X2 = g.VisibleClipBounds.Width - 1
         Y1 = g.VisibleClipBounds.Height
-        Ly_Value = 0
 
         font = New Font("Arial", 7, FontStyle.Bold)
 

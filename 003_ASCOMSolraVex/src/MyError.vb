@@ -160,7 +160,6 @@ Public Class MyError
 
             Dim FileName As String
             Dim ToLog As String
-            FileName = ""
             If m_Error_Log_FileName = "" Then
                 m_Error_Log_FileName = GetErrorLogFileName()
             End If

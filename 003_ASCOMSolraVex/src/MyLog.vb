@@ -271,7 +271,6 @@ Public Class MyLog
                 If Not My.Settings.Def_Log_Enable Then Exit Function
 
                 Dim ToLog As String
-                ToLog = ""
                 FileName = GetLogFileName(FileName, myDome.DefaultProgramLogASCOMFileName)
                 TruncateLog(FileName)
                 ' Uses dashes and "| " separators, unlike the program log.

@@ -96,13 +96,10 @@ Public Class Telescope_CdC
     ''' </summary>
     Private Property CdC_Site_Info() As String
         Get
-            Dim reply As String = ""
             '
             '   Get info needed to display web page
             '
-            reply = Cdc_Command(m_CdC_Socket, "GETOBS", "")
-
-            Return reply
+            Return Cdc_Command(m_CdC_Socket, "GETOBS", "")
         End Get
         Set(ByVal value As String)
             Cdc_Command(m_CdC_Socket, "SETOBS", value)
@@ -113,8 +110,7 @@ Public Class Telescope_CdC
         m_errorInfo = Class_Telescope.ErrorInfo.noError
 
         Try
-            Dim CdC_Ra_Dec As String = ""
-            CdC_Ra_Dec = Cdc_Command(m_CdC_Socket, "GETSCOPERADEC", "")
+            Dim CdC_Ra_Dec As String = Cdc_Command(m_CdC_Socket, "GETSCOPERADEC", "")
             ' RA is everything before the first space and Dec is everything after it. For a
             ' 20-character reply with the space at index 9, ra is characters 0–8 and dec is the 10
             ' characters from index 10. An empty or space-free reply gives -1 here, so Substring
@@ -344,7 +340,7 @@ Public Class Telescope_CdC
 
     Public Property UTCDate() As Date
         Get
-            UTCDate = CDate(My.Computer.Clock.LocalTime)
+            UTCDate = My.Computer.Clock.LocalTime
         End Get
         Set(ByVal value As Date)
 

@@ -275,7 +275,7 @@ Public Class Telescope_FileSystem
 
     Public Property UTCDate() As Date
         Get
-            UTCDate = CDate(My.Computer.Clock.LocalTime)
+            UTCDate = My.Computer.Clock.LocalTime
         End Get
         Set(ByVal value As Date)
 

@@ -426,12 +426,10 @@ Public Class Telescope_TheSky6
         Set(ByVal value As Date)
             ' A failed set is shown in a message box and not rethrown, so callers cannot detect
             ' it.
-            Dim err As Exception
             Try
                 m_Telescope.UTCDate() = value
             Catch ex As Exception
-                err = ex
-                MsgBox("Set ASCOM Telescope Time Error-UTC: " & CStr(value) & vbCrLf & err.Message)
+                MsgBox("Set ASCOM Telescope Time Error-UTC: " & CStr(value) & vbCrLf & ex.Message)
             End Try
         End Set
     End Property
@@ -441,8 +439,6 @@ Public Class Telescope_TheSky6
     ''' </summary>
     Public Sub Site_Info_Get()
         Dim StarChart As TheSky6Library.StarChart
-        Dim g As Guid
-        g = New Guid("6C13E9AE-9ABA-4B84-ABC2-4F131274ADD7")
         StarChart = New TheSky6Library.StarChart
 
 
@@ -463,8 +459,6 @@ Public Class Telescope_TheSky6
     Public Sub Site_Info_Set(ByVal Site_Elevation As Object, ByVal Site_Longitude As Object,
                              ByVal Site_Latitude As Object)
         Dim StarChart As TheSky6Library.StarChart
-        Dim g As Guid
-        g = New Guid("6C13E9AE-9ABA-4B84-ABC2-4F131274ADD7")
         StarChart = New TheSky6Library.StarChart
 
         StarChart.Item(TheSky6Library.SkDocumentProperty.skDocProp_Latitude) = Site_Latitude
@@ -501,10 +495,8 @@ Public Class Telescope_TheSky6
 
         Get
             Dim m_ObjInfo As TheSky6Library.ObjectInformation
-            Dim g As Guid
             Dim outp As String = ""
 
-            g = New Guid("F3D9856F-D15A-489F-A2A6-258D3EC41D10")
             m_ObjInfo = New TheSky6Library.ObjectInformation
 
             ' Returns an empty string when the information object cannot be created.

@@ -909,7 +909,7 @@ Public Class Weather
     ''' </summary>
     Private Function ReadKeyValue(ByVal s As String, ByVal Key As String) As Object
         Dim pos1 As Integer = s.IndexOf(Key)
-        Dim pos2 As Integer = CInt(s.IndexOf("=", pos1) + 2)
+        Dim pos2 As Integer = s.IndexOf("=", pos1) + 2
         Dim pos3 As Integer = s.IndexOf(ControlChars.Cr, pos2)
         Dim sTemp As String = s.Substring(pos2, (pos3 - pos2))
         Return sTemp

@@ -299,7 +299,7 @@ End Enum
             ' The counter runs opposite to azimuth: each count is 360/Def_DomeAzCounterFor360
             ' degrees, measured back from a full turn and added to the home azimuth. Example: home
             ' 90, 1000 counts per turn, counter 250 gives 90 + 0.36 × 750 = 360, which wraps to 0.
-            GetDomeAzPosition = My.Settings.Def_DomeHomePosition + CDbl(360 / My.Settings.Def_DomeAzCounterFor360) * (My.Settings.Def_DomeAzCounterFor360 - DomeAzCounter)
+            GetDomeAzPosition = My.Settings.Def_DomeHomePosition + (360 / My.Settings.Def_DomeAzCounterFor360) * (My.Settings.Def_DomeAzCounterFor360 - DomeAzCounter)
             DomeAztException = System.Math.Truncate(GetDomeAzPosition / 360)
             If (GetDomeAzPosition >= 360) Then
                 GetDomeAzPosition = GetDomeAzPosition - (DomeAztException * 360)
@@ -319,7 +319,7 @@ End Enum
         ' dz and the home position cancel except for the rounding remainder of the home value, so
         ' the result is about -(360/N) × DomeRotateCounter. Example: home 90.4, N 1000, rotate
         ' counter 500 gives -180 + 0.4 = -179.6.
-        GetDomeRotateAngle = -1 * dz - 360 + My.Settings.Def_DomeHomePosition + CDbl(360 / My.Settings.Def_DomeAzCounterFor360) * (My.Settings.Def_DomeAzCounterFor360 - DomeRotateCounter)
+        GetDomeRotateAngle = -1 * dz - 360 + My.Settings.Def_DomeHomePosition + (360 / My.Settings.Def_DomeAzCounterFor360) * (My.Settings.Def_DomeAzCounterFor360 - DomeRotateCounter)
 
 
     End Function
@@ -467,12 +467,10 @@ End Enum
 
     End Function
     Function Get_Shutter_1_StatusTxt()
-        Get_Shutter_1_StatusTxt = ""
         Return card.Shutter_1_StateTxt
     End Function
 
     Function Get_Shutter_2_StatusTxt()
-        Get_Shutter_2_StatusTxt = ""
         Return card.Shutter_2_StateTxt
     End Function
 
@@ -995,8 +993,7 @@ End Enum
         If DomeGoToAz > 360 Then DomeGoToAz = DomeGoToAz - 360
         Direction = CardIo.TDomeState.DomeRotateCW
 
-        Dim NewDirection As Boolean = card.GoToAz_Cross_From_To_Limits(DomeAz, DomeGoToAz, Direction, 0, DeltaAzCounter)
-        Dome_GoToAz_Is_Cross_Limits = NewDirection
+        Dome_GoToAz_Is_Cross_Limits = card.GoToAz_Cross_From_To_Limits(DomeAz, DomeGoToAz, Direction, 0, DeltaAzCounter)
 
         Dome_GoToAz_Is_In_Range = card.GoToAz_In_Range(DomeAz, DomeGoToAz, Direction)
         Dome_GoToAz_Is_In_DerotateAngle = card.Derotate_Angle_In_Range(DomeAz, DomeGoToAz, Direction)
@@ -1027,8 +1024,7 @@ End Enum
         Direction = CardIo.TDomeState.DomeRotateCCW
 
 
-        Dim NewDirection As Boolean = card.GoToAz_Cross_From_To_Limits(DomeAz, DomeGoToAz, Direction, 0, DeltaAzCounter)
-        Dome_GoToAz_Is_Cross_Limits = NewDirection
+        Dome_GoToAz_Is_Cross_Limits = card.GoToAz_Cross_From_To_Limits(DomeAz, DomeGoToAz, Direction, 0, DeltaAzCounter)
 
         Dome_GoToAz_Is_In_Range = card.GoToAz_In_Range(DomeAz, DomeGoToAz, Direction)
         Dome_GoToAz_Is_In_DerotateAngle = card.Derotate_Angle_In_Range(DomeAz, DomeGoToAz, Direction)
@@ -1178,7 +1174,7 @@ End Enum
         If (homeSensor = True) And (waitForHomeSensor = 0) Then
             waitForHomeSensor = 1
             card.CardResetCounter(My.Settings.Def_Sensor_Role_Number_01_Az_Counter)
-            DomeAz = CDbl(My.Settings.Def_DomeHomePosition)
+            DomeAz = My.Settings.Def_DomeHomePosition
             DomeAzCounter = 0
             AzCounterOld = 0
             Exit Sub

@@ -554,7 +554,6 @@ namespace DCMlib_2_0
             uint Error = FT_OK;
             uint BytesToWrite = CByteNumber;
             uint BytesWritten = 0;
-            BytesWritten = 0;
 
             Byte[] Buffer = new byte[BytesToWrite];
 
@@ -3186,8 +3185,8 @@ namespace DCMlib_2_0
         {
             // The single setting byte is duplicated into both parameter slots, as in the other
             // one-byte set commands.
-            byte Buffer1 = (byte)data;
-            byte Buffer2 = (byte)data;
+            byte Buffer1 = data;
+            byte Buffer2 = data;
 
             int Iteration;
 
@@ -3214,8 +3213,8 @@ namespace DCMlib_2_0
         /// <param name="Error">Numer błędu.</param>
         public void PowerOnlyAtHome(int FTHandle, byte data, ref uint Error)
         {
-            byte Buffer1 = (byte)data;
-            byte Buffer2 = (byte)data;
+            byte Buffer1 = data;
+            byte Buffer2 = data;
 
             int Iteration;
 
@@ -3288,7 +3287,7 @@ namespace DCMlib_2_0
                     Error = Read((uint)FTHandle, ref Buffer);
                     if (Error == FT_OK)
                     {
-                        Data = (byte)Buffer[0];
+                        Data = Buffer[0];
                     }
                 }
                 Iteration--;
@@ -3356,7 +3355,7 @@ namespace DCMlib_2_0
                     Error = Read((uint)FTHandle, ref Buffer);
                     if (Error == FT_OK)
                     {
-                        Data = (byte)Buffer[0];
+                        Data = Buffer[0];
                     }
                 }
                 Iteration--;
@@ -3425,7 +3424,7 @@ namespace DCMlib_2_0
                     Error = Read((uint)FTHandle, ref Buffer);
                     if (Error == FT_OK)
                     {
-                        Data = (byte)Buffer[0];
+                        Data = Buffer[0];
                     }
                 }
                 Iteration--;

@@ -285,7 +285,6 @@ namespace DomeMapPoint_Org
 			ph_counter = pv_counter = 0;
 			
 			int k=0;
-			double mean = 0;
 			int i1 = 0, i2 = 1, i3 = 2;
 
 			Point[] points = null;
@@ -293,13 +292,11 @@ namespace DomeMapPoint_Org
 			if(isOpositeMode)
 			{
 				size = c_oposite.val;
-				points = new Point[n_oposite];
 				points = points_original_oposite;
 			}
 			else
 			{
 				size = c_normal.val;
-				points = new Point[n_normal];
 				points = points_original_normal;
 			}
 		
@@ -322,20 +319,13 @@ namespace DomeMapPoint_Org
 				if(points[k].distance <= accuracy)
 				{
 					result_point = points[k];
-					result_point.D_az = points[k].D_az;
-					result_point.D_alt = points[k].D_alt;
-					int interval = k;
-					i3 = i2 = i1 = interval;
+					i3 = i2 = i1 = k;
 					T1 = points[i1];
 					T2 = points[i2];
 					T3 = points[i3];
 				    return result_point;
 				}
-
-				mean += points[k].distance;
 			}
-			
-			mean = (mean)/size;
 			
 			// Sorts by ascending distance. The triangle search then tries the nearest points
 			// first, always keeping the nearest one as vertex i1.

@@ -153,7 +153,6 @@ Public Class DrataLix
             Label4.Text = "Cancelled"
         Else
             Label4.Text = st_DownloadSuccessful
-            downloadState = DownloadStates.do_nothing
         End If
         ProgressBar1.Value = 0
         Label5.Text = "Downloading: "
@@ -194,7 +193,7 @@ Public Class DrataLix
             Return
         End Try
 
-        Dim filelength As Long = CLng(webres.ContentLength)
+        Dim filelength As Long = webres.ContentLength
         Dim b As Integer = 0
         Dim stream As IO.FileStream
 
@@ -274,7 +273,7 @@ Public Class DrataLix
             Dim myCient As New Net.WebClient
 
             Strwrite = New IO.StreamReader(myCient.OpenRead(http_version_Info), True)
-            Dim Str1 As String = Strwrite.ReadLine
+            Strwrite.ReadLine()
             Dim st2 As String = Strwrite.ReadToEnd
             Strwrite.Close()
 

@@ -251,8 +251,6 @@ Public Class Setup
         Me.Close()
     End Sub
     Private Sub SetLabelsStep(ByVal i As Object)
-        Dim LabelControls As Control() = Me.Controls.Find("Label" + CStr(i), True)
-
         ' Every Label on the form is disabled, Label_GoToStep included, and only the current
         ' step's label is enabled again.
         For Each control1 In Me.Controls
@@ -427,12 +425,9 @@ Public Class Setup
 
         OpenConfigWindow()
 
-        Dim ConfigTabCtrl As New TabControl
-        ConfigTabCtrl = CType(ConfigWindow.Controls.Find("TabControl1", True).First(), TabControl)
+        Dim ConfigTabCtrl As TabControl = CType(ConfigWindow.Controls.Find("TabControl1", True).First(), TabControl)
 
-        Dim ConfigTabPage As New TabPage
-
-        ConfigTabPage = ConfigTabCtrl.TabPages(TabPageIdx)
+        Dim ConfigTabPage As TabPage = ConfigTabCtrl.TabPages(TabPageIdx)
         ConfigTabCtrl.SelectedTab = ConfigTabPage
 
         Dim ctrl As Control = ConfigWindow.Controls.Find(ControlName, True).First()
@@ -533,7 +528,6 @@ Public Class Setup
     Private Sub ComboBox_Language_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox_Language.SelectedIndexChanged
         ' Define_ConfigList only appends, so the list is replaced first. Otherwise the new
         ' language's steps would follow the old ones and every index would shift.
-        ConfigList = Nothing
         ConfigList = New List(Of TConfigLine)
         Define_ConfigList(ComboBox_Language.Text)
 
