@@ -428,7 +428,7 @@ namespace DCMlib_3_51
                                 {
                                     // Flow control is off. The Xon and Xoff characters given here
                                     // are not used while flow control is off.
-                                    error = FT_SetFlowControl(CurFTHandle, 0x0000, 0x01, 0x02);                 //Flow control
+                                    error = FT_SetFlowControl(CurFTHandle, FT_FLOW_NONE, 0x01, 0x02);                 //Flow control
 
                                     if (error == (uint)e.NO_ERROR)
                                     {

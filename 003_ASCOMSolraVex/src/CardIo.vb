@@ -557,7 +557,7 @@ Public Class CardIo
                 ret = TDomeState.DomeStop
             End If
 
-            If myDome.CardError.ErrorNum = 112 Then
+            If myDome.CardError.ErrorNum = myDome.st_Errors.Card_On_StandBy Then
                 ret = TDomeState.DomeOnStanBy
             End If
 
@@ -1877,7 +1877,7 @@ Public Class CardIo
     Public ReadOnly Property PowerSoursceStatus_Set() As PowerStatus
         Get
             m_Power_Status = PowerStatus.PowerOk
-            If myDome.CardError.ErrorNum = 112 Then Return m_Power_Status ' I'm not sure that at condition Error Komm with card communication port is OK input ko card can be read  line is send only if serial port is working OK
+            If myDome.CardError.ErrorNum = myDome.st_Errors.Card_On_StandBy Then Return m_Power_Status ' I'm not sure that at condition Error Komm with card communication port is OK input ko card can be read  line is send only if serial port is working OK
             If My.Settings.Def_Use_Card_NoPower_Sensor Then If Input_PowerFailure_Get = System.Windows.Forms.CheckState.Checked Then m_Power_Status = PowerStatus.PowerFail
             If My.Settings.Def_Use_Low_Shutter_Battery_Treshold Then If Multimeter_PowerSource12V_Battery_Shutter_Get < My.Settings.Def_Low_Battery_Treshold_Shutter Then m_Power_Status = PowerStatus.PowerFail
             If My.Settings.Def_Use_Low_Dome_Battery_Treshold Then If Multimeter_PowerSource12V_Battery_Main_Get < My.Settings.Def_Low_Battery_Treshold_Dome Then m_Power_Status = PowerStatus.PowerFail

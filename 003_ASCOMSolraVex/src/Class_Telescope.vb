@@ -227,8 +227,8 @@ Public Class Class_Telescope
                 MsgBox("There is a problem with telescope Connect" & vbNewLine & ex.Message)
                 myDome.log.AddToLog(TAction.Info_Scope_Disconnect, myDome.DomeAzCounter, "There is a problem with telescope Connect")
                 ' 4001 marks a failed connect and 4002 a failed disconnect.
-                If value Then myDome.DriverError.ErrorNum = 4001UI
-                If Not value Then myDome.DriverError.ErrorNum = 4002UI
+                If value Then myDome.DriverError.ErrorNum = myDome.st_Errors.telescopeConnect
+                If Not value Then myDome.DriverError.ErrorNum = myDome.st_Errors.telescopeDisconnect
             End Try
 
             Dim tmp As PierSide
@@ -491,7 +491,7 @@ Public Class Class_Telescope
             Call O_Telescope.Slew_To_AltAz(Alt, Az, Sync)
         Catch ex As Exception
             ' The error is recorded as 4005 and not passed to the caller.
-            myDome.DriverError.ErrorNum = 4005UI
+            myDome.DriverError.ErrorNum = myDome.st_Errors.telescopeSlewToAltAz
             MsgBox("Telescope have problem with Slew to AltAz command")
         End Try
 
@@ -503,7 +503,7 @@ Public Class Class_Telescope
                                 " Dec: " & FmtSexa(Dec, True))
             Call O_Telescope.Slew_To_RaDec(Ra, Dec, Sync)
         Catch ex As Exception
-            myDome.DriverError.ErrorNum = 4006UI
+            myDome.DriverError.ErrorNum = myDome.st_Errors.telescopeSlewToRaDec
             MsgBox("Telescope have problem with Slew to RaDec command")
         End Try
 
@@ -638,7 +638,7 @@ Public Class Class_Telescope
                     End Select
                 End If
             Catch ex As Exception
-                myDome.DriverError.ErrorNum = 4003UI
+                myDome.DriverError.ErrorNum = myDome.st_Errors.telescopePark
                 Dim tmp As String = ""
                 tmp &= "There is the problem with Telescope Park function" & vbNewLine
                 tmp &= "from old version upgarede please select 'Telescope Driver AtPark Solution'" & vbNewLine
@@ -670,7 +670,7 @@ Public Class Class_Telescope
                     End Select
                 End If
             Catch ex As Exception
-                myDome.DriverError.ErrorNum = 4004UI
+                myDome.DriverError.ErrorNum = myDome.st_Errors.telescopeUnPark
                 Dim tmp As String = ""
                 tmp &= "There is the problem with Telescope UnPark function" & vbNewLine
                 tmp &= "from old version upgarede please select 'Telescope Driver AtPark Solution'" & vbNewLine

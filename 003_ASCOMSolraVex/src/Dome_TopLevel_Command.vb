@@ -285,8 +285,8 @@ Module Dome_TopLevel_Command
             End If
         End If
         If (i > 0) Then
-            myDome.CardError.ErrorNum = 0
-            myDome.DriverError.ErrorNum = 0
+            myDome.CardError.ErrorNum = myDome.NO_ERROR
+            myDome.DriverError.ErrorNum = myDome.NO_ERROR
             myDome.card.SavePosition = True
             If My.Settings.Def_Card_Restart_After_USB_Connection_Lost Then
                 myDome.card.SafeCommunication_Start()
@@ -311,8 +311,8 @@ Module Dome_TopLevel_Command
         If ShowInfo Then
             MsgBox("Disconnect MiveVia USB Card")
         End If
-        myDome.CardError.ErrorNum = 0
-        myDome.DriverError.ErrorNum = 0
+        myDome.CardError.ErrorNum = myDome.NO_ERROR
+        myDome.DriverError.ErrorNum = myDome.NO_ERROR
     End Sub
 
     Sub DomeCardReconnect_Top(ByVal ShowInfo As Boolean)
@@ -429,8 +429,8 @@ Module Dome_TopLevel_Command
 
     Sub MyDome_Stop_Top()
         ' Stopping also clears both error codes, so a stop acknowledges errors.
-        myDome.DriverError.ErrorNum = 0
-        myDome.CardError.ErrorNum = 0
+        myDome.DriverError.ErrorNum = myDome.NO_ERROR
+        myDome.CardError.ErrorNum = myDome.NO_ERROR
 
         myDome.card.DomeCommand = CardIo.TDomeState.DomeStop
         myDome.Direction = CardIo.TDomeState.DomeStop
@@ -1222,7 +1222,7 @@ Module Dome_TopLevel_Command
         ' shutter.
         If myDome.DriverError.ErrorNum = CardIo.TErrorType.eShutterPowerSupplyNotConnected Then
             'All data is saved reset relay and exit
-            myDome.DriverError.ErrorNum = 0
+            myDome.DriverError.ErrorNum = myDome.NO_ERROR
             st_Ascom_Shutter_Close_InProgress = False
             Exit Sub
         End If
@@ -1306,7 +1306,7 @@ Module Dome_TopLevel_Command
         ' shutter.
         If myDome.DriverError.ErrorNum = CardIo.TErrorType.eShutterPowerSupplyNotConnected Then
             'All data is saved reset relay and exit
-            myDome.DriverError.ErrorNum = 0
+            myDome.DriverError.ErrorNum = myDome.NO_ERROR
             st_Ascom_Shutter_Open_InProgress = False
             Exit Sub
         End If
@@ -1362,8 +1362,8 @@ Module Dome_TopLevel_Command
                 myDome.Check_Shutter_2_StartTime = False
                 myDome.Check_Shutter_2_MoveTime = False
         End Select
-        myDome.DriverError.ErrorNum = 0
-        myDome.CardError.ErrorNum = 0
+        myDome.DriverError.ErrorNum = myDome.NO_ERROR
+        myDome.CardError.ErrorNum = myDome.NO_ERROR
         Shutter_Stop(Shutter_Selector)
         Wait_For_Shutter_State(Shutter_Selector, CardIo.TShutterState.ShutterStop, CardIo.TShutterState.ShutterIsClose, CardIo.TShutterState.ShutterIsOpen)
 
@@ -1473,7 +1473,7 @@ Module Dome_TopLevel_Command
 
     Sub Ascom_Shutter_Open_Top()
         If st_Ascom_Shutter_Open_InProgress Then Exit Sub
-        myDome.DriverError.ErrorNum = 0 ' Clear previouse errors
+        myDome.DriverError.ErrorNum = myDome.NO_ERROR ' Clear previouse errors
         st_Ascom_Shutter_Open_InProgress = True
         myDome.Mode = CardIo.TAction.Shutter_Ascom_Open
         ' Without the main form no shutter is opened, but the flag is still cleared.
@@ -1498,7 +1498,7 @@ Module Dome_TopLevel_Command
 
     Sub Ascom_Shutter_Close_Top()
         If st_Ascom_Shutter_Close_InProgress Then Exit Sub
-        myDome.DriverError.ErrorNum = 0 ' Clear current error
+        myDome.DriverError.ErrorNum = myDome.NO_ERROR ' Clear current error
         st_Ascom_Shutter_Close_InProgress = True
         myDome.Mode = CardIo.TAction.Shutter_Ascom_Close
         If My.Settings.Def_Use_Two_Shutters = False Then

@@ -606,7 +606,7 @@ Public Class MiveViaCard_v20
             CardCounts = Card.FindDevices(CardList, myDome.CardError.ErrorNum)
             ' The error from FindDevices is discarded. A missing card is reported later, when
             ' CardOpen sets &H64.
-            myDome.CardError.ErrorNum = 0
+            myDome.CardError.ErrorNum = myDome.NO_ERROR
         End If
 
         Return CardCounts
@@ -635,7 +635,7 @@ Public Class MiveViaCard_v20
 
             ' Configuration only runs after a clean open. If the open fails, the card stays
             ' unconfigured and CardHandler keeps whatever OpenDevices returned.
-            If myDome.CardError.ErrorNum = 0 Then
+            If myDome.CardError.ErrorNum = myDome.NO_ERROR Then
                 Card.SetCounterMaxExt(CardHandler, My.Settings.Def_DomeAzCounter_Max, myDome.CardError.ErrorNum)
                 Card.SetCounterMinExt(CardHandler, My.Settings.Def_DomeAzCounter_Min, myDome.CardError.ErrorNum)
                 Card.SetImpPerTurn(CardHandler, CUInt(My.Settings.Def_DomeAzCounterFor360), myDome.CardError.ErrorNum)
@@ -691,7 +691,7 @@ Public Class MiveViaCard_v20
         End If
         ' &H64 is also one of the codes CardCriticalErrors treats as critical.
         If CardCounts = 0 Then
-            myDome.CardError.ErrorNum = &H64
+            myDome.CardError.ErrorNum = myDome.st_Errors.Card_NO_CONNECTION
         End If
 
         Return CardHandler
@@ -727,10 +727,10 @@ Public Class MiveViaCard_v20
         CardCriticalErrors = False
 
         ' &H64 is set by CardOpen when no card is found; the other codes come from card calls.
-        If myDome.CardError.ErrorNum = &H1 Or
-           myDome.CardError.ErrorNum = &H2 Or
-           myDome.CardError.ErrorNum = &H3 Or
-           myDome.CardError.ErrorNum = &H64 Then
+        If myDome.CardError.ErrorNum = myDome.st_Errors.FT_INVALID_HANDLE Or
+           myDome.CardError.ErrorNum = myDome.st_Errors.FT_DEVICE_NOT_FOUND Or
+           myDome.CardError.ErrorNum = myDome.st_Errors.FT_DEVICE_NOT_OPENED Or
+           myDome.CardError.ErrorNum = myDome.st_Errors.Card_NO_CONNECTION Then
             CardCriticalErrors = True
         End If
     End Function
@@ -820,7 +820,7 @@ Public Class MiveViaCard_v20
 
                 CardState = Card.ReadAllDigitalExt(CardHandler, myDome.CardError.ErrorNum)
 
-                If myDome.CardError.ErrorNum <> 0 Then
+                If myDome.CardError.ErrorNum <> myDome.NO_ERROR Then
                     ' A failed read falls back to CardStateOld, and the mirrors below are
                     ' still refreshed from that older word.
                     CardState = CardStateOld
@@ -886,7 +886,7 @@ Public Class MiveViaCard_v20
                 Dome_State = CardIo.TDomeState.DomeStop
             End If
 
-            If myDome.CardError.ErrorNum = 112 Then
+            If myDome.CardError.ErrorNum = myDome.st_Errors.Card_On_StandBy Then
                 Dome_State = CardIo.TDomeState.DomeOnStanBy
             End If
 
@@ -1500,7 +1500,7 @@ Public Class MiveViaCard_v20
 
         CardReadCounter = Card.ReadCounter(CardHandler, myDome.CardError.ErrorNum)
 
-        If myDome.CardError.ErrorNum <> 0 Then
+        If myDome.CardError.ErrorNum <> myDome.NO_ERROR Then
             CardReadCounter = CInt(m_CounterAz)
             Dome_TopLevel_Command.Pause_Soft(100)
         End If
@@ -1672,7 +1672,7 @@ Public Class MiveViaCard_v20
             rotateCounter = Card.ReadCounterExt(CardHandler, myDome.CardError.ErrorNum)
 
             ' On error it returns the cached m_CardRotateCounter after Pause_Soft(100).
-            If myDome.CardError.ErrorNum = &H0 Then
+            If myDome.CardError.ErrorNum = myDome.NO_ERROR Then
                 Return rotateCounter
             Else
                 Dome_TopLevel_Command.Pause_Soft(100)
@@ -2153,45 +2153,45 @@ Public Class MiveViaCard_v20
     Public Function Thermostate_RelayName_To_RelayNumber(ByVal RelayName) As Byte
         Dim relayNumber As Byte
 
-        relayNumber = 0 'brak
+        relayNumber = Relays_Number_For_Thermostate.none 'brak
 
         ' Matching ignores case. An unknown name gives 0, which is none.
         Select Case RelayName.ToUpper
             Case "TELESCOPE"
-                relayNumber = 6
+                relayNumber = Relays_Number_For_Thermostate.r_scope
 
             Case "CCD"
-                relayNumber = 7
+                relayNumber = Relays_Number_For_Thermostate.r_ccd
 
             Case "LIGHT"
-                relayNumber = 10
+                relayNumber = Relays_Number_For_Thermostate.r_light
 
             Case "FAN"
-                relayNumber = 5
+                relayNumber = Relays_Number_For_Thermostate.r_fan
 
             Case "REL1"
-                relayNumber = 2
+                relayNumber = Relays_Number_For_Thermostate.r_1
 
             Case "REL2"
-                relayNumber = 1
+                relayNumber = Relays_Number_For_Thermostate.r_2
 
             Case "REL3"
-                relayNumber = 4
+                relayNumber = Relays_Number_For_Thermostate.r_3
 
             Case "REL4"
-                relayNumber = 3
+                relayNumber = Relays_Number_For_Thermostate.r_4
 
             Case "REL_SHUTTER_1_OPEN"
-                relayNumber = 11
+                relayNumber = Relays_Number_For_Thermostate.r_open1
 
             Case "REL_SHUTTER_1_CLOSE"
-                relayNumber = 13
+                relayNumber = Relays_Number_For_Thermostate.r_close1
 
             Case "REL_SHUTTER_2_OPEN"
-                relayNumber = 12
+                relayNumber = Relays_Number_For_Thermostate.r_open2
 
             Case "REL_SHUTTER_2_CLOSE"
-                relayNumber = 14
+                relayNumber = Relays_Number_For_Thermostate.r_close2
 
         End Select
 

@@ -200,7 +200,7 @@ Public Class MiveViaCard_v201
 
         ' ErrorNum is tested even when OpenDevice was not called in this pass, so it reflects
         ' whichever card call set it last.
-        If myDome.CardError.ErrorNum = 0 Then
+        If myDome.CardError.ErrorNum = myDome.NO_ERROR Then
             CardCounts = 1 'card found
         End If
         Return CardCounts
@@ -218,7 +218,7 @@ Public Class MiveViaCard_v201
         End If
         If CardCounts > 0 Then
             'card found
-            If myDome.CardError.ErrorNum = 0 Then
+            If myDome.CardError.ErrorNum = myDome.NO_ERROR Then
 
                 Card.SetCounterMaxExt(My.Settings.Def_DomeAzCounter_Max, myDome.CardError.ErrorNum)
                 Card.SetCounterMinExt(My.Settings.Def_DomeAzCounter_Min, myDome.CardError.ErrorNum)
@@ -269,7 +269,7 @@ Public Class MiveViaCard_v201
         End If
 
         If CardCounts = 0 Then
-            myDome.CardError.ErrorNum = 100 'card not found error
+            myDome.CardError.ErrorNum = myDome.st_Errors.Card_NO_CONNECTION 'card not found error
         End If
 
         Return CardCounts
@@ -792,7 +792,7 @@ Public Class MiveViaCard_v201
         'and card is closed
         Dim Func As Boolean = False
 
-        If (myDome.CardError.ErrorNum = 1 Or myDome.CardError.ErrorNum = 2 Or myDome.CardError.ErrorNum = 3 Or myDome.CardError.ErrorNum = 100) Then
+        If (myDome.CardError.ErrorNum = myDome.st_Errors.FT_INVALID_HANDLE Or myDome.CardError.ErrorNum = myDome.st_Errors.FT_DEVICE_NOT_FOUND Or myDome.CardError.ErrorNum = myDome.st_Errors.FT_DEVICE_NOT_OPENED Or myDome.CardError.ErrorNum = myDome.st_Errors.Card_NO_CONNECTION) Then
             Func = True
         End If
         CardCriticalErrors = Func
@@ -878,7 +878,7 @@ Public Class MiveViaCard_v201
                 ' On a read error the state last stored through CardState_Old is reused and the
                 ' poll pauses 100 ms. This property never writes CardStateOld itself, so the
                 ' caller has to keep it current.
-                If Not (myDome.CardError.ErrorNum = 0) Then
+                If Not (myDome.CardError.ErrorNum = myDome.NO_ERROR) Then
                     'we have an communication error
                     CardState = CardStateOld
                     Dome_TopLevel_Command.Pause_Soft(100)
@@ -953,7 +953,7 @@ Public Class MiveViaCard_v201
             If Me.DomeStop = CheckState.Checked Then
                 Dome_State = CardIo.TDomeState.DomeStop
             End If
-            If myDome.CardError.ErrorNum = &H70 Then
+            If myDome.CardError.ErrorNum = myDome.st_Errors.Card_On_StandBy Then
                 Dome_State = CardIo.TDomeState.DomeOnStanBy
             End If
             '=====
@@ -1524,7 +1524,7 @@ Public Class MiveViaCard_v201
         ' negative count is raised by one full turn, e.g. -10 with 1000 steps per turn gives 990.
         ' At most one turn is added.
         CardReadCounter = Card.GetCounter(myDome.CardError.ErrorNum)
-        If Not myDome.CardError.ErrorNum = 0 Then
+        If Not myDome.CardError.ErrorNum = myDome.NO_ERROR Then
             CardReadCounter = m_CounterAz
             Dome_TopLevel_Command.Pause_Soft(100)
         End If
@@ -1657,7 +1657,7 @@ Public Class MiveViaCard_v201
             ' On error the last good count is returned and the poll pauses 100 ms. Only a
             ' successful read updates the value that CardRotateCounter_Get returns.
             RetVal = Card.GetCounterExt(myDome.CardError.ErrorNum)
-            If (myDome.CardError.ErrorNum = 0) Then
+            If (myDome.CardError.ErrorNum = myDome.NO_ERROR) Then
                 m_CardRotateCounter = RetVal
             Else
                 RetVal = m_CardRotateCounter

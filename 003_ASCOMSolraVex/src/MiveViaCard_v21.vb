@@ -200,7 +200,7 @@ Public Class MiveViaCard_v21
 
         If CardCounts = 0 Then Call Card.OpenDevice(myDome.CardError.ErrorNum)
 
-        If myDome.CardError.ErrorNum = 0 Then CardCounts = 1
+        If myDome.CardError.ErrorNum = myDome.NO_ERROR Then CardCounts = 1
 
         Return CardCounts
     End Function
@@ -222,7 +222,7 @@ Public Class MiveViaCard_v21
 
         If CardCounts > 0 Then
 
-            If myDome.CardError.ErrorNum = 0 Then
+            If myDome.CardError.ErrorNum = myDome.NO_ERROR Then
 
                 Card.SetCounterMaxExt(My.Settings.Def_DomeAzCounter_Max, myDome.CardError.ErrorNum)
 
@@ -291,7 +291,7 @@ Public Class MiveViaCard_v21
         End If
 
         If Me.CardCounts = 0 Then
-            myDome.CardError.ErrorNum = 100
+            myDome.CardError.ErrorNum = myDome.st_Errors.Card_NO_CONNECTION
         End If
 
         Return CardCounts
@@ -726,7 +726,7 @@ Public Class MiveViaCard_v21
     Public Function CardCriticalErrors() As Boolean
 
         Dim x As Boolean = False
-        If myDome.CardError.ErrorNum = 1 Or myDome.CardError.ErrorNum = 2 Or myDome.CardError.ErrorNum = 3 Or myDome.CardError.ErrorNum = 100 Then
+        If myDome.CardError.ErrorNum = myDome.st_Errors.FT_INVALID_HANDLE Or myDome.CardError.ErrorNum = myDome.st_Errors.FT_DEVICE_NOT_FOUND Or myDome.CardError.ErrorNum = myDome.st_Errors.FT_DEVICE_NOT_OPENED Or myDome.CardError.ErrorNum = myDome.st_Errors.Card_NO_CONNECTION Then
             x = True
         End If
         Return x
@@ -820,7 +820,7 @@ Public Class MiveViaCard_v21
                 ' When the read fails, the value stored through CardState_Old is reused and
                 ' polling pauses for 100 ms. This property never updates that stored value
                 ' itself; the caller must do it.
-                If myDome.CardError.ErrorNum <> 0 Then
+                If myDome.CardError.ErrorNum <> myDome.NO_ERROR Then
                     Me.CardState = Me.CardStateOld
                     Dome_TopLevel_Command.Pause_Soft(100)
                 End If
@@ -888,7 +888,7 @@ Public Class MiveViaCard_v21
                 Dome_State = CardIo.TDomeState.DomeStop
             End If
 
-            If myDome.CardError.ErrorNum = 112 Then
+            If myDome.CardError.ErrorNum = myDome.st_Errors.Card_On_StandBy Then
                 Dome_State = CardIo.TDomeState.DomeOnStanBy
             End If
 
@@ -1417,7 +1417,7 @@ Public Class MiveViaCard_v21
 
         CardReadCounter = Card.GetCounter(myDome.CardError.ErrorNum)
 
-        If myDome.CardError.ErrorNum <> 0 Then
+        If myDome.CardError.ErrorNum <> myDome.NO_ERROR Then
             CardReadCounter = CType(m_CounterAz, Integer)
             Dome_TopLevel_Command.Pause_Soft(100)
         End If
@@ -1551,7 +1551,7 @@ Public Class MiveViaCard_v21
             Dim i As Long
             i = Card.GetCounterExt(myDome.CardError.ErrorNum)
 
-            If myDome.CardError.ErrorNum = 0 Then
+            If myDome.CardError.ErrorNum = myDome.NO_ERROR Then
                 CardRotateCounter_Read = i
                 m_CardRotateCounter = i
             Else

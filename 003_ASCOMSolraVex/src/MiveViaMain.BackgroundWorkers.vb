@@ -276,7 +276,7 @@ Partial Public Class MiveViaMain
                             ' shutter already closed, each further failed check passes the
                             ' threshold again.
                             If (myDome.card.Shutter_1_State <> TShutterState.ShutterIsClose) Then
-                                myDome.DriverError.ErrorNum = 1113
+                                myDome.DriverError.ErrorNum = myDome.st_Errors.Driver_Computer_Lost_Internet_Connection
                                 myDome.log.AddToLog(TAction.Info_Internet_Connection_Check, myDome.DomeAzCounter, myDome.DriverError.ErrorNum & " Internet Connection Lost - Close Shutters")
                                 ' Reset Counter
                                 Lost_Internet_Connection_Counter = 0

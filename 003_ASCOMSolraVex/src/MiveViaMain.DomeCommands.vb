@@ -373,9 +373,9 @@ Partial Public Class MiveViaMain
 
         ' Code 1000 stops the dome and is cleared at once, so the stop is sent once for each time
         ' the code is set.
-        If myDome.DriverError.ErrorNum = 1000 Then
+        If myDome.DriverError.ErrorNum = myDome.st_Errors.Dome_Rotate_Too_Slow Then
             Ascom_Dome_Stop_Top()
-            myDome.DriverError.ErrorNum = 0
+            myDome.DriverError.ErrorNum = myDome.NO_ERROR
         End If
 
         If Not myDome.card Is Nothing Then
@@ -419,7 +419,7 @@ Partial Public Class MiveViaMain
                     And myDome.card.Shutter_1_State <> TShutterState.ShutterIsClose _
                     And myDome.card.Shutter_1_State <> TShutterState.ShutterIsClosing Then
                     myDome.log.AddToLog(TAction.Shutter_1_Close, myDome.DomeAzCounter, "Close Shutter On Bad Weather")
-                    myDome.DriverError.ErrorNum = 1114
+                    myDome.DriverError.ErrorNum = myDome.st_Errors.Shutters_Close_On_Bad_Weather_Signal
                 End If
 
 
@@ -449,7 +449,7 @@ Partial Public Class MiveViaMain
                         myDome.log.AddToLog(TAction.Shutter_1_Close, myDome.DomeAzCounter, "Close Shutter On Cloud Sensor SafeSwich")
                         ' Code 1116 tells the cloud sensor alarm apart from the weather alarm,
                         ' 1114. If both fire in one call, 1116 is the one that stays.
-                        myDome.DriverError.ErrorNum = 1116
+                        myDome.DriverError.ErrorNum = myDome.st_Errors.Shutters_Close_On_SafeSwich
                     End If
 
                 End If

@@ -414,7 +414,7 @@ InitDefaultValue:
         Try
             ' DomeAzCounter_DomeWay is restored from this setting at load, so both must be saved
             ' together.
-            If myDome.CardError.ErrorNum = 0 Then
+            If myDome.CardError.ErrorNum = myDome.NO_ERROR Then
                 My.Settings.Def_Dome_Counter_Rotate = myDome.DomeRotateCounter
                 My.Settings.Def_Dome_Counter_Az = myDome.DomeAzCounter
                 My.Settings.Def_DomeAzCounter_DomeWay = myDome.DomeAzCounter_DomeWay

@@ -228,7 +228,7 @@ Partial Public Class MiveViaMain
 
 
         ' Clears the card error number before switching all relays.
-        myDome.CardError.ErrorNum = 0
+        myDome.CardError.ErrorNum = myDome.NO_ERROR
         OnOffAllRelays()
 
     End Sub

@@ -23,8 +23,8 @@ Partial Public Class MiveViaMain
         ' and the simulator, the shutter is assumed to have reached the end it was sent to. Its
         ' state and counter are forced to match, and the code is cleared. Only the first matching
         ' shutter is handled. Exit Sub then skips every other check for this pass.
-        If myDome.DriverError.ErrorNum = 1101 Or myDome.DriverError.ErrorNum = 1102 Or _
-            myDome.DriverError.ErrorNum = 1110 Or myDome.DriverError.ErrorNum = 1111 Then
+        If myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_1_Not_Start Or myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_1_Move_To_Long Or _
+            myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_2_Not_Start Or myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_2_Move_To_Long Then
             If myDome.card.CardType = TCardTypes.stMiveViaUSBCard_v09 Or _
             myDome.card.CardType = TCardTypes.stMiveViaUSBCard_Simulator Then
                 If Shutter_1_Last_Command = TShutterState.ShutterIsOpening Then
@@ -69,11 +69,11 @@ Partial Public Class MiveViaMain
         ' Any of these codes queues a close on every pass while the code stays set. Among them are
         ' session too long (1112), close on time (2001), free input (1106), and the power failure
         ' or low battery codes (1202, 1203, 1204).
-        If myDome.DriverError.ErrorNum = 1114 Or myDome.DriverError.ErrorNum = 1106 Or _
-        myDome.DriverError.ErrorNum = 1116 Or myDome.DriverError.ErrorNum = 1112 Or _
-        myDome.DriverError.ErrorNum = 2001 Or myDome.DriverError.ErrorNum = 1113 Or _
-        myDome.DriverError.ErrorNum = 1204 Or myDome.DriverError.ErrorNum = 1203 Or _
-        myDome.DriverError.ErrorNum = 1202 Then
+        If myDome.DriverError.ErrorNum = myDome.st_Errors.Shutters_Close_On_Bad_Weather_Signal Or myDome.DriverError.ErrorNum = myDome.st_Errors.Shutters_Close_On_Free_Input_Signal Or _
+        myDome.DriverError.ErrorNum = myDome.st_Errors.Shutters_Close_On_SafeSwich Or myDome.DriverError.ErrorNum = myDome.st_Errors.Driver_Session_Time_To_Long Or _
+        myDome.DriverError.ErrorNum = myDome.st_Errors.Close_Shutter_On_Time Or myDome.DriverError.ErrorNum = myDome.st_Errors.Driver_Computer_Lost_Internet_Connection Or _
+        myDome.DriverError.ErrorNum = myDome.st_Errors.Power_Battery_Too_Low_Dome Or myDome.DriverError.ErrorNum = myDome.st_Errors.Power_Battery_Too_Low_Shutter Or _
+        myDome.DriverError.ErrorNum = myDome.st_Errors.Power_No_Main_Power Then
 
             Call DomeAction_List_Add_Command(TAction.Shutter_Ascom_Close, 0, 0, "")
 
@@ -92,7 +92,7 @@ Partial Public Class MiveViaMain
             If myDome.card.DomeRotateCCW = CheckState.Checked Or myDome.card.DomeRotateCW = CheckState.Checked Then
                 CurrentAzCounter = myDome.DomeAzCounter
                 If Math.Abs(CurrentAzCounter - myDome.CounterMoveStart) < My.Settings.Def_RotateMinDelta Then
-                    myDome.DriverError.ErrorNum = 1000
+                    myDome.DriverError.ErrorNum = myDome.st_Errors.Dome_Rotate_Too_Slow
                     myDome.log.AddToLog(CardIo.TAction.Info_Dome_Rotate_To_Slow, myDome.DomeAzCounter, myDome.DriverError.ErrorNum & " Dome Rotate To Slow")
                 Else
                     ' The baseline only moves on when the dome moved far enough. After a slow
@@ -112,7 +112,7 @@ Partial Public Class MiveViaMain
             ' Clearing the flag means 1101 is set and logged once per start.
             If myDome.DeltaT_Shutter_1_StartDelay.TotalMilliseconds > My.Settings.Def_Shutter_1_SensorDelay And My.Settings.Def_Shutter_1_SensorDelay > 0 Then
                 myDome.Check_Shutter_1_StartTime = False
-                myDome.DriverError.ErrorNum = 1101
+                myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_1_Not_Start
                 myDome.log.AddToLog(CardIo.TAction.Info_Shutter_1_NotStart, myDome.DomeAzCounter, myDome.DriverError.ErrorNum & " Shutter 1 Not Start")
             End If
         End If
@@ -131,7 +131,7 @@ Partial Public Class MiveViaMain
         If myDome.Check_Shutter_1_MoveTime Then
             DeltaT2 = Now.Subtract(myDome.timeCounter_Shutter_1_Start_Move)
             If DeltaT2.TotalSeconds > My.Settings.Def_Shutter_1_MaxOpeningTime And My.Settings.Def_Shutter_1_MaxOpeningTime > 0 Then
-                myDome.DriverError.ErrorNum = 1102
+                myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_1_Move_To_Long
                 myDome.log.AddToLog(CardIo.TAction.Info_Shutter_1_Open_Close_Too_Long, myDome.DomeAzCounter, myDome.DriverError.ErrorNum & " Shutter 1 Move Too Long")
             End If
         End If
@@ -149,7 +149,7 @@ Partial Public Class MiveViaMain
             myDome.DeltaT_Shutter_2_StartDelay = Now.Subtract(myDome.timeCounter_Shutter_2_Start_Move)
             If myDome.DeltaT_Shutter_2_StartDelay.TotalMilliseconds > My.Settings.Def_Shutter_2_SensorDelay And My.Settings.Def_Shutter_2_SensorDelay > 0 Then
                 myDome.Check_Shutter_2_StartTime = False
-                myDome.DriverError.ErrorNum = 1110
+                myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_2_Not_Start
                 myDome.log.AddToLog(CardIo.TAction.Info_Shutter_2_NotStart, myDome.DomeAzCounter, myDome.DriverError.ErrorNum & " Shutter 2 Not Start")
             End If
         End If
@@ -162,7 +162,7 @@ Partial Public Class MiveViaMain
         If myDome.Check_Shutter_2_MoveTime Then
             DeltaT_Shutter_2 = Now.Subtract(myDome.timeCounter_Shutter_2_Start_Move)
             If DeltaT_Shutter_2.TotalSeconds > My.Settings.Def_Shutter_2_MaxOpeningTime And My.Settings.Def_Shutter_2_MaxOpeningTime > 0 Then
-                myDome.DriverError.ErrorNum = 1111
+                myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_2_Move_To_Long
                 myDome.log.AddToLog(CardIo.TAction.Info_Shutter_2_Open_Close_Too_Long, myDome.DomeAzCounter, myDome.DriverError.ErrorNum & " Shutter 2 Move Too Long")
             End If
         End If
@@ -181,7 +181,7 @@ Partial Public Class MiveViaMain
             ' period, so 1112 is raised at most once per period.
             If Not (myDome.card.Shutter_1_State = CardIo.TShutterState.ShutterIsClose) Or Not (myDome.card.Shutter_2_State = CardIo.TShutterState.ShutterIsClose) Then
                 If DeltaT_CloseShutter_Automatically > My.Settings.Def_CloseShutter_Automatically_TimeInHours Then
-                    myDome.DriverError.ErrorNum = 1112
+                    myDome.DriverError.ErrorNum = myDome.st_Errors.Driver_Session_Time_To_Long
                     myDome.log.AddToLog(CardIo.TAction.Info_Session_Too_Long, myDome.DomeAzCounter, myDome.DriverError.ErrorNum & " Session Too Long")
                     Driver_Start_Time = Now
                     ' If shutter 1 is already closed, the code is cleared at once. 1112 then stays
@@ -205,7 +205,7 @@ Partial Public Class MiveViaMain
             DeltaTime = CDate(_CurrentTime).Subtract(CDate(_ShutterCloseTime)).TotalMinutes
             If Not (myDome.card.Shutter_1_State = CardIo.TShutterState.ShutterIsClose) Or Not (myDome.card.Shutter_2_State = CardIo.TShutterState.ShutterIsClose) Then
                 If DeltaTime = 1 Or DeltaTime = 0 Then
-                    myDome.DriverError.ErrorNum = 2001
+                    myDome.DriverError.ErrorNum = myDome.st_Errors.Close_Shutter_On_Time
                     myDome.log.AddToLog(CardIo.TAction.Info_Close_Shutter_On_Time, myDome.DomeAzCounter, myDome.DriverError.ErrorNum & " Close Shutter on time")
                     ' As above, the close-on-time code is cleared straight away when shutter 1 is
                     ' closed.
@@ -225,24 +225,24 @@ Partial Public Class MiveViaMain
                 myDome.CardPowerStatus = myDome.card.PowerSoursceStatus_Get
                 If myDome.CardPowerStatus = CardIo.PowerStatus.PowerGoToFail Then
                     ' 1200 is not in the close list above, so it does not queue a close.
-                    myDome.DriverError.ErrorNum = 1200
+                    myDome.DriverError.ErrorNum = myDome.st_Errors.Power_GoTo_Failure
                 End If
                 If myDome.CardPowerStatus = CardIo.PowerStatus.PowerFail Then
                     ' This is called on each 5-second poll for as long as the power status reads
                     ' PowerFail.
                     ExecuteScript_PreSet("Power_Failure")
                     If myDome.card.Input_PowerFailure_Get = CheckState.Checked Then
-                        myDome.DriverError.ErrorNum = 1202
+                        myDome.DriverError.ErrorNum = myDome.st_Errors.Power_No_Main_Power
                         myDome.log.AddToLog(CardIo.TAction.Shutter_1_Close, myDome.DomeAzCounter, "Close Shutter On No Power Input")
                     End If
                     If myDome.card.Multimeter_PowerSource12V_Battery_Shutter_Get < My.Settings.Def_Low_Battery_Treshold_Shutter Then
                         ' When several conditions hold, the later ones overwrite the earlier. 1204
                         ' wins over 1203, and 1203 wins over 1202.
-                        myDome.DriverError.ErrorNum = 1203
+                        myDome.DriverError.ErrorNum = myDome.st_Errors.Power_Battery_Too_Low_Shutter
                         myDome.log.AddToLog(CardIo.TAction.Shutter_1_Close, myDome.DomeAzCounter, "Close Shutter On Low Shutter Battery")
                     End If
                     If myDome.card.Multimeter_PowerSource12V_Battery_Main_Get < My.Settings.Def_Low_Battery_Treshold_Dome Then
-                        myDome.DriverError.ErrorNum = 1204
+                        myDome.DriverError.ErrorNum = myDome.st_Errors.Power_Battery_Too_Low_Dome
                         myDome.log.AddToLog(CardIo.TAction.Shutter_1_Close, myDome.DomeAzCounter, "Close Shutter On Low Dome Battery")
                     End If
                 End If
@@ -256,7 +256,7 @@ Partial Public Class MiveViaMain
                 If myDome.card.Input_FreeInputSensor_Get = CheckState.Checked Then
                     myDome.log.AddToLog(CardIo.TAction.Shutter_1_Close, myDome.DomeAzCounter, "Close Shutter On Free Input")
                     ' Set on every pass while the input is active. This keeps a close queued.
-                    myDome.DriverError.ErrorNum = 1106
+                    myDome.DriverError.ErrorNum = myDome.st_Errors.Shutters_Close_On_Free_Input_Signal
                 End If
             End If 'Used
         End If
@@ -295,8 +295,8 @@ Partial Public Class MiveViaMain
 
             ' A card error skips the rest of this read. The code is cleared first, so only one
             ' pass is skipped.
-            If myDome.CardError.ErrorNum <> 0 Then
-                myDome.CardError.ErrorNum = 0
+            If myDome.CardError.ErrorNum <> myDome.NO_ERROR Then
+                myDome.CardError.ErrorNum = myDome.NO_ERROR
                 Call Pause_Soft(1000)
                 Exit Sub
             End If

@@ -13,7 +13,7 @@ Public Class Telescope_ASCOM
     Private m_Declination As Double = (0)
     Private m_Altitude As Double = (0)
     Private m_Azimuth As Double = (0)
-    Private m_SideOfPier As DeviceInterface.PierSide = -1
+    Private m_SideOfPier As DeviceInterface.PierSide = DeviceInterface.PierSide.pierUnknown
     Private m_Slewing As Boolean = False
     Private m_AtPark As Boolean = False
 
@@ -81,7 +81,7 @@ Public Class Telescope_ASCOM
                 Try
                     m_SideOfPier = m_Telescope.SideOfPier
                 Catch ex As Exception
-                    m_SideOfPier = -1
+                    m_SideOfPier = DeviceInterface.PierSide.pierUnknown
                 End Try
             End If
         Catch ex As Exception

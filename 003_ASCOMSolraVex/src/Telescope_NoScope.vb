@@ -68,8 +68,7 @@ Public Class Telescope_NoScope
         m_Declination = (0)
         m_Altitude = (0)
         m_Azimuth = (0)
-        ' -1 is outside the named PierSide values and marks the side as unknown.
-        m_SideOfPier = -1
+        m_SideOfPier = DeviceInterface.PierSide.pierUnknown
         m_Slewing = False
         m_AtPark = False
 

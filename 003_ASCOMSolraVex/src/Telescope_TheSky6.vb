@@ -13,7 +13,7 @@ Public Class Telescope_TheSky6
     Private m_Declination As Double = (0)
     Private m_Altitude As Double = (0)
     Private m_Azimuth As Double = (0)
-    Private m_SideOfPier As DeviceInterface.PierSide = -1
+    Private m_SideOfPier As DeviceInterface.PierSide = DeviceInterface.PierSide.pierUnknown
     Private m_Slewing As Boolean = False
     Private m_AtPark As Boolean = False
 
@@ -35,7 +35,7 @@ Public Class Telescope_TheSky6
     Private m_Old_AtPark As Boolean = False
     Private m_Old_Slewing As Boolean = False
     Private m_Old_Tracking As Boolean = False
-    Private m_Old_SideOfPier As DeviceInterface.PierSide = -1
+    Private m_Old_SideOfPier As DeviceInterface.PierSide = DeviceInterface.PierSide.pierUnknown
 
     Dim m_errorInfo As Class_Telescope.ErrorInfo = Class_Telescope.ErrorInfo.noError
     Public ReadOnly Property ErrorInfo() As Class_Telescope.ErrorInfo
@@ -104,7 +104,7 @@ Public Class Telescope_TheSky6
 
                 End Try
                 ' Side of pier is never read from the link and stays unknown (-1).
-                m_SideOfPier = -1
+                m_SideOfPier = DeviceInterface.PierSide.pierUnknown
 
                 m_Slewing = Slewing
                 ' A slew is not reported while tracking is off.

@@ -24,7 +24,7 @@ Public Class Telescope_TheSkyX
     Private m_Azimuth As Double = 0.0#                       'dobj1_Az                - obj1
 
     'Variables for mount
-    Private m_SideOfPier As PierSide = -1                    'nobj1_PierSide          - obj1
+    Private m_SideOfPier As PierSide = PierSide.pierUnknown                    'nobj1_PierSide          - obj1
     Private m_Slewing As Boolean = False                     'bobj1_Slewing           - obj1 - with Ra_Dec
     Private m_AtPark As Boolean = False                      '                        - obj1
     '
@@ -62,7 +62,7 @@ Public Class Telescope_TheSkyX
     ''' -1 is PierSide's unknown value in ASCOM and is the start value for both the current and
     ''' saved pier side.
     ''' </summary>
-    Private m_Old_SideOfPier As PierSide = -1
+    Private m_Old_SideOfPier As PierSide = PierSide.pierUnknown
     '
     'Variables for telescope actions hints and errors
     '
@@ -165,7 +165,7 @@ Public Class Telescope_TheSkyX
                 End Try
 
                 '-------------------------------
-                m_SideOfPier = -1
+                m_SideOfPier = PierSide.pierUnknown
                 ' This read is outside the inner Try blocks. An exception here reaches the outer
                 ' Catch, which throws away the positions just read and restores the saved ones.
                 m_SideOfPier = m_Telescope(11, "")

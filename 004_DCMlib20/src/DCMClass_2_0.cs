@@ -519,7 +519,7 @@ namespace DCMlib_2_0
 
             // Only the transmit buffer is purged. The receive side was already drained by the
             // reads above.
-            if (AmountInTxQueue != 0) FT_Purge(FTHandle, 0x00000002);
+            if (AmountInTxQueue != 0) FT_Purge(FTHandle, FT_PURGE_TX);
 
             // The returned status is that of the last driver call. Write ignores it.
             return Error;
