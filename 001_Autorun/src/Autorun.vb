@@ -227,25 +227,23 @@ Public Class Autorun
     End Sub
 
     Private Sub Button_Building_Plans_55M_AstroCenter_B_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Building_Plans_55M_AstroCenter_B.Click
-        ' The target is a PDF despite the variable name; OpenFile treats files and folders alike,
-        ' so only the path matters.
-        Dim Folder As String = "Dome_Buildings_Plans\Dome_55M\55M_Dome_Plans_For_Architects.pdf"
+        Dim File As String = "Dome_Buildings_Plans\Dome_55M\55M_Dome_Plans_For_Architects.pdf"
 
-        OpenFile(Folder)
+        OpenFile(File)
     End Sub
 
     Private Sub Button_Card_PlugAndPlay_Diagram_55M_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Card_PlugAndPlay_Diagram_55M.Click
         ' The designer labels this button for both 4M and 55M domes, so this one file serves both
         ' sizes.
-        Dim Folder As String = "MiveVia_USB_Cards\MiveVia_USB_Card_2_0\Plug_And_Play_Wiring_For_2.0_Card\MiveVia_USB_Card_v2.0_PlugAndPlay_For_55M_Dome.pdf"
+        Dim File As String = "MiveVia_USB_Cards\MiveVia_USB_Card_2_0\Plug_And_Play_Wiring_For_2.0_Card\MiveVia_USB_Card_v2.0_PlugAndPlay_For_55M_Dome.pdf"
 
-        OpenFile(Folder)
+        OpenFile(File)
     End Sub
 
     Private Sub Button_Card_PlugAndPlay_Diagram_3M_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Card_PlugAndPlay_Diagram_3M.Click
-        Dim Folder As String = "MiveVia_USB_Cards\MiveVia_USB_Card_2_0\Plug_And_Play_Wiring_For_2.0_Card\MiveVia_USB_Card_v2.0_PlugAndPlay_For_3M_V3_Dome.pdf"
+        Dim File As String = "MiveVia_USB_Cards\MiveVia_USB_Card_2_0\Plug_And_Play_Wiring_For_2.0_Card\MiveVia_USB_Card_v2.0_PlugAndPlay_For_3M_V3_Dome.pdf"
 
-        OpenFile(Folder)
+        OpenFile(File)
     End Sub
 
     Private Sub Button_Sample_3M_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Sample_3M.Click

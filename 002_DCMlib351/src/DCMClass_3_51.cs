@@ -283,7 +283,7 @@ namespace DCMlib_3_51
         private static extern unsafe uint FT_GetDeviceInfo(uint FTHandle, ref uint FT_DEVICE, ref uint FT_ID, void* pSerialNumber, void* pDescription, void* nic);
 
         [DllImport("ftd2xx.dll")]
-        private static extern uint FT_GetComPortNumber(uint FTHandle, ref short ReadTimeout);
+        private static extern uint FT_GetComPortNumber(uint FTHandle, ref short ComPortNumber);
 
         [DllImport("ftd2xx.dll")]
         private static extern uint FT_SetResetPipeRetryCount(uint FTHandle, uint dwRetryCount);
@@ -1324,9 +1324,9 @@ namespace DCMlib_3_51
         }
 
         //Set maximum calibration for extended counter
-        public void SetCounterMaxExt(Int32 Min, ref uint Error)
+        public void SetCounterMaxExt(Int32 Max, ref uint Error)
         {
-            Error = WriteCommand((byte)c.SetCounterMaxExt, BitConverter.GetBytes(Min));
+            Error = WriteCommand((byte)c.SetCounterMaxExt, BitConverter.GetBytes(Max));
         }
 
         //Set minimum calibration for extended counter
@@ -2311,7 +2311,7 @@ namespace DCMlib_3_51
             return FullSystemCalReq;
         }
 
-        //Call ft_devrload(dsd2xx.dll function)
+        //Call FT_Reload (ftd2xx.dll function)
         public uint FtReload()
         {
             uint Error;

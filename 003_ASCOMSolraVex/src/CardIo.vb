@@ -312,11 +312,11 @@ Public Class CardIo
     ''' anyway.
     ''' </summary>
     Private Sub WaitForCommandEnd()
-        Dim cunt As Integer = 0
+        Dim count As Integer = 0
         Do While mCommandInProgres
             Dome_TopLevel_Command.Pause_Soft(202)
-            cunt += 1
-            If cunt > 20 Then
+            count += 1
+            If count > 20 Then
                 Dome_TopLevel_Command.Pause_Soft(205)
                 mCommandInProgres = False
                 Exit Sub

@@ -335,7 +335,7 @@ Public Class Class_DomeMapPoints
         Dim tmp_alt As Double
         Dim TelLatitude As Double
 
-        Dim DoSchedule As Boolean
+        Dim SavedUseMapPoint As Boolean
         Dim PosDomeAz As Double
         Dim SideOfPier As ASCOM.DeviceInterface.PierSide
         Dim PartOfTheSky As Object
@@ -346,7 +346,7 @@ Public Class Class_DomeMapPoints
         n = 0
         Me.MapPoints.Clear()
 
-        DoSchedule = My.Settings.Def_MapPoint_UseMapPoint
+        SavedUseMapPoint = My.Settings.Def_MapPoint_UseMapPoint
         ' The setting is switched off for the loop and restored afterwards, including when no
         ' telescope is present.
         My.Settings.Def_MapPoint_UseMapPoint = False
@@ -372,7 +372,7 @@ Public Class Class_DomeMapPoints
         End If
 
         GenerateDomeMapPoints_Dome = n
-        My.Settings.Def_MapPoint_UseMapPoint = DoSchedule
+        My.Settings.Def_MapPoint_UseMapPoint = SavedUseMapPoint
         MapPointsChanged = True
 
     End Function

@@ -787,16 +787,16 @@ Public Class Class_Telescope
     End Function
     Public Shared Function Get_Site_Longitude_From_Settings() As Double
         Dim tmp As Double = 0
-        Dim LatDirection As String
+        Dim LongDirection As String
         ' Any direction other than "E" is taken as west and made negative.
         If My.Settings.Def_Site_Longitude_Direction = "E" Then
-            LatDirection = "+"
+            LongDirection = "+"
         Else
-            LatDirection = "-"
+            LongDirection = "-"
         End If
-        Dim SiteLat As String = LatDirection & My.Settings.Def_Site_Longitude_Degrees.ToString & ":" & My.Settings.Def_Site_Longitude_Minutes.ToString & _
+        Dim SiteLong As String = LongDirection & My.Settings.Def_Site_Longitude_Degrees.ToString & ":" & My.Settings.Def_Site_Longitude_Minutes.ToString & _
             ":" & My.Settings.Def_Site_Longitude_Seconds.ToString
-        tmp = ASCOMUtilitiesUtil.DMSToDegrees(SiteLat)
+        tmp = ASCOMUtilitiesUtil.DMSToDegrees(SiteLong)
         Get_Site_Longitude_From_Settings = tmp
     End Function
 

@@ -93,24 +93,24 @@ Partial Public Class Config
         Try
             Dim site_info As Object = Nothing
 
-            Dim Dec As String
-            Dim Ra As String
+            Dim Latitude_DMS As String
+            Dim Longitude_DMS As String
 
             ' The telescope object is created on demand and dropped only on success. After an
             ' exception it stays in place.
             If myDome.Global_Telescope Is Nothing Then Global_Telescope_Init()
             site_info = myDome.Global_Telescope.Site_Lat_Long_Elevation(My.Settings.Def_Telescope_Type)
 
-            Dec = ASCOMUtilitiesUtil.DegreesToDMS(myDome.Global_Telescope.Site_Latitude)
-            Ra = ASCOMUtilitiesUtil.DegreesToDMS(myDome.Global_Telescope.Site_Longitude)
+            Latitude_DMS = ASCOMUtilitiesUtil.DegreesToDMS(myDome.Global_Telescope.Site_Latitude)
+            Longitude_DMS = ASCOMUtilitiesUtil.DegreesToDMS(myDome.Global_Telescope.Site_Longitude)
             Def_Site_Elevation.Text = CStr(myDome.Global_Telescope.Site_Elevation).Trim
             Dim temp1 As String = ""
-            Degrees_To_DD_MM_SS_Sign(Dec, my_Local_pomoc1, my_Local_pomoc2, my_Local_pomoc3, temp1)
+            Degrees_To_DD_MM_SS_Sign(Latitude_DMS, my_Local_pomoc1, my_Local_pomoc2, my_Local_pomoc3, temp1)
             If temp1 = "+" Then Def_Site_Latitude_Direction.Text = "N" Else Def_Site_Latitude_Direction.Text = "S"
             Def_Site_Latitude_Degrees.Text = my_Local_pomoc1
             Def_Site_Latitude_Minutes.Text = my_Local_pomoc2
             Def_Site_Latitude_Seconds.Text = my_Local_pomoc3
-            Degrees_To_DD_MM_SS_Sign(Ra, my_Local_pomoc1, my_Local_pomoc2, my_Local_pomoc3, temp1)
+            Degrees_To_DD_MM_SS_Sign(Longitude_DMS, my_Local_pomoc1, my_Local_pomoc2, my_Local_pomoc3, temp1)
 
             'Direction is not matter insiede the scope this is azimuth value so -  +/- direction is not matter
             If temp1 = "+" Then Def_Site_Longitude_Direction.Text = "E" Else Def_Site_Longitude_Direction.Text = "W"

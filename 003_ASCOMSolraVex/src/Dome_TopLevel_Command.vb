@@ -487,10 +487,10 @@ Module Dome_TopLevel_Command
     ''' </summary>
     Sub Wait_For_Dome_Stop()
         Dim AzCounter As Long = 0
-        Dim TimeoutCounter As Long = 1
+        Dim AzCounterAfterPause As Long = 1
         ' The two counters start at different values so the loop body runs at least once. Each
         ' pass takes about 250 ms plus Def_DomeStopPause.
-        While AzCounter <> TimeoutCounter
+        While AzCounter <> AzCounterAfterPause
             If myDome.card.DomeState = CardIo.TDomeState.DomeOnStanBy Then
                 DomeAction_List_Add_Command(CardIo.TAction.DomeStop, 0, 0)
                 DomeAction_List_Add_Command(CardIo.TAction.DomeDoNothing, 0, 0)
@@ -499,7 +499,7 @@ Module Dome_TopLevel_Command
             Pause_Soft(250)
             AzCounter = myDome.DomeAzCounter
             Pause_Soft(My.Settings.Def_DomeStopPause)
-            TimeoutCounter = myDome.DomeAzCounter
+            AzCounterAfterPause = myDome.DomeAzCounter
         End While
         Wait_For_Dome_State(CardIo.TDomeState.DomeStop, CardIo.TDomeState.DomeStop, CardIo.TDomeState.DomeStop)
     End Sub
@@ -2518,7 +2518,7 @@ Module Dome_TopLevel_Command
         Dim astroUtils As ASCOM.Astrometry.AstroUtils.AstroUtils
         Dim Day As Integer
         Dim Month As Integer
-        Dim Earth As New ASCOM.Astrometry.NOVASCOM.Planet
+        Dim SkyBody As New ASCOM.Astrometry.NOVASCOM.Planet
         Dim MoonRiseSetTimes As ArrayList
         Dim AltAz As New ASCOM.Astrometry.NOVASCOM.PositionVector
         Dim Site As New ASCOM.Astrometry.NOVASCOM.Site
@@ -2534,9 +2534,9 @@ Module Dome_TopLevel_Command
         SiteElevation = Class_Telescope.Get_Site_Elevation_From_Settings()
 
         'Set up the moon
-        Earth.Name = SunOrMoon.Name
-        Earth.Number = SunOrMoon.Number
-        Earth.Type = SunOrMoon.Type
+        SkyBody.Name = SunOrMoon.Name
+        SkyBody.Number = SunOrMoon.Number
+        SkyBody.Type = SunOrMoon.Type
 
         'Set up the site
         Site.Height = SiteElevation
@@ -2550,9 +2550,9 @@ Module Dome_TopLevel_Command
         'NOW we're ready to go. Calculate for the current time
         PlanDate = Astro32.ASCOMUtilitiesUtil.DateLocalToJulian(Current_Date)
 
-        AltAz = Earth.GetLocalPosition(PlanDate, Site)
+        AltAz = SkyBody.GetLocalPosition(PlanDate, Site)
         ' Now get the apparent, topocentric altitude and azimuth
-        AltAz = Earth.GetTopocentricPosition(PlanDate, Site, True)
+        AltAz = SkyBody.GetTopocentricPosition(PlanDate, Site, True)
 
         SunOrMoon.Alt = AltAz.Elevation
         SunOrMoon.Az = AltAz.Azimuth

@@ -2120,20 +2120,20 @@ Public Class MiveViaCard_v201
         Get
             ' Reading overwrites both settings from the card. Bit 0 set means two shutters, and
             ' bit 1 set means the shutters are not cable powered.
-            Dim toSend As Byte
-            toSend = Card.GetShutterConfig(myDome.CardError.ErrorNum)
+            Dim received As Byte
+            received = Card.GetShutterConfig(myDome.CardError.ErrorNum)
 
-            If Me.getBit(toSend, 0) = CheckState.Checked Then
+            If Me.getBit(received, 0) = CheckState.Checked Then
                 My.Settings.Def_Use_Two_Shutters = True
             Else
                 My.Settings.Def_Use_Two_Shutters = False
             End If
-            If Me.getBit(toSend, 1) = CheckState.Checked Then
+            If Me.getBit(received, 1) = CheckState.Checked Then
                 My.Settings.Def_Shutter_Powered_By_Cable = False
             Else
                 My.Settings.Def_Shutter_Powered_By_Cable = True
             End If
-            Return toSend
+            Return received
 
         End Get
         Set(ByVal Value As Byte)

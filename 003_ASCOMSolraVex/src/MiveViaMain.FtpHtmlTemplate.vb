@@ -20,7 +20,7 @@ Partial Public Class MiveViaMain
 
         Dim TempText, temperature As String
         ' These are Object because they hold late-bound COM values from the camera.
-        Dim OptionOne, FilterNames, JobNum, filter As Object
+        Dim FilterIndex, FilterNames, CameraStatusCode, filter As Object
 
 
         ' Replace Parmeteres 
@@ -85,21 +85,21 @@ Partial Public Class MiveViaMain
                 CCDCamera.LinkEnabled = True
             End If
 
-            OptionOne = CCDCamera.Filter
+            FilterIndex = CCDCamera.Filter
             FilterNames = CCDCamera.FilterNames
 
 
             ' The camera's current filter value is used as the index into its filter name list.
-            filter = FilterNames(OptionOne)
+            filter = FilterNames(FilterIndex)
 
             ' Two decimals at most, padded to six characters before the unit. For example, -12.345
             ' gives "-12.35°C" and 5.5 gives "5.5   °C".
             temperature = Format(Dome_TopLevel_Command.My_CDbl(CCDCamera.Temperature), "##.##").PadRight(6, " "c) + "°C"
 
-            JobNum = CCDCamera.CameraStatus
+            CameraStatusCode = CCDCamera.CameraStatus
             ' This stays as the text for any status code not listed below, such as 14.
             TempText = "unknown camera starus"
-            Select Case JobNum
+            Select Case CameraStatusCode
                 Case 0 : TempText = "Camera is not connected"
                 Case 1 : TempText = "Camera is reporting an error"
                 Case 2 : TempText = "Camera is connected but inactive"

@@ -148,46 +148,46 @@ Partial Public Class MiveViaMain
     ''' Issues one card call per input and multimeter channel, pausing between calls.
     ''' </summary>
     Private Sub InternalSensor_Read()
-        Dim DomeAz As Object
+        Dim ReadValue As Object
         ' The delay is zero here, so every Pause_Soft call gets 0.
         Dim SerialDelay As Long = 0
 
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Input_CloudSensor_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Input_CloudSensor_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Input_FreeInputSensor_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Input_FreeInputSensor_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Input_ObservatorySafe_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Input_ObservatorySafe_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Input_PowerFailure_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Input_PowerFailure_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Input_RainSensor_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Input_RainSensor_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Input_ScopeAtHomeSensor_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Input_ScopeAtHomeSensor_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
 
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Multimeter_Humidity_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Multimeter_Humidity_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Multimeter_LinkStrength_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Multimeter_LinkStrength_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Multimeter_PowerSource12V_Battery_Main_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Multimeter_PowerSource12V_Battery_Main_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Multimeter_PowerSource12V_Battery_Shutter_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Multimeter_PowerSource12V_Battery_Shutter_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Multimeter_PowerSource12V_Internal_Main_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Multimeter_PowerSource12V_Internal_Main_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Multimeter_PowerSource12V_Internal_Shutter_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Multimeter_PowerSource12V_Internal_Shutter_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Multimeter_Preassure_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Multimeter_Preassure_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Multimeter_Temperature_HumiditySensor_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Multimeter_Temperature_HumiditySensor_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Multimeter_Temperature_In_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Multimeter_Temperature_In_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.Multimeter_Temperature_Out_Read
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.Multimeter_Temperature_Out_Read
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
 
         'PowerStatus
-        If (myDome.card IsNot Nothing) Then DomeAz = myDome.card.PowerSoursceStatus_Set
+        If (myDome.card IsNot Nothing) Then ReadValue = myDome.card.PowerSoursceStatus_Set
         Dome_TopLevel_Command.Pause_Soft(SerialDelay)
     End Sub
     ''' <summary>

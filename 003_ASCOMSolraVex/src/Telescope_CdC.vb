@@ -45,10 +45,9 @@ Public Class Telescope_CdC
     Private m_Old_Tracking As Boolean = False
     Private m_Old_SideOfPier As ASCOMDeviceInterface.PierSide = ASCOMDeviceInterface.PierSide.pierUnknown
     ''' <summary>
-    ''' Holds a TCP port number, not a socket handle; Cdc_Command turns it into "localhost:"
-    ''' followed by the port.
+    ''' The planetarium's TCP port; Cdc_Command turns it into "localhost:" followed by the port.
     ''' </summary>
-    Private m_CdC_Socket As Long = My.Settings.Def_Telescope_IP_Port_For_CdC
+    Private m_CdC_Port As Long = My.Settings.Def_Telescope_IP_Port_For_CdC
 
     Private m_errorInfo As Class_Telescope.ErrorInfo = Class_Telescope.ErrorInfo.noError
     Public ReadOnly Property ErrorInfo() As Class_Telescope.ErrorInfo
@@ -60,7 +59,7 @@ Public Class Telescope_CdC
     ''' Returns "" whenever the connection or any read or write fails, because every exception is
     ''' swallowed here. Callers must treat an empty reply as failure.
     ''' </summary>
-    Private Function Cdc_Command(ByVal Socket As Long, ByVal Command As String, ByVal Parameter As String) As String
+    Private Function Cdc_Command(ByVal Port As Long, ByVal Command As String, ByVal Parameter As String) As String
         Dim reply As String = ""
         Dim CdC_Socket As Object
         Dim CdC_Status As Object
@@ -70,7 +69,7 @@ Public Class Telescope_CdC
         ' .localhost:7070
         Try
             CdC_Socket = CreateObject("Socket.TCP")
-            CdC_Socket.Host = "localhost:" + CStr(Socket).Trim
+            CdC_Socket.Host = "localhost:" + CStr(Port).Trim
 
             CdC_Socket.open()
             ' The server sends a line as soon as the connection opens. It must be read and
@@ -99,10 +98,10 @@ Public Class Telescope_CdC
             '
             '   Get info needed to display web page
             '
-            Return Cdc_Command(m_CdC_Socket, "GETOBS", "")
+            Return Cdc_Command(m_CdC_Port, "GETOBS", "")
         End Get
         Set(ByVal value As String)
-            Cdc_Command(m_CdC_Socket, "SETOBS", value)
+            Cdc_Command(m_CdC_Port, "SETOBS", value)
         End Set
     End Property
 
@@ -110,7 +109,7 @@ Public Class Telescope_CdC
         m_errorInfo = Class_Telescope.ErrorInfo.noError
 
         Try
-            Dim CdC_Ra_Dec As String = Cdc_Command(m_CdC_Socket, "GETSCOPERADEC", "")
+            Dim CdC_Ra_Dec As String = Cdc_Command(m_CdC_Port, "GETSCOPERADEC", "")
             ' RA is everything before the first space and Dec is everything after it. For a
             ' 20-character reply with the space at index 9, ra is characters 0–8 and dec is the 10
             ' characters from index 10. An empty or space-free reply gives -1 here, so Substring

@@ -291,7 +291,7 @@ End Enum
     Public def_RegFileName = "c:\MiveVia\MiveVia_Reg_Info.txt"
 
     Function GetDomeAzPosition(ByVal DomeAzCounter As Integer) As Double
-        Dim DomeAztException As Double
+        Dim WholeTurns As Double
 
         If (DomeAzCounter = 0) Then
             GetDomeAzPosition = My.Settings.Def_DomeHomePosition
@@ -300,14 +300,14 @@ End Enum
             ' degrees, measured back from a full turn and added to the home azimuth. Example: home
             ' 90, 1000 counts per turn, counter 250 gives 90 + 0.36 × 750 = 360, which wraps to 0.
             GetDomeAzPosition = My.Settings.Def_DomeHomePosition + (360 / My.Settings.Def_DomeAzCounterFor360) * (My.Settings.Def_DomeAzCounterFor360 - DomeAzCounter)
-            DomeAztException = System.Math.Truncate(GetDomeAzPosition / 360)
+            WholeTurns = System.Math.Truncate(GetDomeAzPosition / 360)
             If (GetDomeAzPosition >= 360) Then
-                GetDomeAzPosition = GetDomeAzPosition - (DomeAztException * 360)
+                GetDomeAzPosition = GetDomeAzPosition - (WholeTurns * 360)
             End If
             ' Below zero (counter above one turn) the value is lifted into 0..360. Example:
             ' counter 1500 gives 90 - 180 = -90, which becomes 270.
             If (GetDomeAzPosition < 0) Then
-                GetDomeAzPosition = 360 - (DomeAztException * 360) - (-1 * GetDomeAzPosition)
+                GetDomeAzPosition = 360 - (WholeTurns * 360) - (-1 * GetDomeAzPosition)
             End If
         End If
     End Function

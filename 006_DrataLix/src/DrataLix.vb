@@ -269,13 +269,13 @@ Public Class DrataLix
 
     Private Sub ReadInfo()
         Try
-            Dim Strwrite As System.IO.StreamReader
+            Dim VersionReader As System.IO.StreamReader
             Dim myCient As New Net.WebClient
 
-            Strwrite = New IO.StreamReader(myCient.OpenRead(http_version_Info), True)
-            Strwrite.ReadLine()
-            Dim st2 As String = Strwrite.ReadToEnd
-            Strwrite.Close()
+            VersionReader = New IO.StreamReader(myCient.OpenRead(http_version_Info), True)
+            VersionReader.ReadLine()
+            Dim st2 As String = VersionReader.ReadToEnd
+            VersionReader.Close()
 
             TextBox_WhatsNew.Text = st2
         Catch ex As Exception

@@ -136,29 +136,29 @@ End Class
 Public Class DailySchedulerTests
 
     Private Shared Function RunDay(folder As Object) As Object
-        Dim S_ = ASCOM.SolraVex.My.MySettings.Default
+        Dim settings = ASCOM.SolraVex.My.MySettings.Default
         Dim dir = Path.Combine(CStr(folder), "Scripts")
         Directory.CreateDirectory(dir)
-        S_.Def_Script_Directory = dir
+        settings.Def_Script_Directory = dir
         File.WriteAllText(Path.Combine(dir, "Daily_Start.txt"), "GOTO 20" & vbCrLf)
         File.WriteAllText(Path.Combine(dir, "Daily_Finish.txt"), "GOTO 200" & vbCrLf)
         For Each moment In {Now, Now.AddMinutes(1)}
             File.WriteAllText(Path.Combine(dir, moment.ToString("HH_mm") & ".txt"), "RELAY FAN ON" & vbCrLf)
         Next
         Dim zoneHours = TimeZone.CurrentTimeZone.GetUtcOffset(Now).TotalHours
-        S_.Def_Site_Latitude_Degrees = 0
-        S_.Def_Site_Longitude_Direction = If(zoneHours >= 0, "E", "W")
-        S_.Def_Site_Longitude_Degrees = Math.Abs(zoneHours) * 15
-        S_.Def_Daily_Object_Selector = "Sun"
-        S_.Def_Daily_Start_On_Object_Rise = True
-        S_.Def_Daily_Finish_On_Object_Set = True
+        settings.Def_Site_Latitude_Degrees = 0
+        settings.Def_Site_Longitude_Direction = If(zoneHours >= 0, "E", "W")
+        settings.Def_Site_Longitude_Degrees = Math.Abs(zoneHours) * 15
+        settings.Def_Daily_Object_Selector = "Sun"
+        settings.Def_Daily_Start_On_Object_Rise = True
+        settings.Def_Daily_Finish_On_Object_Set = True
         For Each day In {"Monday", "Tuesday", "Wednesday", "Thursday", "Friday", "Saturday", "Sunday"}
-            S_("Def_Daily_Day_" & day) = True
+            settings("Def_Daily_Day_" & day) = True
         Next
-        S_.Def_Daily_Activate_Daily_Scripts = True
+        settings.Def_Daily_Activate_Daily_Scripts = True
         DriverFixture.WaitFor(Function() Math.Round(myDome.DomeAz) = 20 And Idle() And myDome.card.FanOnOff = CheckState.Checked, 60)
         Threading.Thread.Sleep(3000)
-        Return Math.Round(myDome.DomeAz) & " " & S_.Def_Daily_Start_Script_Was_Rised & " " & S_.Def_Daily_Finish_Script_Was_Rised
+        Return Math.Round(myDome.DomeAz) & " " & settings.Def_Daily_Start_Script_Was_Rised & " " & settings.Def_Daily_Finish_Script_Was_Rised
     End Function
 
     <Fact>
@@ -181,35 +181,35 @@ Public Class SafetyTests
     End Sub
 
     Private Shared Function StallOvertimeAndPowerFailure(folder As Object) As Object
-        Dim S_ = ASCOM.SolraVex.My.MySettings.Default
-        S_.Def_Log_Enable = True
-        S_.Def_RotateMinDelta = 100000
-        S_.Def_Rotate_TimeCheck = 1
+        Dim settings = ASCOM.SolraVex.My.MySettings.Default
+        settings.Def_Log_Enable = True
+        settings.Def_RotateMinDelta = 100000
+        settings.Def_Rotate_TimeCheck = 1
         Dim logFile = Path.Combine(CStr(folder), "MiveViaUSBCard_Log.txt")
         Press(Window.ButtonCW, True)
         ' The command worker clears code 1000 as soon as it has stopped the dome: its log line stays.
         DriverFixture.WaitFor(Function() ReadShared(logFile).Contains("1000 Dome Rotate To Slow"), 20)
         Press(Window.ButtonCW, False)
-        S_.Def_Rotate_TimeCheck = 5
+        settings.Def_Rotate_TimeCheck = 5
         DriverFixture.WaitFor(AddressOf Idle, 30)
 
-        S_.Def_Shutter_1_MaxOpeningTime = 1
+        settings.Def_Shutter_1_MaxOpeningTime = 1
         Click(Window.Button_Shuter_1_On)
         DriverFixture.WaitFor(Function() myDome.GetShutterStatus() = ASCOM.DeviceInterface.ShutterState.shutterOpen And Idle(), 60)
-        S_.Def_Shutter_1_MaxOpeningTime = 50
+        settings.Def_Shutter_1_MaxOpeningTime = 50
         Dim log = ReadShared(logFile)
 
         Dim dir = Path.Combine(CStr(folder), "Scripts")
         Directory.CreateDirectory(dir)
-        S_.Def_Script_Directory = dir
+        settings.Def_Script_Directory = dir
         File.WriteAllText(Path.Combine(dir, "Power_Failure.txt"), "RELAY LIGHT ON" & vbCrLf)
-        S_.Def_Internal_Sensors_Read_Interval = 1
-        S_.Def_Use_Card_NoPower_Sensor = True
+        settings.Def_Internal_Sensors_Read_Interval = 1
+        settings.Def_Use_Card_NoPower_Sensor = True
         Dim device = CardDevice()
         device.Inp(CardIo.TInpRole.PowerFailure) = CheckState.Checked
         DriverFixture.WaitFor(Function() myDome.GetShutterStatus() = ASCOM.DeviceInterface.ShutterState.shutterClosed And myDome.card.LightOnOff = CheckState.Checked, 90)
         device.Inp(CardIo.TInpRole.PowerFailure) = CheckState.Unchecked
-        S_.Def_Use_Card_NoPower_Sensor = False
+        settings.Def_Use_Card_NoPower_Sensor = False
         File.Delete(Path.Combine(dir, "Power_Failure.txt"))
         DriverFixture.WaitFor(Function() myDome.CardPowerStatus = CardIo.PowerStatus.PowerOk, 30)
         Click(Window.ButtonOnOff_All)

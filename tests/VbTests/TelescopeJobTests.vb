@@ -13,7 +13,7 @@ Public Class TelescopeJobTests
         Me.Driver = driver
     End Sub
 
-    Private Shared ReadOnly Property S_ As ASCOM.SolraVex.My.MySettings
+    Private Shared ReadOnly Property settings As ASCOM.SolraVex.My.MySettings
         Get
             Return ASCOM.SolraVex.My.MySettings.Default
         End Get
@@ -34,11 +34,11 @@ Public Class TelescopeJobTests
 
     ''' <summary>The telescope type and its setting; the park sensor and method the code names (the default "ASCOM AtPark" is none of them).</summary>
     Private Shared Sub Choose(type As String, Optional port As Integer = 0, Optional file_ As String = "")
-        S_.Def_Telescope_Type = type
-        S_.Def_TelescopeParkSensorType = "Telescope Driver AtPark Solution"
-        S_.Def_TelescopeParkMethod = "Telescope Driver AtPark Solution"
-        S_.Def_Telescope_IP_Port_For_CdC = port
-        S_.Def_TelescopeStatusFileName = file_
+        settings.Def_Telescope_Type = type
+        settings.Def_TelescopeParkSensorType = "Telescope Driver AtPark Solution"
+        settings.Def_TelescopeParkMethod = "Telescope Driver AtPark Solution"
+        settings.Def_Telescope_IP_Port_For_CdC = port
+        settings.Def_TelescopeStatusFileName = file_
         Dim p As New ASCOM.Utilities.Profile With {.DeviceType = "Dome"}
         p.WriteValue(myDome.csDriverID, "Telescope_ProgID", If(type = "ASCOM", "ASCOM.StandIn.Telescope", ""))
     End Sub
@@ -51,8 +51,8 @@ Public Class TelescopeJobTests
     Private Shared Sub Restore()
         If myDome.Global_Telescope IsNot Nothing Then Press(Window.ButtonTelescopeConnect, "Not Connected", False)
         Choose("no Scope")
-        S_.Def_TelescopeParkSensorType = "ASCOM AtPark"
-        S_.Def_TelescopeParkMethod = "ASCOM AtPark"
+        settings.Def_TelescopeParkSensorType = "ASCOM AtPark"
+        settings.Def_TelescopeParkMethod = "ASCOM AtPark"
     End Sub
 
     Private Shared Function ConnectHomeParkDisconnect(arg As Object) As Object
@@ -108,9 +108,9 @@ Public Class TelescopeJobTests
 
     Private Shared Function CardParkSensor(status As Object) As Object
         Choose("FileSystem", 0, CStr(status))
-        S_.Def_TelescopeParkSensorType = "MiveVia Card Telescope AtPark Sensor"
-        Dim interval = S_.Def_Internal_Sensors_Read_Interval
-        S_.Def_Internal_Sensors_Read_Interval = 1
+        settings.Def_TelescopeParkSensorType = "MiveVia Card Telescope AtPark Sensor"
+        Dim interval = settings.Def_Internal_Sensors_Read_Interval
+        settings.Def_Internal_Sensors_Read_Interval = 1
         Dim device = CardDevice()
         Try
             Press(Window.ButtonTelescopeConnect, "Disc", False)
@@ -119,7 +119,7 @@ Public Class TelescopeJobTests
             Return Shown(False)
         Finally
             device.Inp(CardIo.TInpRole.ScopeAthome) = CheckState.Unchecked
-            S_.Def_Internal_Sensors_Read_Interval = interval
+            settings.Def_Internal_Sensors_Read_Interval = interval
             Restore()
         End Try
     End Function
@@ -140,24 +140,24 @@ Public Class TelescopeJobTests
             "00002.00000; 00100.00000; 00050.00000; 00150.00000; 00050.00000; 00000.00000; 00000.00000") & vbCrLf)
         WriteScopeStatus(status, "0", 90, 90)
         Choose("FileSystem", 0, status)
-        S_.Def_Scope_Y0 = -500
+        settings.Def_Scope_Y0 = -500
         Try
             Press(Window.ButtonTelescopeConnect, "Disc", False)
             Click(Window.ButtonSyncScope)
             ' The telescope at the zenith, its pier 500 mm off the dome's centre to the south-west side: the dome turns to 270.
             DriverFixture.WaitFor(Function() Math.Round(myDome.DomeAz) = 270 And Not myDome.Slewing(), 120)
             Dim geometry = Math.Round(myDome.DomeAz)
-            S_.Def_MapPoint_FileName = map
+            settings.Def_MapPoint_FileName = map
             myDome.Map_Point_LoadPoints()
-            S_.Def_MapPoint_UseMapPoint = True
+            settings.Def_MapPoint_UseMapPoint = True
             WriteScopeStatus(status, "0", 30, 100)
             DriverFixture.WaitFor(Function() Math.Round(myDome.DomeAz) = 150 And Not myDome.Slewing(), 120)
             Return geometry & " " & Math.Round(myDome.DomeAz) & " " & myDome.MapPointsIndicator
         Finally
             If myDome.card.ScopeSync = CheckState.Checked Then Click(Window.ButtonSyncScope)
             DriverFixture.WaitFor(Function() myDome.card.ScopeSync = CheckState.Unchecked And Idle(), 30)
-            S_.Def_MapPoint_UseMapPoint = False
-            S_.Def_Scope_Y0 = 0
+            settings.Def_MapPoint_UseMapPoint = False
+            settings.Def_Scope_Y0 = 0
             Restore()
         End Try
     End Function
