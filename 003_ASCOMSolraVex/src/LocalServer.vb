@@ -57,6 +57,11 @@ Namespace LocalServer.ASCOM.SolraVex
         ''' </summary>
         <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)>
         Private Sub RunMainWindow()
+            ' Under Mono a DoEvents of a handler still running when the window closes (Pause_Soft)
+            ' can take the quit message, leaving the loop without windows: it is asked again.
+            Dim Ended As New Timer With {.Interval = 500}
+            AddHandler Ended.Tick, Sub() If Global.ASCOM.SolraVex.myDome.MiveViaMainForm.IsDisposed Then Application.ExitThread()
+            Ended.Start()
             Application.Run(Global.ASCOM.SolraVex.myDome.MiveViaMainForm)
         End Sub
 
