@@ -1894,12 +1894,10 @@ Public Class CardIo
     ''' </summary>
     Public ReadOnly Property PowerSoursceStatus_Get() As PowerStatus
         Get
-            If m_Pover_Status_Counter < m_Power_Status_Counter_Max Then
-                If m_Power_Status = PowerStatus.PowerFail Then
-                    m_Pover_Status_Counter += 1
-                Else
-                    m_Pover_Status_Counter = 0
-                End If
+            If m_Power_Status = PowerStatus.PowerFail Then
+                If m_Pover_Status_Counter < m_Power_Status_Counter_Max Then m_Pover_Status_Counter += 1
+            Else
+                m_Pover_Status_Counter = 0
             End If
             If m_Pover_Status_Counter >= m_Power_Status_Counter_Max And m_Power_Status = PowerStatus.PowerFail Then m_Power_Status = PowerStatus.PowerFail
             If m_Pover_Status_Counter < m_Power_Status_Counter_Max And m_Power_Status = PowerStatus.PowerFail Then m_Power_Status = PowerStatus.PowerGoToFail
