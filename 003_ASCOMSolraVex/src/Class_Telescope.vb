@@ -102,7 +102,7 @@ Public Class Class_Telescope
                 tmp = Get_Site_Elevation_From_Settings()
                 tmp = Get_Site_Latitude_From_Settings()
                 tmp = Get_Site_Longitude_From_Settings()
-                Local_TelescopeIsConnected = True
+                Local_TelescopeIsConnected = O_Telescope IsNot Nothing
                 Local_Site_Lat = Get_Site_Latitude_From_Settings()
                 Local_Site_Long = Get_Site_Longitude_From_Settings()
                 Local_Site_Elevation = Get_Site_Elevation_From_Settings()
@@ -167,11 +167,9 @@ Public Class Class_Telescope
             ' HourAngle_Calculate works from the stored Alt and Az, so it must follow their update
             ' above.
             Me.Local_HourAngle = HourAngle_Calculate
-            ' The pier side reads the stored part of the sky, which is refreshed only on the next
-            ' line. A side derived from the part therefore uses the part stored by the previous
-            ' call.
-            Me.Local_SideOfPier = SideOfPier_Calculate
+            ' The pier side reads the stored part of the sky, so the part is refreshed first.
             Me.Local_PartOfTheSky = PartOfTheSky_Calculate
+            Me.Local_SideOfPier = SideOfPier_Calculate
             Me.Local_TelescopeIsConnected = CBool(O_Telescope.Connect)
             If My.Settings.Def_Telescope_Calculate_Sleving Then
                 ' The first call compares against the initial 0,0 position, so unless the
@@ -190,9 +188,9 @@ Public Class Class_Telescope
             old_Dec = Me.Local_Dec
             old_Ra = Me.Local_Ra
         Catch ex As Exception
-            ' Any failure drops the driver object. Afterwards, calls that reach O_Telescope throw
-            ' or land in their own Catch until a new instance is created.
-            O_Telescope = Nothing
+            ' Any failure keeps the driver object and the last stored values, and is reported
+            ' through Error_Info.
+            Local_errorInfo = ErrorInfo.UnexpectedError
         End Try
     End Sub
 
