@@ -20,8 +20,8 @@ Partial Public Class Config
     myMessage = ""
 
     AzCounterValue = My_CDbl(Def_DomeAzCounterFor360.Text)
-    ' Only zero is replaced here.
-    If AzCounterValue = 0 Then
+    ' Zero or a negative value is replaced here.
+    If AzCounterValue <= 0 Then
       MsgBox("Bad Dome Az Counter for 360 degree value." & vbCrLf &
              "This number must be positiv and diferent then 0." & vbCrLf & "I changed the value to 360.")
       Def_DomeAzCounterFor360.Text = 360
