@@ -40,7 +40,7 @@ Public Class DomeScriptProcesor
             'Do string reading when text begin with '
             i = s.IndexOf("'", 1)
             ss = s.Substring(0, i + 1)
-            s = s.Substring(i + 2, Len(s) - i - 2).Trim
+            If i + 1 < Len(s) Then s = s.Substring(i + 2, Len(s) - i - 2).Trim Else s = ""
             Return ss
 
         End If
@@ -69,13 +69,13 @@ Public Class DomeScriptProcesor
 
         FullScriptFileName = GetScriptFileName(ScriptName)
         ' The reader is opened before the existence test. A failed open is skipped, and the
-        ' FileExists check then bypasses the loop.
+        ' check below then bypasses the loop.
         AllTextLines = My.Computer.FileSystem.OpenTextFileReader(FullScriptFileName)
 
         ' Lines go into this instance's m_Script while the name goes to Script. RunScript then
         ' reads Script.m_Script, so both must be the same object.
         Script.ScriptName = ScriptName
-        If My.Computer.FileSystem.FileExists(FullScriptFileName) = True Then
+        If My.Computer.FileSystem.FileExists(FullScriptFileName) = True AndAlso AllTextLines IsNot Nothing Then
 
             Do Until AllTextLines.EndOfStream
                 Dim ScriptCommand As String = ""
@@ -98,6 +98,7 @@ Public Class DomeScriptProcesor
                 ScriptLine = Nothing
             Loop
 
+            AllTextLines.Close()
             AllTextLines = Nothing
         End If
 

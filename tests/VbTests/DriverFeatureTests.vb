@@ -47,6 +47,29 @@ Public Class DriverFeatureTests
         Assert.Equal("45 Checked|0 Checked|GOTO 45", Driver.Run(AddressOf ScriptsRun, Driver.Folder))
     End Sub
 
+    Private Shared Function ScriptMessage(folder As Object) As Object
+        Settings.Def_Script_Directory = Directory.CreateDirectory(Path.Combine(CStr(folder), "Scripts")).FullName
+        DriverFixture.WaitFor(AddressOf Idle, 60)
+        DriverFixture.OnUI(Sub()
+                               Window.ScriptName.Text = "Note"
+                               Window.ScriptRichTextBox.Text = "MESSAGE 'Dome ready'" & vbCrLf
+                           End Sub)
+        Click(Window.Button_Script_Run)
+        Dim shown As Message_Form = Nothing
+        DriverFixture.WaitFor(Function()
+                                  shown = Application.OpenForms.OfType(Of Message_Form)().FirstOrDefault()
+                                  Return shown IsNot Nothing
+                              End Function, 30)
+        Dim text = shown.Label_Info.Text
+        DriverFixture.WaitFor(AddressOf Idle, 60)
+        Return text
+    End Function
+
+    <Fact>
+    Public Sub ScriptMessage_WithItsTextLast_ShowsTheText()
+        Assert.Equal("'Dome ready'", Driver.Run(AddressOf ScriptMessage, Driver.Folder))
+    End Sub
+
     Private Shared Function SensorsGraphAndHeat(nothing_ As Object) As Object
         Settings.Def_Internal_Sensors_Read_Interval = 1
         Settings.def_thermometers_name_1 = "Card Temp. In"
