@@ -172,7 +172,7 @@ Module Dome_TopLevel_Command
 
     Sub Background_Worker_Start_Dome_Command()
         If myDome.MiveViaMainForm.BackGround_Dome_Command.CancellationPending Then
-            While myDome.MiveViaMainForm.BackGround_Dome_Command.CancellationPending
+            While myDome.MiveViaMainForm.BackGround_Dome_Command.IsBusy
                 Pause_Soft(200)
             End While
         End If
@@ -853,12 +853,18 @@ Module Dome_TopLevel_Command
                     Wait_For_Dome_Stop()
                     Pause_Soft(1000)
                     runTotal = 0
-                    If myDome.Mode = CardIo.TAction.DomeStop Then Exit Sub
+                    If myDome.Mode = CardIo.TAction.DomeStop Then
+                        myDome.DomePositionComparePrecision = OldDomePositionComparePrecision
+                        Exit Sub
+                    End If
                 End If
             End If
             ' Setting Mode to DomeStop aborts calibration after the current step. Nothing is saved
             ' in that case.
-            If myDome.Mode = CardIo.TAction.DomeStop Then Exit Sub
+            If myDome.Mode = CardIo.TAction.DomeStop Then
+                myDome.DomePositionComparePrecision = OldDomePositionComparePrecision
+                Exit Sub
+            End If
         Next
         Pause_Soft(2000)
         Wait_For_Dome_Stop()
@@ -1739,6 +1745,7 @@ Module Dome_TopLevel_Command
         ' A telescope object that already exists is left as it is, and Connect is not set again.
         If myDome.Global_Telescope IsNot Nothing Then Exit Sub
         Global_Telescope_Init()
+        If myDome.Global_Telescope Is Nothing Then Exit Sub
         myDome.Global_Telescope.Connect = True
     End Sub
 
@@ -2295,14 +2302,17 @@ Module Dome_TopLevel_Command
                 ftpc.Password = password
                 ftpc.TransferType = EnterpriseDT.Net.Ftp.FTPTransferType.ASCII
                 ftpc.Connect()
-                FileName = My.Settings.Def_Ftp_Server_Command_FileName
-                If My.Computer.FileSystem.FileExists(FileName) Then My.Computer.FileSystem.DeleteFile(FileName)
-                ftpc.DownloadFile(FileName, serverUri.LocalPath)
-                Dim TmpStr As String = My.Computer.FileSystem.ReadAllText(FileName, System.Text.Encoding.ASCII)
-                If My.Computer.FileSystem.FileExists(FileName) Then My.Computer.FileSystem.DeleteFile(FileName)
-                ftpc.DeleteFile(serverUri.LocalPath)
-                ftpc.Close()  'close the network connection
-                Ftp_Get_String_From_File_On_FTP_Server = TmpStr
+                Try
+                    FileName = My.Settings.Def_Ftp_Server_Command_FileName
+                    If My.Computer.FileSystem.FileExists(FileName) Then My.Computer.FileSystem.DeleteFile(FileName)
+                    ftpc.DownloadFile(FileName, serverUri.LocalPath)
+                    Dim TmpStr As String = My.Computer.FileSystem.ReadAllText(FileName, System.Text.Encoding.ASCII)
+                    If My.Computer.FileSystem.FileExists(FileName) Then My.Computer.FileSystem.DeleteFile(FileName)
+                    ftpc.DeleteFile(serverUri.LocalPath)
+                    Ftp_Get_String_From_File_On_FTP_Server = TmpStr
+                Finally
+                    ftpc.Close()  'close the network connection
+                End Try
             Catch ex As Exception
                 Return ("")
             End Try
@@ -2331,8 +2341,11 @@ Module Dome_TopLevel_Command
                 ftpc.UserName = username
                 ftpc.Password = password
                 ftpc.Connect()
-                ftpc.DeleteFile(serverUri.LocalPath)
-                ftpc.Close()  'close the network connection
+                Try
+                    ftpc.DeleteFile(serverUri.LocalPath)
+                Finally
+                    ftpc.Close()  'close the network connection
+                End Try
             Catch ex As Exception
             End Try
         End If
@@ -2386,6 +2399,10 @@ Module Dome_TopLevel_Command
             My.Settings.Save()
             My.Settings.Reload()
             myDome.Config_Read_Write_to_Registry(myDome.TReadWriteSelector.selSave)
+        End If
+        If Planet.Name Is Nothing Then
+            Planet = Get_Planet(My.Settings.Def_Daily_Object_Selector)
+            Calculate_Current_Sun_Moon_Position(Planet, Current_Date)
         End If
 
         'Calculate Start and Finish time

@@ -184,12 +184,22 @@ Public Class DailySchedulerTests
         Return Math.Round(myDome.DomeAz) & " " & settings.Def_Daily_Start_Script_Was_Rised & " " & settings.Def_Daily_Finish_Script_Was_Rised
     End Function
 
+    Private Shared Function SchedulerFlags(nothing_ As Object) As Object
+        Threading.Thread.Sleep(10000)
+        Return ASCOM.SolraVex.My.MySettings.Default.Def_Daily_Start_Script_Was_Rised & " " & ASCOM.SolraVex.My.MySettings.Default.Def_Daily_Finish_Script_Was_Rised
+    End Function
+
     <Fact>
     Public Sub DailyStartScript_RunsAfterSunrise_AndTheFinishScriptWaitsForSunset_AndTheScriptOfTheMinuteRuns()
         Dim zone = 13 - DateTime.UtcNow.Hour
         If zone < -11 Then zone += 24
-        Using driver As New DriverFixture(New Dictionary(Of String, String) From {{"TZ", "Etc/GMT" & If(zone > 0, "-", "+") & Math.Abs(zone)}})
+        Dim environment As New Dictionary(Of String, String) From {{"TZ", "Etc/GMT" & If(zone > 0, "-", "+") & Math.Abs(zone)}}
+        Using driver As New DriverFixture(environment)
             Assert.Equal("20 True False", driver.Run(AddressOf RunDay, driver.Folder))
+            ' Started again on the same day, the finish script still waits for sunset.
+            Assert.True(driver.Close())
+            driver.Start(environment)
+            Assert.Equal("True False", driver.Run(AddressOf SchedulerFlags))
         End Using
     End Sub
 End Class
