@@ -32,7 +32,12 @@ Module Img_Processor
         If Filename <> "" Then
             Imagefile = New FileInfo(Filename)
             fs = Imagefile.OpenRead()
-            imagem = Image.FromStream(fs)
+            Try
+                imagem = Image.FromStream(fs)
+            Catch
+                fs.Close()
+                Throw
+            End Try
         Else
             If imgIn IsNot Nothing Then
                 imagem = imgIn
@@ -109,14 +114,18 @@ Module Img_Processor
             strFont = New Font("Tahoma", 8, FontStyle.Bold)
             brush = New SolidBrush(Color.Gray)
             gr.DrawString(thCaption, strFont, brush, 0, 0)
+            strFont.Dispose()
+            brush.Dispose()
 
         End If
 
 
+        gr.Dispose()
         OutPicture.Image = bm
         ' The stream stays open until drawing ends, because an image from FromStream keeps reading
         ' from it.
         If fs IsNot Nothing Then
+            imagem.Dispose()
             fs.Close()
         End If
 
@@ -198,10 +207,13 @@ Module Img_Processor
             strFont = New Font("Tahoma", 8, FontStyle.Bold)
             brush = New SolidBrush(Color.Gray)
             gr.DrawString(thCaption, strFont, brush, 10, 10)
+            strFont.Dispose()
+            brush.Dispose()
 
         End If
 
 
+        gr.Dispose()
         Img_Scale = bm
 
     End Function
@@ -254,6 +266,10 @@ Module Img_Processor
         If myCodec > -1 Then
             bm.Save(FileName, imgCodecInfo, imgEncParams)
         End If
+
+        gr.Dispose()
+        img.Dispose()
+        bm.Dispose()
 
 
     End Sub
