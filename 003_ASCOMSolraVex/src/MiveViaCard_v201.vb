@@ -279,10 +279,11 @@ Public Class MiveViaCard_v201
     'card close
     Public Sub CardClose()
 
-        ' CardCounts is left as it was, so a later CardOpen skips CardInit and OpenDevice.
+        ' CardCounts is cleared, so a later CardOpen runs CardInit and OpenDevice again.
         If CardCounts > 0 And Not (myDome.CardError.ErrorNum = &H14) Then
             Card.CloseDevice(myDome.CardError.ErrorNum) 'On card close we will store in memory last dome state that can be loaded on next open
         End If
+        CardCounts = 0
 
     End Sub
 
@@ -1571,10 +1572,9 @@ Public Class MiveViaCard_v201
     'autoclose events
     Public Property Shutter_AutoClose_Events() As Integer
         Get
-            Dim AutoClose As Integer
             ' Bit n of the card's event byte turns on one setting: bit 0 rain, 1 cloud, 2 no
             ' power, 3 low shutter battery, 4 PC link, 5 free input, 6 low dome battery. A clear
-            ' bit leaves its setting as it was, and the value returned is always 0.
+            ' bit leaves its setting as it was, and the byte read is returned.
             Dim Events As Byte = Card.GetAutoCloseEvents(myDome.CardError.ErrorNum)
             If Me.getBit(Events, 0) = CheckState.Checked Then
                 My.Settings.Def_Use_Card_Rain_Sensor = True
@@ -1597,7 +1597,7 @@ Public Class MiveViaCard_v201
             If Me.getBit(Events, 6) = CheckState.Checked Then
                 My.Settings.Def_Use_Low_Dome_Battery_Treshold = True
             End If
-            Return AutoClose
+            Return Events
         End Get
 
         Set(ByVal Value As Integer)
