@@ -305,6 +305,7 @@ Public Class MiveViaCard_v21
         If CardCounts > 0 And myDome.CardError.ErrorNum <> 20 Then
 
             Card.CloseDevice(myDome.CardError.ErrorNum)
+            CardCounts = 0
 
         End If
 
@@ -1500,7 +1501,7 @@ Public Class MiveViaCard_v21
                 My.Settings.Def_Use_Low_Dome_Battery_Treshold = True
             End If
 
-            Return i
+            Return x
         End Get
         Set(ByVal Value As Integer)
 
