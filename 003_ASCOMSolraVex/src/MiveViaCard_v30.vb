@@ -286,6 +286,7 @@ Public Class MiveViaCard_v30
     Public Sub CardClose()
         ' CloseDevice is skipped while the last error is &H14, and also when no card was counted.
         If ((CardCounts > 0) And (myDome.CardError.ErrorNum <> &H14)) Then Card.CloseDevice(myDome.CardError.ErrorNum)
+        CardCounts = 0
     End Sub
 
     ''' <summary>
