@@ -313,6 +313,7 @@ Class MiveViaCard_v351
             Card.CloseDevice(myDome.CardError.ErrorNum)
 
         End If
+        CardCounts = 0
 
     End Sub
 
@@ -1275,6 +1276,7 @@ Class MiveViaCard_v351
             If getBit(Res, 4) = CheckState.Checked Then My.MySettings.Default.Def_Use_Card_PCLink_Sensor = True
             If getBit(Res, 5) = CheckState.Checked Then My.MySettings.Default.Def_Use_Card_FreeInput_Sensor = True
             If getBit(Res, 6) = CheckState.Checked Then My.MySettings.Default.Def_Use_Low_Dome_Battery_Treshold = True
+            Return Res
 
         End Get
         Set(ByVal value As Integer)
