@@ -155,8 +155,8 @@ Partial Public Class MiveViaMain
             ' The dew point placeholder is also filled here, so it is replaced when either the
             ' internal sensor group or the weather group is enabled.
             HTML_Page_Text = HTML_Page_Text.Replace("@@Card_Dev_Point", Label_DewPoint.Text)
-            HTML_Page_Text = HTML_Page_Text.Replace("@@Weather_Wind_Speed", Label_HW_WindDirection.Text)
-            HTML_Page_Text = HTML_Page_Text.Replace("@@Weather_Wind_Dir", Label_HW_WindSpid.Text)
+            HTML_Page_Text = HTML_Page_Text.Replace("@@Weather_Wind_Speed", Label_HW_WindSpid.Text)
+            HTML_Page_Text = HTML_Page_Text.Replace("@@Weather_Wind_Dir", Label_HW_WindDirection.Text)
             HTML_Page_Text = HTML_Page_Text.Replace("@@Weather_Temp_In", Label_HW_Indor_Temp.Text)
 
             HTML_Page_Text = HTML_Page_Text.Replace("@@Weather_Temp_Out", Label_Hw_OutDor_Temp.Text)
