@@ -60,7 +60,10 @@ Partial Public Class MiveViaMain
             Dim test As String = myDome.DomeProfile.GetValue(myDome.csDriverID, "Def_DebounceTime_Counter")
             ' An empty value for this key counts as an unpopulated profile and also falls through
             ' to the defaults.
-            If test = "" Then GoTo InitDefaultValue
+            If test = "" Then
+                On Error GoTo 0
+                GoTo InitDefaultValue
+            End If
             myDome.Config_Read_Write_to_Registry(myDome.TReadWriteSelector.selLoad)
             ' Only reached when the load succeeded; switches off the handler so later errors in
             ' this method are not routed to InitDefaultValue.
