@@ -112,7 +112,7 @@ Partial Public Class MiveViaMain
     ''' and 7 the temperature difference. Any other number gives 0.
     ''' </summary>
     Function GetTemperatureFromThrmometer(Thermometer As Byte) As Double
-        Dim Ret As Integer = 0
+        Dim Ret As Double = 0
 
         Select Case Thermometer
             Case 1 : Ret = GetLastPoint_Y(List_TemperatureInDome)
@@ -129,7 +129,7 @@ Partial Public Class MiveViaMain
     ''' Names must match the settings strings exactly; an unknown or empty name gives 0.
     ''' </summary>
     Function GetTemperatureFromThrmometerByName(name As String) As Double
-        Dim Ret As Integer = 0
+        Dim Ret As Double = 0
 
         Select Case name
             Case "Card Temp. In" : Ret = GetTemperatureFromThrmometer(1)
@@ -232,11 +232,11 @@ Partial Public Class MiveViaMain
         ' humidity sensor's own temperature.
         Dew = myDome.m_Weather.Dew_Point(GetLastPoint_Y(List_TemperatureOutSideDome), GetLastPoint_Y(List_Humidity))
 
-        Label_DewPoint.Text = Format(Dew, "00.00") & " °C"
+        If myDome.m_Weather IsNot Nothing Then Label_DewPoint.Text = Format(Dew, "00.00") & " °C"
 
         ' The rain picture shows if either the card rain input or the weather station reports
         ' rain. Or evaluates both sides.
-        If myDome.card.Input_RainSensor_Get = CheckState.Checked Or myDome.m_Weather.RainSensorStatus = Weather.TRainSensorStatus.stRaining Then
+        If myDome.card.Input_RainSensor_Get = CheckState.Checked Or (myDome.m_Weather IsNot Nothing AndAlso myDome.m_Weather.RainSensorStatus = Weather.TRainSensorStatus.stRaining) Then
             PictureBox_Rain.Visible = True
         Else
             PictureBox_Rain.Visible = False
