@@ -470,7 +470,7 @@ Partial Public Class MiveViaMain
 
             If My.Settings.Def_Weather_AllSky_Camera_Ip_Address.Trim <> "" Then
 
-                If My.Settings.Def_Weather_AllSky_Camera_Ip_Address.Trim.StartsWith("http:\\") Or My.Settings.Def_Weather_AllSky_Camera_Ip_Address.Trim.StartsWith("http://") Then
+                If My.Settings.Def_Weather_AllSky_Camera_Ip_Address.Trim.StartsWith("http:\\") Or My.Settings.Def_Weather_AllSky_Camera_Ip_Address.Trim.StartsWith("http://") Or My.Settings.Def_Weather_AllSky_Camera_Ip_Address.Trim.StartsWith("https://") Then
 
                     My.Computer.Network.DownloadFile(My.Settings.Def_Weather_AllSky_Camera_Ip_Address, Actual_Path)
                     PictureBox_CurrentSkyImage.Image = Image.FromFile(Actual_Path)
