@@ -96,8 +96,10 @@ Partial Public Class MiveViaMain
         ' This shifts the number 3 px left per extra character so it sits roughly centred on w.
         ' For example, "-360" has 4 characters, so tmpb is 9 and x is w - 14.
         tmpb = ((HomeRotate.ToString.Length) - 1) * 3
-        g.DrawString((HomeRotate).ToString, New Font("Arial", 8, FontStyle.Bold), _
-         mytext_Brush, w - tmpb - 5, 12)
+        Using bold_Font As New Font("Arial", 8, FontStyle.Bold)
+            g.DrawString((HomeRotate).ToString, bold_Font, _
+             mytext_Brush, w - tmpb - 5, 12)
+        End Using
 
         g.DrawString("W", mytext_Font, Telescope_Brush, 5, k - 5)
         g.DrawString("E", mytext_Font, Telescope_Brush, tmp - 13, k - 5)
@@ -105,12 +107,14 @@ Partial Public Class MiveViaMain
         g.DrawString("S", mytext_Font, Telescope_Brush, w - 5, h - 16)
         ' A 3 px gray ring sits under a 1 px white ring. Both are inset 4 px so the thick pen is
         ' not clipped at the edge.
-        g.DrawEllipse(New Pen(Color.LightGray, 3), (i + 4), (j + 4), tmp - 8, h - 8)
-        g.DrawEllipse(New Pen(Color.White, 1), (i + 4), (j + 4), tmp - 8, h - 8)
+        Using rim_Pen As New Pen(Color.LightGray, 3)
+            g.DrawEllipse(rim_Pen, (i + 4), (j + 4), tmp - 8, h - 8)
+        End Using
+        g.DrawEllipse(System.Drawing.Pens.White, (i + 4), (j + 4), tmp - 8, h - 8)
 
-        g.DrawEllipse(New Pen(Color.LightGray, 1), (w - 7), (k - 7), 14, 14)
-        g.DrawLine(New Pen(Color.LightGray, 1), w, k - 10, w, k + 10)
-        g.DrawLine(New Pen(Color.LightGray, 1), w - 10, k, w + 10, k)
+        g.DrawEllipse(System.Drawing.Pens.LightGray, (w - 7), (k - 7), 14, 14)
+        g.DrawLine(System.Drawing.Pens.LightGray, w, k - 10, w, k + 10)
+        g.DrawLine(System.Drawing.Pens.LightGray, w - 10, k, w + 10, k)
 
         Dim c As Integer
         c = 0
@@ -119,7 +123,9 @@ Partial Public Class MiveViaMain
         Do While c <= 360
             g.TranslateTransform(w, k)
             g.RotateTransform((c))
-            g.DrawLine(New Pen(Color.DarkGray, 2), ((tmp / 2) + 1), 0, ((tmp / 2) - 5), 0)
+            Using tick_Pen As New Pen(Color.DarkGray, 2)
+                g.DrawLine(tick_Pen, ((tmp / 2) + 1), 0, ((tmp / 2) - 5), 0)
+            End Using
             g.ResetTransform()
             c = c + 90
         Loop
@@ -129,10 +135,12 @@ Partial Public Class MiveViaMain
         Do While cc <= 360
             g.TranslateTransform(w, k)
             g.RotateTransform((cc))
-            g.DrawLine(New Pen(Color.DarkGray, 1), ((tmp / 2) + 1), 0, ((tmp / 2) - 2), 0)
+            g.DrawLine(System.Drawing.Pens.DarkGray, ((tmp / 2) + 1), 0, ((tmp / 2) - 2), 0)
             g.ResetTransform()
             cc = cc + 30
         Loop
+        mytext_Font.Dispose()
+        g.Dispose()
         Draw_Dome_Radar = bm
         ' The field and the return value refer to the same bitmap object.
         Local_Dome_Radar_Image = bm
@@ -499,10 +507,15 @@ Partial Public Class MiveViaMain
             Case "Park"
                 GoToValue = My.Settings.Def_DomeParkPosition
             Case Else
-                ' With On Error Resume Next, text that CDbl cannot parse leaves GoToValue at 0, so
-                ' a non-numeric entry sends the dome to azimuth 0. Errors raised inside
+                ' With On Error Resume Next, text that CDbl cannot parse sets Err, which is
+                ' reported and the move is not sent. Errors raised inside
                 ' MyDome_GoTo are also skipped.
                 GoToValue = CDbl(CurrentDomeGoToPosition.Text)
+                If Err.Number <> 0 Then
+                    MsgBox("Invalid GoTo position: " + CurrentDomeGoToPosition.Text)
+                    On Error GoTo 0
+                    Exit Sub
+                End If
         End Select
         MyDome_GoTo(CStr(GoToValue))
         On Error GoTo 0
@@ -574,13 +587,13 @@ Partial Public Class MiveViaMain
 
     Private Sub ButtonDomeStop_Click(ByVal sender As System.Object, _
                                      ByVal e As System.EventArgs) Handles ButtonDomeStop.Click
+        If (myDome.Mode = CardIo.TAction.Script_Execution) Then
+            DomeScriptProcesor.CancelScriptExecution = True
+        End If
         myDome_Stop_Click()
         Dome_TopLevel_Command.Disable_Sync_Modes_Top()
         myDome.DomeAction_List.Clear()
         myDome.Telescope_Action_List.Clear()
-        If (myDome.Mode = CardIo.TAction.Script_Execution) Then
-            DomeScriptProcesor.CancelScriptExecution = True
-        End If
     End Sub
 
     Private Sub Button_ASCOM_Shutter_Stop_Click(ByVal sender As System.Object, _

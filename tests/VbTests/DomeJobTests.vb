@@ -150,7 +150,7 @@ Public Class DomeDriverTests
         myDome.card.Rotate_Range_From = 0
         myDome.card.Rotate_Range_To = 180
         Try
-            Return GoTo_Azimuth("270")
+            Return GoTo_Azimuth("270") & "|" & GoTo_Azimuth("ten")
         Finally
             myDome.card.Rotate_Range_From = 0
             myDome.card.Rotate_Range_To = 0
@@ -158,8 +158,9 @@ Public Class DomeDriverTests
     End Function
 
     <Fact>
-    Public Sub GoTo_OutsideTheRotateRange_IsRefused()
-        Assert.Equal("10 10:00", Driver.Run(AddressOf GoToOutsideTheRotateRange))
+    Public Sub GoTo_OutsideTheRotateRange_OrNotANumber_IsRefused()
+        Assert.Equal("10 10:00|10 10:00", Driver.Run(AddressOf GoToOutsideTheRotateRange))
+        Assert.Contains("Invalid GoTo position: ten", Driver.DialogTexts())
     End Sub
 
     Private Shared Function CardWithoutDriver(nothing_ As Object) As Object
