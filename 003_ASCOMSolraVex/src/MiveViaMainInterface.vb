@@ -500,6 +500,7 @@ Partial Public Class MiveViaMain
 
         End Select
 
+        g.Dispose()
         Local_SkyCondition_Small_Image = bm
 
         Return bm
@@ -544,6 +545,7 @@ Partial Public Class MiveViaMain
         End Select
 
 
+        g.Dispose()
         Local_SkyCondition_Image = bm
 
         Return bm
@@ -593,7 +595,7 @@ Partial Public Class MiveViaMain
 
         ' This value is also used as the alpha of color1. Color.FromArgb accepts only 0 to 255, so
         ' the value must stay in that range.
-        Ly_Value = CInt(myDome.card.Multimeter_LinkStrength_Get)
+        If myDome.card IsNot Nothing Then Ly_Value = CInt(myDome.card.Multimeter_LinkStrength_Get)
         color1 = Color.FromArgb(Ly_Value, r, gg, b)
 
 
@@ -622,6 +624,13 @@ Partial Public Class MiveViaMain
         If Ly_Value >= 60 Then g.DrawLine(Pen_80, Y1, X2 - 13, Y1 - 20, X2 - 13)
         If Ly_Value >= 80 Then g.DrawLine(Pen_100, Y1, X2 - 16, Y1 - 25, X2 - 16)
 
+        font.Dispose()
+        Pen_20.Dispose()
+        Pen_40.Dispose()
+        Pen_60.Dispose()
+        Pen_80.Dispose()
+        Pen_100.Dispose()
+        g.Dispose()
         Local_Shutter_Signal_Image = bm
 
         Return bm
@@ -653,9 +662,9 @@ Partial Public Class MiveViaMain
                         Case CardIo.TDomeState.DomeStop
                             g.DrawImage(My.Resources.dome_Stop_shutter_Close, 0, 0)
                         Case CardIo.TDomeState.DomeRotateCW
-                            g.DrawImage(My.Resources.dome_CCW_shutter_Close, 0, 0)
-                        Case CardIo.TDomeState.DomeRotateCCW
                             g.DrawImage(My.Resources.dome_CW_shutter_Close, 0, 0)
+                        Case CardIo.TDomeState.DomeRotateCCW
+                            g.DrawImage(My.Resources.dome_CCW_shutter_Close, 0, 0)
                     End Select
 
                 Case CardIo.TShutterState.ShutterIsOpen
@@ -674,6 +683,7 @@ Partial Public Class MiveViaMain
             End Select
         End If
 
+        g.Dispose()
         Local_Dome_Status_Image = bm
 
         Return bm
