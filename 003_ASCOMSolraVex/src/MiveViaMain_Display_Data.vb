@@ -27,7 +27,8 @@ Partial Public Class MiveViaMain
             myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_2_Not_Start Or myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_2_Move_To_Long Then
             If myDome.card.CardType = TCardTypes.stMiveViaUSBCard_v09 Or _
             myDome.card.CardType = TCardTypes.stMiveViaUSBCard_Simulator Then
-                If Shutter_1_Last_Command = TShutterState.ShutterIsOpening Then
+                If Shutter_1_Last_Command = TShutterState.ShutterIsOpening And _
+                (myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_1_Not_Start Or myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_1_Move_To_Long) Then
                     myDome.card.Shutter_1_State = TShutterState.ShutterIsOpen
                     myDome.card.Shutter_1_Counter_Set(myDome.card.Shutter_1_Counter_MaxValue)
                     Shutter_1_Last_Command = TShutterState.ShutterStop
@@ -35,7 +36,8 @@ Partial Public Class MiveViaMain
                     Call DomeAction_List_Add_Command(TAction.DomeDoNothing, 0, 0, "")
                     Exit Sub
                 End If
-                If Shutter_1_Last_Command = TShutterState.ShutterIsClosing Then
+                If Shutter_1_Last_Command = TShutterState.ShutterIsClosing And _
+                (myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_1_Not_Start Or myDome.DriverError.ErrorNum = myDome.st_Errors.Shutter_1_Move_To_Long) Then
                     myDome.card.Shutter_1_State = TShutterState.ShutterIsClose
                     myDome.card.Shutter_1_Counter_Set(0)
                     Shutter_1_Last_Command = TShutterState.ShutterStop
@@ -184,9 +186,9 @@ Partial Public Class MiveViaMain
                     myDome.DriverError.ErrorNum = myDome.st_Errors.Driver_Session_Time_To_Long
                     myDome.log.AddToLog(CardIo.TAction.Info_Session_Too_Long, myDome.DomeAzCounter, myDome.DriverError.ErrorNum & " Session Too Long")
                     Driver_Start_Time = Now
-                    ' If shutter 1 is already closed, the code is cleared at once. 1112 then stays
-                    ' set only when shutter 1 is not closed.
-                    If myDome.card.Shutter_1_State = CardIo.TShutterState.ShutterIsClose Then myDome.DriverError.ErrorNum = myDome.NO_ERROR
+                    ' If the shutters in use are already closed, the code is cleared at once. 1112
+                    ' then stays set while one of them is not closed.
+                    If myDome.card.Shutter_1_State = CardIo.TShutterState.ShutterIsClose And (Not My.Settings.Def_Use_Two_Shutters Or myDome.card.Shutter_2_State = CardIo.TShutterState.ShutterIsClose) Then myDome.DriverError.ErrorNum = myDome.NO_ERROR
                 End If
             End If
         End If
@@ -207,9 +209,9 @@ Partial Public Class MiveViaMain
                 If DeltaTime = 1 Or DeltaTime = 0 Then
                     myDome.DriverError.ErrorNum = myDome.st_Errors.Close_Shutter_On_Time
                     myDome.log.AddToLog(CardIo.TAction.Info_Close_Shutter_On_Time, myDome.DomeAzCounter, myDome.DriverError.ErrorNum & " Close Shutter on time")
-                    ' As above, the close-on-time code is cleared straight away when shutter 1 is
-                    ' closed.
-                    If myDome.card.Shutter_1_State = CardIo.TShutterState.ShutterIsClose Then myDome.DriverError.ErrorNum = myDome.NO_ERROR
+                    ' As above, the close-on-time code is cleared straight away when the shutters
+                    ' in use are closed.
+                    If myDome.card.Shutter_1_State = CardIo.TShutterState.ShutterIsClose And (Not My.Settings.Def_Use_Two_Shutters Or myDome.card.Shutter_2_State = CardIo.TShutterState.ShutterIsClose) Then myDome.DriverError.ErrorNum = myDome.NO_ERROR
                 End If
             End If
         End If
