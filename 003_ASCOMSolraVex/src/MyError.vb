@@ -165,9 +165,11 @@ Public Class MyError
             End If
 
             FileName = m_Error_Log_FileName
-            ' Resolved again on every write. While the file does not exist yet, GetLogFileName
-            ' moves it to the parent of the current directory.
-            FileName = myDome.log.GetLogFileName(FileName, myDome.DefaultProgramLogCardError)
+            ' Resolved again only once the file exists. While the file does not exist yet, GetLogFileName
+            ' would move it to the parent of the current directory.
+            If My.Computer.FileSystem.FileExists(FileName) Then
+                FileName = myDome.log.GetLogFileName(FileName, myDome.DefaultProgramLogCardError)
+            End If
             myDome.log.TruncateLog(FileName)
             ' The info field is added only when it is non-empty.
             ToLog = (Format(Now, "yyyy-MM-dd HH:mm:ss") + " | " + Error2Txt(ErrorNum) + IIf(errorInfo <> "", (" | " + errorInfo), "")) + vbCrLf
