@@ -131,12 +131,12 @@ Public Class Switch
                 End If
             Else
                 If Not mSwitchConnected Then Exit Property
-                ' Disconnecting takes effect only when the main form exists, and then only
-                ' after a 500 ms pause. Otherwise the switch stays connected.
+                ' When the main form exists, disconnecting takes effect after a 500 ms pause.
+                ' Otherwise it takes effect immediately.
                 If Not myDome.MiveViaMainForm Is Nothing Then
                     Pause_Soft(500)
-                    mSwitchConnected = False
                 End If
+                mSwitchConnected = False
             End If
 
 
@@ -319,10 +319,9 @@ Public Class Switch
 
         Dim iteration As Integer = 0
 
-        ' With Or, the loop polls at least five times, 500 ms apart (at least 2.5 s), even
-        ' when the first read already matches. After that it keeps polling until the read
-        ' state equals the requested one.
-        While ((Not readState = state) Or iteration < 5)
+        ' The loop polls 500 ms apart until the read state equals the requested one, for
+        ' at most five polls.
+        While ((Not readState = state) And iteration < 5)
             iteration += 1
             readState = Me.GetSwitch(id)
             Pause_Soft(500)
