@@ -275,7 +275,7 @@ Public Class Telescope_FileSystem
 
     Public Property UTCDate() As Date
         Get
-            UTCDate = My.Computer.Clock.LocalTime
+            UTCDate = My.Computer.Clock.GmtTime
         End Get
         Set(ByVal value As Date)
 

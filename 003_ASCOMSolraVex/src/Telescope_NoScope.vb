@@ -201,7 +201,7 @@ Public Class Telescope_NoScope
 
     Property UTCDate() As Date
         Get
-            UTCDate = My.Computer.Clock.LocalTime
+            UTCDate = My.Computer.Clock.GmtTime
         End Get
         Set(ByVal value As Date)
 
