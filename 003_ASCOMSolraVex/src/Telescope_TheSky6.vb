@@ -344,6 +344,7 @@ Public Class Telescope_TheSky6
             If AtPark Then
                 Exit Sub
             End If
+            m_Telescope.Asynchronous = 0
 
             Tracking = False
             ' Azimuth comes first in the link call, the reverse of this method's argument order.
@@ -372,6 +373,7 @@ Public Class Telescope_TheSky6
             If AtPark Then
                 Exit Sub
             End If
+            m_Telescope.Asynchronous = 0
 
             Tracking = False
             m_Telescope.SlewToRaDec(Ra, Dec, "")

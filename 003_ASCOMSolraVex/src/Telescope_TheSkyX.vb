@@ -86,17 +86,18 @@ Public Class Telescope_TheSkyX
 
         'Step 1
         Try
-            ' A failure here is swallowed, so m_Telescope can still be Nothing when step 2 runs.
+            ' A failure here is reported and ends construction, so step 2 does not run.
             m_Telescope = New THESKYXADAPTORLib.RASCOMTele
             If Connect = False Then Connect = True
         Catch ex As Exception
-
+            MsgBox("There is the problem with TheSkX object creation" & vbCrLf & ex.Message)
+            Exit Sub
         End Try
 
         'Step 2
         Try
-            ' With m_Telescope Nothing this call throws, and the message box below is the only
-            ' report; the capability flags then stay False.
+            ' A failure here is reported by the message box below; the capability flags then
+            ' stay False.
             m_Telescope.Connect()
 
             ' The capability flags are set to fixed values and are not queried from the mount.
@@ -443,6 +444,7 @@ Public Class Telescope_TheSkyX
         ' refuses to slew while parked.
         If Sync = True Then ' synchronous slew called
             If AtPark = True Then Exit Sub
+            m_Telescope.Asynchronous = 0
 
             ' Tracking is switched off for the slew and back on after it.
             Tracking = False
@@ -451,8 +453,8 @@ Public Class Telescope_TheSkyX
 
             Tracking = True
         Else
-            ' -1 is COM True. Asynchronous is never set back in this class, so later synchronous
-            ' slews run with it too.
+            ' -1 is COM True. The synchronous branch sets Asynchronous back to 0 before its
+            ' slew.
             m_Telescope.Asynchronous = -1 'CanSlewAsync = True when this part is executed
             Tracking = False
 
@@ -470,6 +472,7 @@ Public Class Telescope_TheSkyX
 
         If Sync = True Then ' synchronous slew called
             If AtPark = True Then Exit Sub
+            m_Telescope.Asynchronous = 0
 
             Tracking = False
 
