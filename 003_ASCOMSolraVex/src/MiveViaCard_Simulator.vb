@@ -339,7 +339,7 @@ Public Class MiveViaCard_Simulator
 
     ''' <summary>
     ''' The simulator has no thermostats, debounce or auto-close logic; these settings are accepted
-    ''' and have no effect. Shutter_AutoClose_Events reads 0, as on the hardware cards.
+    ''' and have no effect. Shutter_AutoClose_Events reads 0.
     ''' </summary>
     Public Sub Thermostats_Set_Settings_In_Card()
     End Sub

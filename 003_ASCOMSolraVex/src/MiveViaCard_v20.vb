@@ -1550,9 +1550,8 @@ Public Class MiveViaCard_v20
         Get
 
             Dim events As Byte
-            Dim ewent As Integer
 
-            ' The getter's work is its side effect. Each set bit turns the matching setting
+            ' The getter returns the byte read. Each set bit also turns the matching setting
             ' on, and clear bits never turn a setting off.
             events = Card.GetAutoCloseEvents(CardHandler, myDome.CardError.ErrorNum)
 
@@ -1580,7 +1579,7 @@ Public Class MiveViaCard_v20
                 My.Settings.Def_Use_Low_Dome_Battery_Treshold = True
             End If
 
-            Return ewent
+            Return events
         End Get
 
         Set(ByVal Value As Integer)

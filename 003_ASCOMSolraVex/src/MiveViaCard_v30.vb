@@ -1326,6 +1326,7 @@ Public Class MiveViaCard_v30
             If getBit(byteValue, 4) = CheckState.Checked Then My.Settings.Def_Use_Card_PCLink_Sensor = True
             If getBit(byteValue, 5) = CheckState.Checked Then My.Settings.Def_Use_Card_FreeInput_Sensor = True
             If getBit(byteValue, 6) = CheckState.Checked Then My.Settings.Def_Use_Low_Dome_Battery_Treshold = True
+            Return byteValue
         End Get
 
 
