@@ -57,11 +57,10 @@ Namespace LocalServer.ASCOM.SolraVex
         ''' </summary>
         <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)>
         Private Sub RunMainWindow()
-            ' Under Mono a DoEvents of a handler still running when the window closes (Pause_Soft)
-            ' can take the quit message, leaving the loop without windows: it is asked again.
-            Dim Ended As New Timer With {.Interval = 500}
-            AddHandler Ended.Tick, Sub() If Global.ASCOM.SolraVex.myDome.MiveViaMainForm.IsDisposed Then Application.ExitThread()
-            Ended.Start()
+            ' Under Mono a message loop still running when the window closes (a DoEvents, a dialog's)
+            ' can take the quit message, leaving the program without windows: once the window's own
+            ' FormClosed work is done, the program ends as KillServer ends it.
+            AddHandler Global.ASCOM.SolraVex.myDome.MiveViaMainForm.FormClosed, Sub() KillServer()
             Application.Run(Global.ASCOM.SolraVex.myDome.MiveViaMainForm)
         End Sub
 
