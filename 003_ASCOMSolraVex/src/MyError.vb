@@ -164,12 +164,9 @@ Public Class MyError
                 m_Error_Log_FileName = GetErrorLogFileName()
             End If
 
+            ' Not resolved again with GetLogFileName: it returns an existing file as it is, and
+            ' would move one that does not exist yet to the parent of the current directory.
             FileName = m_Error_Log_FileName
-            ' Resolved again only once the file exists. While the file does not exist yet, GetLogFileName
-            ' would move it to the parent of the current directory.
-            If My.Computer.FileSystem.FileExists(FileName) Then
-                FileName = myDome.log.GetLogFileName(FileName, myDome.DefaultProgramLogCardError)
-            End If
             myDome.log.TruncateLog(FileName)
             ' The info field is added only when it is non-empty.
             ToLog = (Format(Now, "yyyy-MM-dd HH:mm:ss") + " | " + Error2Txt(ErrorNum) + IIf(errorInfo <> "", (" | " + errorInfo), "")) + vbCrLf
