@@ -1650,8 +1650,8 @@ Module Dome_TopLevel_Command
         TelescopeAction_New.telescope_action_command = command
         TelescopeAction_New.ra = ra
         TelescopeAction_New.dec = dec
-        TelescopeAction_New.ra = alt
-        TelescopeAction_New.dec = az
+        TelescopeAction_New.alt = alt
+        TelescopeAction_New.az = az
         TelescopeAction_New.ScriptInfo = ScriptInfo
         myDome.Telescope_Action_List.Add(TelescopeAction_New)
     End Sub
