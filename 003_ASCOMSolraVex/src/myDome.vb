@@ -390,7 +390,7 @@ End Enum
         Dim Shutter_1_Status As Integer = -1
         Dim Shutter_2_Status As Integer = -1
 
-        If card Is Nothing Then Exit Function
+        If card Is Nothing Then Return DeviceInterface.ShutterState.shutterError
 
         Select Case card.Shutter_1_State
             Case CardIo.TShutterState.ShutterIsOpening
@@ -1054,7 +1054,7 @@ End Enum
         If a1 = 360 Then a1 = 0
         If a2 = 360 Then a2 = 0
 
-        If Math.Abs(a1 - a2) > 180 Then a2 = 360 - a2
+        If Math.Abs(a1 - a2) > 180 Then a2 = a2 + Math.Sign(a1 - a2) * 360
 
         ' The same offset goes on both angles, so the difference is unchanged. It keeps both
         ' values positive before rounding.
@@ -1349,7 +1349,7 @@ End Enum
             MapPoint_dome_h = -1
 
             Points.CalculatePosition(CInt(ScopePierSide), ScopeAz, ScopeAlt, My.Settings.Def_MapPoint_Accuracy, My.Settings.Def_MapPoint_Radius, MapPoint_dome_A, MapPoint_dome_h)
-            If (CStr(CStr(MapPoint_dome_A)(0)) = "n") Or (MapPoint_dome_A = -1) Then
+            If Double.IsNaN(MapPoint_dome_A) Or (MapPoint_dome_A = -1) Then
                 MapPointsIndicator = "St."
                 TelescopeToDomePosition = dome_A
             Else
