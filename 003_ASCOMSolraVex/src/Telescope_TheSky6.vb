@@ -339,11 +339,12 @@ Public Class Telescope_TheSky6
         ' stale True lets the call through.
         If Not m_Connected Then Exit Sub
 
+        If AtPark Then
+            Exit Sub
+        End If
+
         If Sync Then
 
-            If AtPark Then
-                Exit Sub
-            End If
             m_Telescope.Asynchronous = 0
 
             Tracking = False
@@ -368,11 +369,12 @@ Public Class Telescope_TheSky6
 
         If Not m_Connected Then Exit Sub
 
+        If AtPark Then
+            Exit Sub
+        End If
+
         If Sync Then
 
-            If AtPark Then
-                Exit Sub
-            End If
             m_Telescope.Asynchronous = 0
 
             Tracking = False

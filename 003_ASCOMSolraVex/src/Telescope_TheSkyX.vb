@@ -440,10 +440,10 @@ Public Class Telescope_TheSkyX
         'mount should be connected if it receives any slewing command
         If m_Connected = False Then Exit Sub
 
-        ' m_Connected above is the cached flag, not a fresh query. Only this synchronous path
-        ' refuses to slew while parked.
+        ' m_Connected above is the cached flag, not a fresh query. Both paths refuse to slew
+        ' while parked.
+        If AtPark = True Then Exit Sub
         If Sync = True Then ' synchronous slew called
-            If AtPark = True Then Exit Sub
             m_Telescope.Asynchronous = 0
 
             ' Tracking is switched off for the slew and back on after it.
@@ -470,8 +470,8 @@ Public Class Telescope_TheSkyX
         'mount should be connected if it receives any slewing command
         If m_Connected = False Then Exit Sub
 
+        If AtPark = True Then Exit Sub
         If Sync = True Then ' synchronous slew called
-            If AtPark = True Then Exit Sub
             m_Telescope.Asynchronous = 0
 
             Tracking = False
