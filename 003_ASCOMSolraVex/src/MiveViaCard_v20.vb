@@ -1622,8 +1622,9 @@ Public Class MiveViaCard_v20
         Get
             Dim delta As Integer
 
-            delta = 0
-            Card.PowerOnlyAtHome(CardHandler, CType(delta, Byte), myDome.CardError.ErrorNum)
+            ' The card has no read for this mode, so the getter gives what CardOpen wrote from the
+            ' settings.
+            delta = CType(IIf(My.Settings.Def_Shutter_Powered_By_Cable, 0, 1), Integer)
             Return delta
         End Get
 
