@@ -889,12 +889,12 @@ Public Class Weather
         Average_WindDirection()
         Average_WindSpeed()
 
-        ' Any value other than "0" becomes "Closed". This includes "Opened", "Unknown" or "Not
-        ' Set" left by GetCloudSensorStatus. Since "Closed" makes GetWeatherCondition report bad
-        ' weather, the order of the two reads decides the switch state.
+        ' The station's raw value is mapped: "0" becomes "Opened" and any other value "Closed".
+        ' The "Opened", "Unknown" or "Not Set" left by GetCloudSensorStatus or the start is kept.
         Select Case s_Switch_Status
             Case "0"
                 s_Switch_Status = "Opened"
+            Case "Opened", "Unknown", "Not Set"
             Case Else
                 s_Switch_Status = "Closed"
         End Select
