@@ -124,7 +124,7 @@ Public Class DrataLix
     End Function
 
 
-    Private Sub InstallFiles()
+    Private Function InstallFiles() As Boolean
 
         Dim Path As String = My.Application.Info.DirectoryPath + "\Download"
         Dim PathTo As String = My.Application.Info.DirectoryPath
@@ -137,12 +137,13 @@ Public Class DrataLix
 
                 My.Computer.FileSystem.DeleteFile(source)
             Catch ex As Exception
-                Return
+                MsgBox("Cannot install " + fileN + vbCrLf + ex.Message, MsgBoxStyle.Critical, "Install new version")
+                Return False
             End Try
 
         Next
-
-    End Sub
+        Return True
+    End Function
 
     Public Sub DownloadComplete(ByVal cancelled As Boolean)
         btnDownload.Enabled = True
@@ -220,7 +221,7 @@ Public Class DrataLix
             Dim count As Integer = webres.GetResponseStream.Read(bytes, 0, 4096)
             b += count
 
-            Dim percent As Short = (b * 100) / filelength
+            Dim percent As Short = (CLng(b) * 100) / filelength
 
             Me.Invoke(c, New Object() {filelength, b, percent, speed, FileList.Count, FileNumber})
 
@@ -246,12 +247,22 @@ Public Class DrataLix
 
         If BackgroundWorker1.CancellationPending Then
             IO.File.Delete(whereToSave)
+            allDowloadedFilesIsOK = False
             Dim d As New DownloadCompleteSafe(AddressOf DownloadComplete)
             Me.Invoke(d, New Object() {True})
         Else
             Dim d As New DownloadCompleteSafe(AddressOf DownloadComplete)
             Me.Invoke(d, New Object() {False})
             downloadState = DownloadStates.do_nothing
+        End If
+    End Sub
+
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        ' A download that failed with an exception ends as a failed one, so the wait in
+        ' StartDownload ends and Install stays off.
+        If e.Error IsNot Nothing Then
+            allDowloadedFilesIsOK = False
+            DownloadComplete(True)
         End If
     End Sub
 
@@ -284,7 +295,7 @@ Public Class DrataLix
 
     Private Sub Btn_Install_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Btn_Install.Click
         If MsgBox("Instal new files?", MsgBoxStyle.OkCancel, "Install new version") = vbOK Then
-            InstallFiles()
+            If Not InstallFiles() Then Exit Sub
             On Error Resume Next
             Shell(IO.Path.Combine(My.Application.Info.DirectoryPath, "MiveViaDriver.exe"))
         End If
