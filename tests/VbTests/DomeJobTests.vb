@@ -70,14 +70,14 @@ Public Class DomeJobTests
     End Sub
 
     Private Shared Function GoToAndShutter(nothing_ As Object) As Object
-        Return GoTo_Azimuth("90") & "|" &
+        Return GoTo_Azimuth("90") & "|" & GoTo_Azimuth("350") & "|" & GoTo_Azimuth("10") & "|" &
             Shutter_1(Window.Button_Shuter_1_On, ASCOM.DeviceInterface.ShutterState.shutterOpen) & "|" &
             Shutter_1(Window.Button_Shuter_1_Off, ASCOM.DeviceInterface.ShutterState.shutterClosed)
     End Function
 
     <Fact>
-    Public Sub GoTo_TurnsTheDomeToTheTypedAzimuth_AndTheShutterOpensAndCloses()
-        Assert.Equal("90 90:00|shutterOpen|shutterClosed", Driver.Run(AddressOf GoToAndShutter))
+    Public Sub GoTo_TurnsTheDomeToTheTypedAzimuth_AlsoAcrossNorth_AndTheShutterOpensAndCloses()
+        Assert.Equal("90 90:00|350 350:00|10 10:00|shutterOpen|shutterClosed", Driver.Run(AddressOf GoToAndShutter))
     End Sub
 End Class
 

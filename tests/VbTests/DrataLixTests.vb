@@ -12,7 +12,7 @@ Public Class DrataLixTests
     Public Sub New()
         Directory.CreateDirectory(Files)
         File.WriteAllText(Path.Combine(Files, "Version.txt"), "5.0.0.08" & vbCrLf & "Shutter timeout fixed." & vbCrLf)
-        File.WriteAllBytes(Path.Combine(Files, "upd_a.bin"), Enumerable.Range(0, 9000).Select(Function(i) CByte(i Mod 251)).ToArray())
+        File.WriteAllBytes(Path.Combine(Files, "upd_a.bin"), Enumerable.Range(0, 22000000).Select(Function(i) CByte(i Mod 251)).ToArray())
         File.WriteAllText(Path.Combine(Files, "upd_b.txt"), "second file")
         Web = LocalServer.Http(Root)
         Ftp = LocalServer.Ftp(Files, "upd", "secret")
@@ -60,13 +60,40 @@ Public Class DrataLixTests
     End Sub
 
     <Fact>
-    Public Sub FileMissingOnTheServer_FailsItsDownloadAndKeepsInstallOff()
+    Public Sub FileMissingOnTheServer_OrACancelledDownload_KeepsInstallOff()
         Dim u = Start()
         File.Delete(Path.Combine(Files, "upd_b.txt"))
         u.btnDownload.PerformClick()
         Assert.True(File.Exists(Path.Combine(ProgramFolder, "Download", "upd_a.bin")))
         Assert.False(File.Exists(Path.Combine(ProgramFolder, "Download", "upd_b.txt")))
         Assert.False(u.Btn_Install.Enabled)
+
+        u.Close()
+        u = Start()
+        AddHandler u.Label4.TextChanged, Sub() If u.Label4.Text.StartsWith("Downloaded") Then u.btnCancel.PerformClick()
+        u.btnDownload.PerformClick()
+        Assert.False(File.Exists(Path.Combine(ProgramFolder, "Download", "upd_a.bin")))
+        Assert.False(u.Btn_Install.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub FileThatCannotBeInstalled_IsNamed_AndTheDriverIsNotStarted()
+        Dim u = Start()
+        u.btnDownload.PerformClick()
+        Dim profile = Path.Combine(Root, "profile")
+        Environment.SetEnvironmentVariable("ASCOM_PROFILE_DIR", profile)
+        Dim blocked = Path.Combine(ProgramFolder, "upd_b.txt")
+        Directory.CreateDirectory(blocked)
+        Try
+            Using dialogs As New DialogCloser(DialogResult.OK)
+                u.Btn_Install.PerformClick()
+                Assert.Equal(2, dialogs.Texts.Count)
+                Assert.StartsWith("Cannot install upd_b.txt", dialogs.Texts(1))
+            End Using
+            Assert.Null(Repo.StartedProcess(Path.Combine(ProgramFolder, "MiveViaDriver.exe"), profile))
+        Finally
+            Directory.Delete(blocked)
+        End Try
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -39,12 +39,18 @@ Public Class DriverFeatureTests
         Click(Window.ButtonOnOff_All)
         Click(Window.ButtonOnOff_All)
         DriverFixture.WaitFor(Function() Idle() And myDome.card.FanOnOff = CheckState.Unchecked And myDome.card.LightOnOff = CheckState.Unchecked, 30)
-        Return String.Join("|", ran, parked, loaded)
+        ' The first shutter relay entry of the list's Post section opens that relay's Post script.
+        File.WriteAllText(Path.Combine(dir, "REL_Shutter_1_Open_On_Post.txt"), "RELAY FAN ON" & vbCrLf)
+        Dim post = DriverFixture.OnUI(Function()
+                                          Window.ScriptName.SelectedIndex = Window.ScriptName.Items.IndexOf("Fan_Off_Post") + 2
+                                          Return Window.ScriptName.Text & " " & Window.ScriptRichTextBox.Lines(0).Trim()
+                                      End Function)
+        Return String.Join("|", ran, parked, loaded, post)
     End Function
 
     <Fact>
     Public Sub ScriptTab_SavesAndRunsTheScript_SkippingAnUnknownCommand_AndAnEventScriptRunsAtItsEvent()
-        Assert.Equal("45 Checked|0 Checked|GOTO 45", Driver.Run(AddressOf ScriptsRun, Driver.Folder))
+        Assert.Equal("45 Checked|0 Checked|GOTO 45|REL_Shutter_1_Open_On_Post RELAY FAN ON", Driver.Run(AddressOf ScriptsRun, Driver.Folder))
     End Sub
 
     Private Shared Function ScriptMessage(folder As Object) As Object

@@ -69,6 +69,12 @@ Public Class TelescopeJobTests
                 Case "ASCOM", "TheSky6", "TheSkyX"
                     steps.Add(Press(Window.ButtonTelescopeHome, "", False).Split(" "c)(1))
                     steps.Add(Press(Window.ButtonTelescopePark, "UnPark", False))
+                    ' A script's slew (asynchronous, as set by default) leaves the parked telescope where it is.
+                    Dome_TopLevel_Command.DomeAction_List_Add_Command(CardIo.TAction.Info_Scope_GoToAltAz, "20", "200")
+                    Threading.Thread.Sleep(1000)
+                    DriverFixture.WaitFor(Function() myDome.DomeAction_List.Count = 0 And myDome.Telescope_Action_List.Count = 0 And myDome.Telescope_Action_Command = myDome.Telescope_Cmd.DoNothing, 60)
+                    Threading.Thread.Sleep(3000)
+                    steps.Add(Shown(False))
             End Select
             steps.Add(Press(Window.ButtonTelescopeConnect, "Not Connected", raDec))
             Return String.Join("|", steps)
@@ -78,17 +84,36 @@ Public Class TelescopeJobTests
     End Function
 
     <Theory>
-    <InlineData("ASCOM", "Disc 51:28:40 0:00:00 Conn Park|38:31:20|Disc 51:28:40 0:00:00 AtPark Conn UnPark|Conn ?---.--.-- ?---.--.-- Not Connected UnPark")>
-    <InlineData("TheSky6", "Disc 50:00:00 0:00:00 Track Conn Park|40:00:00|Disc 50:00:00 0:00:00 AtPark Conn UnPark|Conn ?---.--.-- ?---.--.-- Not Connected UnPark")>
-    <InlineData("TheSkyX", "Disc 50:00:00 0:00:00 Track Conn Park|40:00:00|Disc 50:00:00 0:00:00 AtPark Conn UnPark|Conn ?---.--.-- ?---.--.-- Not Connected UnPark")>
+    <InlineData("ASCOM", "Disc 51:28:40 0:00:00 Conn Park|38:31:20|Disc 51:28:40 0:00:00 AtPark Conn UnPark|Disc 51:28:40 0:00:00 AtPark Conn UnPark|Conn ?---.--.-- ?---.--.-- Not Connected UnPark")>
+    <InlineData("TheSky6", "Disc 50:00:00 0:00:00 Track Conn Park|40:00:00|Disc 50:00:00 0:00:00 AtPark Conn UnPark|Disc 50:00:00 0:00:00 AtPark Conn UnPark|Conn ?---.--.-- ?---.--.-- Not Connected UnPark")>
+    <InlineData("TheSkyX", "Disc 50:00:00 0:00:00 Track Conn Park|40:00:00|Disc 50:00:00 0:00:00 AtPark Conn UnPark|Disc 50:00:00 0:00:00 AtPark Conn UnPark|Conn ?---.--.-- ?---.--.-- Not Connected UnPark")>
     <InlineData("CdC", "Disc 12:00:00 45:00:00 Conn Park|Conn ?---.--.-- ?---.--.-- Not Connected Park")>
     <InlineData("FileSystem", "Disc 30:00:00 100:00:00 Conn Park|Disc 30:00:00 100:00:00 AtPark Conn UnPark|Conn ?---.--.-- ?---.--.-- Not Connected UnPark")>
-    Public Sub TelescopeType_ConnectsFromTheMainWindow_ShowsItsPosition_HomesParks_AndDisconnects(type As String, expected As String)
+    Public Sub TelescopeType_ConnectsFromTheMainWindow_ShowsItsPosition_HomesParks_StaysParkedOnAScriptSlew_AndDisconnects(type As String, expected As String)
         Dim status = Path.Combine(Driver.Folder, "CurrentTelescopeStatus.txt")
         WriteScopeStatus(status, "-20.25", 30, 100)
         Using cdc = If(type = "CdC", LocalServer.CdC(), Nothing)
             Assert.Equal(expected, Driver.Run(AddressOf ConnectHomeParkDisconnect, {type, If(cdc Is Nothing, "", CStr(cdc.Port)), status}))
         End Using
+    End Sub
+
+    Private Shared Function ScriptSetsRates(nothing_ As Object) As Object
+        Choose("ASCOM")
+        Dim scope As Object = CreateObject("ASCOM.StandIn.Telescope")
+        Try
+            Press(Window.ButtonTelescopeConnect, "Disc", False)
+            Dome_TopLevel_Command.DomeAction_List_Add_Command(CardIo.TAction.Info_Scope_SetRates, "0.5", "2")
+            DriverFixture.WaitFor(Function() scope.DeclinationRate <> 0, 30)
+            Return scope.RightAscensionRate & " " & scope.DeclinationRate
+        Finally
+            If scope.Connected Then scope.RightAscensionRate = 0 : scope.DeclinationRate = 0
+            Restore()
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub ScriptSetRates_ReachesTheTelescope()
+        Assert.Equal("0.5 2", Driver.Run(AddressOf ScriptSetsRates))
     End Sub
 
     Private Shared Function CdCWithoutServer(nothing_ As Object) As Object
