@@ -60,7 +60,7 @@ Public Class DrataLixTests
     End Sub
 
     <Fact>
-    Public Sub FileMissingOnTheServer_OrACancelledDownload_KeepsInstallOff()
+    Public Sub FileMissingOnTheServer_ACancelledDownload_OrABrokenOne_KeepInstallOff()
         Dim u = Start()
         File.Delete(Path.Combine(Files, "upd_b.txt"))
         u.btnDownload.PerformClick()
@@ -74,6 +74,17 @@ Public Class DrataLixTests
         u.btnDownload.PerformClick()
         Assert.False(File.Exists(Path.Combine(ProgramFolder, "Download", "upd_a.bin")))
         Assert.False(u.Btn_Install.Enabled)
+
+        ' A server that sends no length: the progress update throws inside the download.
+        u.Close()
+        Using noLength = LocalServer.Python(String.Join(vbLf, "import socketserver, sys", "class H(socketserver.StreamRequestHandler):", "    def handle(self):",
+                                                        "        while self.rfile.readline().strip(): pass", "        self.wfile.write(b'HTTP/1.0 200 OK\r\n\r\nno length')",
+                                                        "socketserver.TCPServer(('127.0.0.1', int(sys.argv[1])), H).serve_forever()", ""), Root)
+            DrataLix.My.MySettings.Default.Download_Url = "http://127.0.0.1:" & noLength.Port & "/"
+            u = Start()
+            u.btnDownload.PerformClick()
+            Assert.False(u.Btn_Install.Enabled)
+        End Using
     End Sub
 
     <Fact>

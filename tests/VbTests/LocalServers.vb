@@ -42,6 +42,13 @@ Friend Class LocalServer
         Return New LocalServer(python, "-m pyftpdlib -i 127.0.0.1 -p {0} -w -d """ & root & """ -u " & user & " -P " & password)
     End Function
 
+    ''' <summary>A server written as a Python script (saved into folder), started with its port.</summary>
+    Public Shared Function Python(script As String, folder As String) As LocalServer
+        Dim file_ = Path.Combine(folder, "server.py")
+        File.WriteAllText(file_, script)
+        Return New LocalServer("python3", """" & file_ & """ {0}")
+    End Function
+
     ''' <summary>The planetarium stand-in stubs/CdC, CdCStandIn.exe, from the program folder.</summary>
     Public Shared Function CdC() As LocalServer
         Return New LocalServer("mono", """" & Path.Combine(Repo.Root(), "bin", "Debug", "CdCStandIn.exe") & """ {0}")
