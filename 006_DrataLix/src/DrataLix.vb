@@ -51,6 +51,9 @@ Public Class DrataLix
     Private Sub StartDownload()
 
         Btn_Install.Enabled = False
+        ' Each download starts as good, so a new try after a cancelled or failed one can enable
+        ' Install again.
+        allDowloadedFilesIsOK = True
 
         whereToSave = My.Application.Info.DirectoryPath + "\Download"
 
