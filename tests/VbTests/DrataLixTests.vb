@@ -60,7 +60,7 @@ Public Class DrataLixTests
     End Sub
 
     <Fact>
-    Public Sub FileMissingOnTheServer_ACancelledDownload_OrABrokenOne_KeepInstallOff()
+    Public Sub FileMissingOnTheServer_ACancelledDownload_OrABrokenOne_KeepInstallOff_UntilADownloadSucceeds()
         Dim u = Start()
         File.Delete(Path.Combine(Files, "upd_b.txt"))
         u.btnDownload.PerformClick()
@@ -70,10 +70,14 @@ Public Class DrataLixTests
 
         u.Close()
         u = Start()
-        AddHandler u.Label4.TextChanged, Sub() If u.Label4.Text.StartsWith("Downloaded") Then u.btnCancel.PerformClick()
+        Dim cancel = True
+        AddHandler u.Label4.TextChanged, Sub() If cancel AndAlso u.Label4.Text.StartsWith("Downloaded") Then u.btnCancel.PerformClick()
         u.btnDownload.PerformClick()
         Assert.False(File.Exists(Path.Combine(ProgramFolder, "Download", "upd_a.bin")))
         Assert.False(u.Btn_Install.Enabled)
+        cancel = False
+        u.btnDownload.PerformClick()
+        Assert.True(u.Btn_Install.Enabled)
 
         ' A server that sends no length: the progress update throws inside the download.
         u.Close()
