@@ -154,6 +154,7 @@ Public Class DrataLix
         downloadState = DownloadStates.do_nothing
         If cancelled Then
             downloadState = DownloadStates.downloading_error
+            allDowloadedFilesIsOK = False
             Label4.Text = "Cancelled"
         Else
             Label4.Text = st_DownloadSuccessful
@@ -250,7 +251,6 @@ Public Class DrataLix
 
         If BackgroundWorker1.CancellationPending Then
             IO.File.Delete(whereToSave)
-            allDowloadedFilesIsOK = False
             Dim d As New DownloadCompleteSafe(AddressOf DownloadComplete)
             Me.Invoke(d, New Object() {True})
         Else
@@ -263,10 +263,7 @@ Public Class DrataLix
     Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As Object, ByVal e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ' A download that failed with an exception ends as a failed one, so the wait in
         ' StartDownload ends and Install stays off.
-        If e.Error IsNot Nothing Then
-            allDowloadedFilesIsOK = False
-            DownloadComplete(True)
-        End If
+        If e.Error IsNot Nothing Then DownloadComplete(True)
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
